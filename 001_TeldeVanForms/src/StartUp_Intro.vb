@@ -1,0 +1,6 @@
+''' <summary>
+''' Holds no code of its own; the layout comes only from the designer file.
+''' </summary>
+Public Class StartUp_Intro
+
+End Class

@@ -1,0 +1,362 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class PUCM_General_PCB_Info
+    Inherits TeldeVan.DFMControls.DFMUserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.lblInstruction = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.cboSelectSurfaceFinish = New System.Windows.Forms.ComboBox()
+        Me.cboSolderMaskBottom = New System.Windows.Forms.ComboBox()
+        Me.grpBottomSideOfBoard = New System.Windows.Forms.GroupBox()
+        Me.lblSolderMaskBottom = New System.Windows.Forms.Label()
+        Me.cboSilkScreenColorBottom = New System.Windows.Forms.ComboBox()
+        Me.lblSilkScreenColorBottom = New System.Windows.Forms.Label()
+        Me.cboSolderMaskTop = New System.Windows.Forms.ComboBox()
+        Me.grpTopSideOfBoard = New System.Windows.Forms.GroupBox()
+        Me.lblSolderMaskTop = New System.Windows.Forms.Label()
+        Me.cboSilkScreenColorTop = New System.Windows.Forms.ComboBox()
+        Me.lblSilkscreenColorTop = New System.Windows.Forms.Label()
+        Me.lblNumberOfBoardLayers = New System.Windows.Forms.Label()
+        Me.lblSelectSurfaceFinish = New System.Windows.Forms.Label()
+        Me.grpBoardConstruction = New System.Windows.Forms.GroupBox()
+        Me.grpSelectCopperThickness = New System.Windows.Forms.GroupBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.cboSelectCopperWeight_InnerLayers = New System.Windows.Forms.ComboBox()
+        Me.cboSelectCopperWeight_OuterLayers = New System.Windows.Forms.ComboBox()
+        Me.cboSelectBoardThickness = New System.Windows.Forms.ComboBox()
+        Me.lblSelectNumberOfBoardLayers = New System.Windows.Forms.Label()
+        Me.lblSelectBoardThickness = New System.Windows.Forms.Label()
+        Me.Panel1.SuspendLayout()
+        Me.grpBottomSideOfBoard.SuspendLayout()
+        Me.grpTopSideOfBoard.SuspendLayout()
+        Me.grpBoardConstruction.SuspendLayout()
+        Me.grpSelectCopperThickness.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.SystemColors.ControlDark
+        Me.Panel1.Controls.Add(Me.lblInstruction)
+        Me.Panel1.Controls.Add(Me.Label3)
+        Me.Panel1.Location = New System.Drawing.Point(8, 5)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(367, 58)
+        Me.Panel1.TabIndex = 81
+        '
+        'lblInstruction
+        '
+        Me.lblInstruction.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblInstruction.ForeColor = System.Drawing.Color.DarkRed
+        Me.lblInstruction.Location = New System.Drawing.Point(27, 22)
+        Me.lblInstruction.Name = "lblInstruction"
+        Me.lblInstruction.Size = New System.Drawing.Size(310, 32)
+        Me.lblInstruction.TabIndex = 6
+        Me.lblInstruction.Text = "Please Select The Board Thickness"
+        Me.lblInstruction.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'Label3
+        '
+        Me.Label3.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Label3.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Label3.Location = New System.Drawing.Point(0, 0)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(367, 33)
+        Me.Label3.TabIndex = 2
+        Me.Label3.Text = "Please specify the items requested below."
+        Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'cboSelectSurfaceFinish
+        '
+        Me.cboSelectSurfaceFinish.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSelectSurfaceFinish.FormattingEnabled = True
+        Me.cboSelectSurfaceFinish.Items.AddRange(New Object() {"Tin Lead", "Silver (RoHs)"})
+        Me.cboSelectSurfaceFinish.Location = New System.Drawing.Point(218, 111)
+        Me.cboSelectSurfaceFinish.Name = "cboSelectSurfaceFinish"
+        Me.cboSelectSurfaceFinish.Size = New System.Drawing.Size(138, 21)
+        Me.cboSelectSurfaceFinish.TabIndex = 7
+        '
+        'cboSolderMaskBottom
+        '
+        Me.cboSolderMaskBottom.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSolderMaskBottom.FormattingEnabled = True
+        Me.cboSolderMaskBottom.Items.AddRange(New Object() {"Green", "None"})
+        Me.cboSolderMaskBottom.Location = New System.Drawing.Point(26, 83)
+        Me.cboSolderMaskBottom.Name = "cboSolderMaskBottom"
+        Me.cboSolderMaskBottom.Size = New System.Drawing.Size(138, 21)
+        Me.cboSolderMaskBottom.TabIndex = 3
+        '
+        'grpBottomSideOfBoard
+        '
+        Me.grpBottomSideOfBoard.Controls.Add(Me.cboSolderMaskBottom)
+        Me.grpBottomSideOfBoard.Controls.Add(Me.lblSolderMaskBottom)
+        Me.grpBottomSideOfBoard.Controls.Add(Me.cboSilkScreenColorBottom)
+        Me.grpBottomSideOfBoard.Controls.Add(Me.lblSilkScreenColorBottom)
+        Me.grpBottomSideOfBoard.Location = New System.Drawing.Point(198, 227)
+        Me.grpBottomSideOfBoard.Name = "grpBottomSideOfBoard"
+        Me.grpBottomSideOfBoard.Size = New System.Drawing.Size(177, 119)
+        Me.grpBottomSideOfBoard.TabIndex = 80
+        Me.grpBottomSideOfBoard.TabStop = False
+        Me.grpBottomSideOfBoard.Text = "Bottom Side Of Board"
+        '
+        'lblSolderMaskBottom
+        '
+        Me.lblSolderMaskBottom.AutoSize = True
+        Me.lblSolderMaskBottom.Location = New System.Drawing.Point(23, 67)
+        Me.lblSolderMaskBottom.Name = "lblSolderMaskBottom"
+        Me.lblSolderMaskBottom.Size = New System.Drawing.Size(66, 13)
+        Me.lblSolderMaskBottom.TabIndex = 2
+        Me.lblSolderMaskBottom.Text = "Solder Mask"
+        '
+        'cboSilkScreenColorBottom
+        '
+        Me.cboSilkScreenColorBottom.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSilkScreenColorBottom.FormattingEnabled = True
+        Me.cboSilkScreenColorBottom.Items.AddRange(New Object() {"White", "None"})
+        Me.cboSilkScreenColorBottom.Location = New System.Drawing.Point(26, 34)
+        Me.cboSilkScreenColorBottom.Name = "cboSilkScreenColorBottom"
+        Me.cboSilkScreenColorBottom.Size = New System.Drawing.Size(138, 21)
+        Me.cboSilkScreenColorBottom.TabIndex = 1
+        '
+        'lblSilkScreenColorBottom
+        '
+        Me.lblSilkScreenColorBottom.AutoSize = True
+        Me.lblSilkScreenColorBottom.Location = New System.Drawing.Point(23, 18)
+        Me.lblSilkScreenColorBottom.Name = "lblSilkScreenColorBottom"
+        Me.lblSilkScreenColorBottom.Size = New System.Drawing.Size(88, 13)
+        Me.lblSilkScreenColorBottom.TabIndex = 0
+        Me.lblSilkScreenColorBottom.Text = "Silk Screen Color"
+        '
+        'cboSolderMaskTop
+        '
+        Me.cboSolderMaskTop.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSolderMaskTop.FormattingEnabled = True
+        Me.cboSolderMaskTop.Items.AddRange(New Object() {"Green", "None"})
+        Me.cboSolderMaskTop.Location = New System.Drawing.Point(26, 83)
+        Me.cboSolderMaskTop.Name = "cboSolderMaskTop"
+        Me.cboSolderMaskTop.Size = New System.Drawing.Size(138, 21)
+        Me.cboSolderMaskTop.TabIndex = 3
+        '
+        'grpTopSideOfBoard
+        '
+        Me.grpTopSideOfBoard.Controls.Add(Me.cboSolderMaskTop)
+        Me.grpTopSideOfBoard.Controls.Add(Me.lblSolderMaskTop)
+        Me.grpTopSideOfBoard.Controls.Add(Me.cboSilkScreenColorTop)
+        Me.grpTopSideOfBoard.Controls.Add(Me.lblSilkscreenColorTop)
+        Me.grpTopSideOfBoard.Location = New System.Drawing.Point(6, 227)
+        Me.grpTopSideOfBoard.Name = "grpTopSideOfBoard"
+        Me.grpTopSideOfBoard.Size = New System.Drawing.Size(177, 119)
+        Me.grpTopSideOfBoard.TabIndex = 79
+        Me.grpTopSideOfBoard.TabStop = False
+        Me.grpTopSideOfBoard.Text = "Top Side Of Board"
+        '
+        'lblSolderMaskTop
+        '
+        Me.lblSolderMaskTop.AutoSize = True
+        Me.lblSolderMaskTop.Location = New System.Drawing.Point(23, 67)
+        Me.lblSolderMaskTop.Name = "lblSolderMaskTop"
+        Me.lblSolderMaskTop.Size = New System.Drawing.Size(66, 13)
+        Me.lblSolderMaskTop.TabIndex = 2
+        Me.lblSolderMaskTop.Text = "Solder Mask"
+        '
+        'cboSilkScreenColorTop
+        '
+        Me.cboSilkScreenColorTop.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSilkScreenColorTop.FormattingEnabled = True
+        Me.cboSilkScreenColorTop.Items.AddRange(New Object() {"White", "None"})
+        Me.cboSilkScreenColorTop.Location = New System.Drawing.Point(26, 34)
+        Me.cboSilkScreenColorTop.Name = "cboSilkScreenColorTop"
+        Me.cboSilkScreenColorTop.Size = New System.Drawing.Size(138, 21)
+        Me.cboSilkScreenColorTop.TabIndex = 1
+        '
+        'lblSilkscreenColorTop
+        '
+        Me.lblSilkscreenColorTop.AutoSize = True
+        Me.lblSilkscreenColorTop.Location = New System.Drawing.Point(23, 18)
+        Me.lblSilkscreenColorTop.Name = "lblSilkscreenColorTop"
+        Me.lblSilkscreenColorTop.Size = New System.Drawing.Size(88, 13)
+        Me.lblSilkscreenColorTop.TabIndex = 0
+        Me.lblSilkscreenColorTop.Text = "Silk Screen Color"
+        '
+        'lblNumberOfBoardLayers
+        '
+        Me.lblNumberOfBoardLayers.BackColor = System.Drawing.SystemColors.InactiveCaption
+        Me.lblNumberOfBoardLayers.Location = New System.Drawing.Point(6, 46)
+        Me.lblNumberOfBoardLayers.Name = "lblNumberOfBoardLayers"
+        Me.lblNumberOfBoardLayers.Size = New System.Drawing.Size(141, 21)
+        Me.lblNumberOfBoardLayers.TabIndex = 8
+        Me.lblNumberOfBoardLayers.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblSelectSurfaceFinish
+        '
+        Me.lblSelectSurfaceFinish.AutoSize = True
+        Me.lblSelectSurfaceFinish.Location = New System.Drawing.Point(215, 94)
+        Me.lblSelectSurfaceFinish.Name = "lblSelectSurfaceFinish"
+        Me.lblSelectSurfaceFinish.Size = New System.Drawing.Size(109, 13)
+        Me.lblSelectSurfaceFinish.TabIndex = 6
+        Me.lblSelectSurfaceFinish.Text = "Select Surface Finisih"
+        Me.lblSelectSurfaceFinish.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'grpBoardConstruction
+        '
+        Me.grpBoardConstruction.Controls.Add(Me.grpSelectCopperThickness)
+        Me.grpBoardConstruction.Controls.Add(Me.lblNumberOfBoardLayers)
+        Me.grpBoardConstruction.Controls.Add(Me.cboSelectSurfaceFinish)
+        Me.grpBoardConstruction.Controls.Add(Me.lblSelectSurfaceFinish)
+        Me.grpBoardConstruction.Controls.Add(Me.cboSelectBoardThickness)
+        Me.grpBoardConstruction.Controls.Add(Me.lblSelectNumberOfBoardLayers)
+        Me.grpBoardConstruction.Controls.Add(Me.lblSelectBoardThickness)
+        Me.grpBoardConstruction.Location = New System.Drawing.Point(6, 69)
+        Me.grpBoardConstruction.Name = "grpBoardConstruction"
+        Me.grpBoardConstruction.Size = New System.Drawing.Size(369, 152)
+        Me.grpBoardConstruction.TabIndex = 78
+        Me.grpBoardConstruction.TabStop = False
+        Me.grpBoardConstruction.Text = "Board Construction"
+        '
+        'grpSelectCopperThickness
+        '
+        Me.grpSelectCopperThickness.Controls.Add(Me.Label2)
+        Me.grpSelectCopperThickness.Controls.Add(Me.Label1)
+        Me.grpSelectCopperThickness.Controls.Add(Me.cboSelectCopperWeight_InnerLayers)
+        Me.grpSelectCopperThickness.Controls.Add(Me.cboSelectCopperWeight_OuterLayers)
+        Me.grpSelectCopperThickness.Location = New System.Drawing.Point(6, 73)
+        Me.grpSelectCopperThickness.Name = "grpSelectCopperThickness"
+        Me.grpSelectCopperThickness.Size = New System.Drawing.Size(171, 72)
+        Me.grpSelectCopperThickness.TabIndex = 10
+        Me.grpSelectCopperThickness.TabStop = False
+        Me.grpSelectCopperThickness.Text = "Select Copper Thickness"
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(92, 20)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(31, 13)
+        Me.Label2.TabIndex = 8
+        Me.Label2.Text = "Inner"
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(23, 20)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(33, 13)
+        Me.Label1.TabIndex = 7
+        Me.Label1.Text = "Outer"
+        '
+        'cboSelectCopperWeight_InnerLayers
+        '
+        Me.cboSelectCopperWeight_InnerLayers.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSelectCopperWeight_InnerLayers.FormattingEnabled = True
+        Me.cboSelectCopperWeight_InnerLayers.Items.AddRange(New Object() {"1 oz"})
+        Me.cboSelectCopperWeight_InnerLayers.Location = New System.Drawing.Point(95, 38)
+        Me.cboSelectCopperWeight_InnerLayers.Name = "cboSelectCopperWeight_InnerLayers"
+        Me.cboSelectCopperWeight_InnerLayers.Size = New System.Drawing.Size(63, 21)
+        Me.cboSelectCopperWeight_InnerLayers.TabIndex = 6
+        '
+        'cboSelectCopperWeight_OuterLayers
+        '
+        Me.cboSelectCopperWeight_OuterLayers.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSelectCopperWeight_OuterLayers.FormattingEnabled = True
+        Me.cboSelectCopperWeight_OuterLayers.Items.AddRange(New Object() {"1 oz"})
+        Me.cboSelectCopperWeight_OuterLayers.Location = New System.Drawing.Point(20, 38)
+        Me.cboSelectCopperWeight_OuterLayers.Name = "cboSelectCopperWeight_OuterLayers"
+        Me.cboSelectCopperWeight_OuterLayers.Size = New System.Drawing.Size(63, 21)
+        Me.cboSelectCopperWeight_OuterLayers.TabIndex = 5
+        '
+        'cboSelectBoardThickness
+        '
+        Me.cboSelectBoardThickness.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboSelectBoardThickness.FormattingEnabled = True
+        Me.cboSelectBoardThickness.Items.AddRange(New Object() {"0.062 in"})
+        Me.cboSelectBoardThickness.Location = New System.Drawing.Point(218, 47)
+        Me.cboSelectBoardThickness.Name = "cboSelectBoardThickness"
+        Me.cboSelectBoardThickness.Size = New System.Drawing.Size(138, 21)
+        Me.cboSelectBoardThickness.TabIndex = 3
+        '
+        'lblSelectNumberOfBoardLayers
+        '
+        Me.lblSelectNumberOfBoardLayers.AutoSize = True
+        Me.lblSelectNumberOfBoardLayers.Location = New System.Drawing.Point(6, 27)
+        Me.lblSelectNumberOfBoardLayers.Name = "lblSelectNumberOfBoardLayers"
+        Me.lblSelectNumberOfBoardLayers.Size = New System.Drawing.Size(121, 13)
+        Me.lblSelectNumberOfBoardLayers.TabIndex = 0
+        Me.lblSelectNumberOfBoardLayers.Text = "Number of Board Layers"
+        Me.lblSelectNumberOfBoardLayers.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblSelectBoardThickness
+        '
+        Me.lblSelectBoardThickness.AutoSize = True
+        Me.lblSelectBoardThickness.Location = New System.Drawing.Point(215, 15)
+        Me.lblSelectBoardThickness.Name = "lblSelectBoardThickness"
+        Me.lblSelectBoardThickness.Size = New System.Drawing.Size(68, 26)
+        Me.lblSelectBoardThickness.TabIndex = 2
+        Me.lblSelectBoardThickness.Text = "Select Board" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Thickness"
+        Me.lblSelectBoardThickness.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'PUCM_General_PCB_Info
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.grpBottomSideOfBoard)
+        Me.Controls.Add(Me.grpTopSideOfBoard)
+        Me.Controls.Add(Me.grpBoardConstruction)
+        Me.Name = "PUCM_General_PCB_Info"
+        Me.Tag = "RalneRio.Common"
+        Me.Panel1.ResumeLayout(False)
+        Me.grpBottomSideOfBoard.ResumeLayout(False)
+        Me.grpBottomSideOfBoard.PerformLayout()
+        Me.grpTopSideOfBoard.ResumeLayout(False)
+        Me.grpTopSideOfBoard.PerformLayout()
+        Me.grpBoardConstruction.ResumeLayout(False)
+        Me.grpBoardConstruction.PerformLayout()
+        Me.grpSelectCopperThickness.ResumeLayout(False)
+        Me.grpSelectCopperThickness.PerformLayout()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents lblInstruction As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents cboSelectSurfaceFinish As System.Windows.Forms.ComboBox
+    Friend WithEvents cboSolderMaskBottom As System.Windows.Forms.ComboBox
+    Friend WithEvents grpBottomSideOfBoard As System.Windows.Forms.GroupBox
+    Friend WithEvents lblSolderMaskBottom As System.Windows.Forms.Label
+    Friend WithEvents cboSilkScreenColorBottom As System.Windows.Forms.ComboBox
+    Friend WithEvents lblSilkScreenColorBottom As System.Windows.Forms.Label
+    Friend WithEvents cboSolderMaskTop As System.Windows.Forms.ComboBox
+    Friend WithEvents grpTopSideOfBoard As System.Windows.Forms.GroupBox
+    Friend WithEvents lblSolderMaskTop As System.Windows.Forms.Label
+    Friend WithEvents cboSilkScreenColorTop As System.Windows.Forms.ComboBox
+    Friend WithEvents lblSilkscreenColorTop As System.Windows.Forms.Label
+    Friend WithEvents lblNumberOfBoardLayers As System.Windows.Forms.Label
+    Friend WithEvents lblSelectSurfaceFinish As System.Windows.Forms.Label
+    Friend WithEvents grpBoardConstruction As System.Windows.Forms.GroupBox
+    Friend WithEvents cboSelectBoardThickness As System.Windows.Forms.ComboBox
+    Friend WithEvents cboSelectCopperWeight_OuterLayers As System.Windows.Forms.ComboBox
+    Friend WithEvents lblSelectNumberOfBoardLayers As System.Windows.Forms.Label
+    Friend WithEvents lblSelectBoardThickness As System.Windows.Forms.Label
+    Friend WithEvents grpSelectCopperThickness As System.Windows.Forms.GroupBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cboSelectCopperWeight_InnerLayers As System.Windows.Forms.ComboBox
+
+End Class
