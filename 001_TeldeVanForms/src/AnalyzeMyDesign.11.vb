@@ -4,12 +4,6 @@ Imports System.Collections.ObjectModel
 Partial Public Class AnalyzeMyDesign
     Inherits System.Windows.Forms.Form
 
-#Region "Declarations"
-
-    Public Property XMZFormName As String
-
-#End Region
-
 #Region "DFM Functions"
 
     ''' <summary>

@@ -3,8 +3,6 @@ Imports System.Collections.ObjectModel
 Partial Public Class AnalyzeMyDesign
     Inherits System.Windows.Forms.Form
 
-    Public Property DFMRulesToAnalyze As Collection(Of String)
-
 	Private Sub CheckResults(ByVal strDFMRuleSetName As String)
 
 		' Reviewing DFM Results?

@@ -4,7 +4,7 @@ Imports Ionic.Zip
 Imports TeldeVan.EzPCB.Common
 Imports System.Text
 Imports Microsoft.Win32
-Imports EZQJob
+Imports TeldeVan.Forms.EZQJob
 
 
 Partial Public Class PrepareRequestForQuote

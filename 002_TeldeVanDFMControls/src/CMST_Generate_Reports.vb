@@ -746,7 +746,7 @@ Public Class CMST_Generate_Reports
             Case "All"
 
                 Dim strLayerNameAndLayerTypeInDFM = "", strLayerNameInDFM = ""
-                For Each str In cstrLayerNames
+                For Each str As String In cstrLayerNames
                     Dim arr As String() = str.Split(","c)
                     ' Field 1 of each layer line is the layer name; the number is then looked up
                     ' by that name.

@@ -23,7 +23,7 @@ Public Class CYSALIX_Request_Quote
     ''' </summary>
     Dim MySymmetricKey() As Byte
     Dim MySymmetricIV() As Byte
-    Dim encoding As Text.Encoding = Text.Encoding.UTF8
+    Dim encoding As System.Text.Encoding = System.Text.Encoding.UTF8
 #End Region
     Dim cstrQuoteParameters As New Collections.ObjectModel.Collection(Of String)
     Dim strQuoteParametersFileName As String = ""

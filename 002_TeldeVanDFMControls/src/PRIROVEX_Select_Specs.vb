@@ -385,7 +385,7 @@ Public Class PRIROVEX_Select_Specs
         Dim xmlDoc As New System.Xml.XmlDocument
         xmlDoc = Me.GetXMLDocument(Me.XMZFormName)
         Dim ndeSubTree As Xml.XmlNode = _
-            Me.XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, Select_Specs")
+            XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, Select_Specs")
         ' The first report for this step creates all five elements from the checkbox states. Later
         ' reports only rewrite elements that already exist.
         If Not ndeSubTree.HasChildNodes Then
@@ -451,7 +451,7 @@ Public Class PRIROVEX_Select_Specs
         '*******************************************************************************
 
         Dim ndeSubTreeGPI As Xml.XmlNode = _
-            Me.XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, General_PCB_Info")
+            XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, General_PCB_Info")
         ' The layer count in General_PCB_Info is updated only if that section already exists in
         ' the report.
         If ndeSubTreeGPI Is xmlDoc.DocumentElement Then
