@@ -180,7 +180,7 @@ Partial Class AnalyzeMyDesign
                                 Dim strDiameter = astrNextParts(2).Trim
                                 ' The viewer's number is parsed with ciUS, while the rule-set
                                 ' limits below are parsed with m_DFMRuleSetCulture.
-                                Dim dblDiameter As Double = c2dbl(strDiameter, ciUS)
+                                Dim dblDiameter As Double = UC.c2dbl(strDiameter, ciUS)
                                 Dim strErrorMSG As String
                                 ' A zero diameter stops the whole analysis rather than just
                                 ' this rule. It clears blnUpdateStatus, sets strDialogResult
@@ -374,9 +374,9 @@ Partial Class AnalyzeMyDesign
                         ' strVMEZUnits.
                         Dim strMTW_Silkscreen() = m_MinimumCharacterThickness_Error.Split(" "c)
                         Dim strMTW_Silkscreen_ValueOnly As String = strMTW_Silkscreen(0).Trim
-                        Dim dblMTW_Silkscreen_Geometry As Double = c2dbl(strMTW_Silkscreen_ValueOnly, m_DFMRuleSetCulture)
+                        Dim dblMTW_Silkscreen_Geometry As Double = UC.c2dbl(strMTW_Silkscreen_ValueOnly, m_DFMRuleSetCulture)
                         If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                            dblMTW_Silkscreen_Geometry = ConvertNumber(dblMTW_Silkscreen_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                            dblMTW_Silkscreen_Geometry = UC.ConvertNumber(dblMTW_Silkscreen_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                         End If
                         ' Formatting with ciUS keeps a period as the decimal separator. A
                         ' comma separator would split the value into two arguments of the
@@ -405,9 +405,9 @@ Partial Class AnalyzeMyDesign
                     If Not strLayersToTest = "" Then
                         Dim strM_Web() = m_MinimumWebStraights_Warning.Split(" "c)
                         Dim strM_Web_ValueOnly As String = strM_Web(0).Trim
-                        Dim dblM_Web_Geometry As Double = c2dbl(strM_Web_ValueOnly, m_DFMRuleSetCulture)
+                        Dim dblM_Web_Geometry As Double = UC.c2dbl(strM_Web_ValueOnly, m_DFMRuleSetCulture)
                         If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                            dblM_Web_Geometry = ConvertNumber(dblM_Web_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                            dblM_Web_Geometry = UC.ConvertNumber(dblM_Web_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                         End If
                         strM_Web_ValueOnly = dblM_Web_Geometry.ToString("######0.0#######", ciUS)
 
@@ -426,9 +426,9 @@ Partial Class AnalyzeMyDesign
                         ' the units differ.
                         Dim astrMTW As String() = strMTW_Requirement_HighestCost.Split(" "c)
                         Dim strMTW As String = astrMTW(0).Trim
-                        Dim dblMTW_Geometry As Double = c2dbl(strMTW, m_DFMRuleSetCulture)
+                        Dim dblMTW_Geometry As Double = UC.c2dbl(strMTW, m_DFMRuleSetCulture)
                         If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                            dblMTW_Geometry = ConvertNumber(dblMTW_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                            dblMTW_Geometry = UC.ConvertNumber(dblMTW_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                         End If
                         ' The flag is raised before the last GetMinimumTraceWidth command of
                         ' this rule is sent. On a board of 2 layers or fewer, the outer-layer
@@ -453,9 +453,9 @@ Partial Class AnalyzeMyDesign
 
                         Dim astrMTW As String() = strMTW_Requirement_HighestCost.Split(" "c)
                         Dim strMTW As String = astrMTW(0).Trim
-                        Dim dblMTW_Geometry As Double = c2dbl(strMTW, m_DFMRuleSetCulture)
+                        Dim dblMTW_Geometry As Double = UC.c2dbl(strMTW, m_DFMRuleSetCulture)
                         If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                            dblMTW_Geometry = ConvertNumber(dblMTW_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                            dblMTW_Geometry = UC.ConvertNumber(dblMTW_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                         End If
                         ' On multilayer boards the inner-layer command is the last one, so the
                         ' flag is raised just before it.
@@ -472,9 +472,9 @@ Partial Class AnalyzeMyDesign
                     ' Test the highest cost minimum trace width.
                     Dim astrMTW As String() = strMTW_Requirement_HighestCost.Split(" "c)
                     Dim strMTW As String = astrMTW(0).Trim
-                    Dim dblMTW_Geometry As Double = c2dbl(strMTW, m_DFMRuleSetCulture)
+                    Dim dblMTW_Geometry As Double = UC.c2dbl(strMTW, m_DFMRuleSetCulture)
                     If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                        dblMTW_Geometry = ConvertNumber(dblMTW_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                        dblMTW_Geometry = UC.ConvertNumber(dblMTW_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                     End If
                     strMTW = dblMTW_Geometry.ToString("######0.0#######", ciUS)
                     WF_DFMResults("", "GetMinimumTraceWidth," & strMTW & ", " & "All")
@@ -571,9 +571,9 @@ Partial Class AnalyzeMyDesign
                     If Not strLayersToTest = "" Then
                         Dim strMTW_Silkscreen() = m_MinimumCharacterThickness_Error.Split(" "c)
                         Dim strMTW_Silkscreen_ValueOnly As String = strMTW_Silkscreen(0).Trim
-                        Dim dblMTW_Silkscreen_Geometry As Double = c2dbl(strMTW_Silkscreen_ValueOnly, m_DFMRuleSetCulture)
+                        Dim dblMTW_Silkscreen_Geometry As Double = UC.c2dbl(strMTW_Silkscreen_ValueOnly, m_DFMRuleSetCulture)
                         If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                            dblMTW_Silkscreen_Geometry = ConvertNumber(dblMTW_Silkscreen_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                            dblMTW_Silkscreen_Geometry = UC.ConvertNumber(dblMTW_Silkscreen_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                         End If
                         strMTW_Silkscreen_ValueOnly = dblMTW_Silkscreen_Geometry.ToString("######0.0#######", ciUS)
 
@@ -595,9 +595,9 @@ Partial Class AnalyzeMyDesign
                     If Not strLayersToTest = "" Then
                         Dim strMTW_Silkscreen() = m_MinimumCharacterThickness_Error.Split(" "c)
                         Dim strMTW_Silkscreen_ValueOnly As String = strMTW_Silkscreen(0).Trim
-                        Dim dblMTW_Silkscreen_Geometry As Double = c2dbl(strMTW_Silkscreen_ValueOnly, m_DFMRuleSetCulture)
+                        Dim dblMTW_Silkscreen_Geometry As Double = UC.c2dbl(strMTW_Silkscreen_ValueOnly, m_DFMRuleSetCulture)
                         If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                            dblMTW_Silkscreen_Geometry = ConvertNumber(dblMTW_Silkscreen_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                            dblMTW_Silkscreen_Geometry = UC.ConvertNumber(dblMTW_Silkscreen_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                         End If
                         strMTW_Silkscreen_ValueOnly = dblMTW_Silkscreen_Geometry.ToString("######0.0#######", ciUS)
 
@@ -613,9 +613,9 @@ Partial Class AnalyzeMyDesign
 
                         Dim astrMS As String() = strMS_Requirement_HighestCost.Split(" "c)
                         Dim strMS As String = astrMS(0).Trim
-                        Dim dblMS_Geometry As Double = c2dbl(strMS, m_DFMRuleSetCulture)
+                        Dim dblMS_Geometry As Double = UC.c2dbl(strMS, m_DFMRuleSetCulture)
                         If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                            dblMS_Geometry = ConvertNumber(dblMS_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                            dblMS_Geometry = UC.ConvertNumber(dblMS_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                         End If
                         If intNumberOfBoardLayers <= 2 Then
                             blnFinishedCollectingMTWOrMSResults = True
@@ -635,9 +635,9 @@ Partial Class AnalyzeMyDesign
 
                         Dim astrMS As String() = strMS_Requirement_HighestCost.Split(" "c)
                         Dim strMS As String = astrMS(0).Trim
-                        Dim dblMS_Geometry As Double = c2dbl(strMS, m_DFMRuleSetCulture)
+                        Dim dblMS_Geometry As Double = UC.c2dbl(strMS, m_DFMRuleSetCulture)
                         If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                            dblMS_Geometry = ConvertNumber(dblMS_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                            dblMS_Geometry = UC.ConvertNumber(dblMS_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                         End If
                         blnFinishedCollectingMTWOrMSResults = True
                         strMS = dblMS_Geometry.ToString("######0.0#######", ciUS)
@@ -650,9 +650,9 @@ Partial Class AnalyzeMyDesign
                     ' Test the highest cost minimum spacing.
                     Dim astrMS As String() = strMS_Requirement_HighestCost.Split(" "c)
                     Dim strMS As String = astrMS(0).Trim
-                    Dim dblMS_Geometry As Double = c2dbl(strMS, m_DFMRuleSetCulture)
+                    Dim dblMS_Geometry As Double = UC.c2dbl(strMS, m_DFMRuleSetCulture)
                     If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
-                        dblMS_Geometry = ConvertNumber(dblMS_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
+                        dblMS_Geometry = UC.ConvertNumber(dblMS_Geometry, m_DFMRuleSetUnits_Geometry, strVMEZUnits)
                     End If
                     strMS = dblMS_Geometry.ToString("######0.0#######", ciUS)
                     WF_DFMResults("", "GetMinimumSpacing," & strMS & ", " & "All")

@@ -91,21 +91,21 @@ Partial Public Class AnalyzeMyDesign
                                                                 ' back. If parsing fails, a message is shown, the
                                                                 ' previous value is kept, and the text is still
                                                                 ' written to the report.
-                                                                dbl_MyPCBSizeXAxis = c2dbl(strMyPCBWidth, m_DFMRuleSetCulture)
+                                                                dbl_MyPCBSizeXAxis = UC.c2dbl(strMyPCBWidth, m_DFMRuleSetCulture)
                                                             Catch ex As Exception
                                                                 MessageBox.Show(ex.Message)
                                                             End Try
                                                         Case "Height"
                                                             strMyPCBHeight = astrNextParts(1).Trim
                                                             Try
-                                                                dbl_MyPCBSizeYAxis = c2dbl(strMyPCBHeight, m_DFMRuleSetCulture)
+                                                                dbl_MyPCBSizeYAxis = UC.c2dbl(strMyPCBHeight, m_DFMRuleSetCulture)
                                                             Catch ex As Exception
                                                                 MessageBox.Show(ex.Message)
                                                             End Try
                                                         Case "Area"
                                                             strMyPCBArea = astrNextParts(1).Trim
                                                             Try
-                                                                dbl_MyPCBArea = c2dbl(strMyPCBArea, m_DFMRuleSetCulture)
+                                                                dbl_MyPCBArea = UC.c2dbl(strMyPCBArea, m_DFMRuleSetCulture)
                                                             Catch ex As Exception
                                                                 MessageBox.Show(ex.Message)
                                                             End Try
@@ -209,8 +209,8 @@ Partial Public Class AnalyzeMyDesign
                                             Dim strX As String = astrNextParts(1).Trim
                                             Dim strY As String = astrNextParts(2).Trim
                                             Try
-                                                dbl_X = c2dbl(strX, ciUS)
-                                                dbl_Y = c2dbl(strY, ciUS)
+                                                dbl_X = UC.c2dbl(strX, ciUS)
+                                                dbl_Y = UC.c2dbl(strY, ciUS)
                                             Catch ex As Exception
                                                 MessageBox.Show(ex.Message)
                                             End Try
@@ -400,9 +400,9 @@ Partial Public Class AnalyzeMyDesign
                                         ' the drill units, and the converted value is rounded to 5
                                         ' places, so a result such as 0.34290000000000004 is
                                         ' stored as 0.3429.
-                                        dblToolDiameter = c2dbl(strToolDiameterString, ciUS)
+                                        dblToolDiameter = UC.c2dbl(strToolDiameterString, ciUS)
                                         If strToolUnits <> m_DFMRuleSetUnits_Drill Then
-                                            dblToolDiameter = ConvertNumber(dblToolDiameter, strToolUnits, m_DFMRuleSetUnits_Drill)
+                                            dblToolDiameter = UC.ConvertNumber(dblToolDiameter, strToolUnits, m_DFMRuleSetUnits_Drill)
                                             dblToolDiameter = Math.Round(dblToolDiameter, 5)
                                         End If
                                         ' The smallest sizes are tracked by the layer the tool
@@ -815,8 +815,8 @@ Partial Public Class AnalyzeMyDesign
                                             ' ==============================================================================================================================
                                             ' 1. Get the X,Ys of Hole #1.
                                             ' ==============================================================================================================================
-                                            dblXs1 = c2dbl(strXs1, ciUS)
-                                            dblYs1 = c2dbl(strYs1, ciUS)
+                                            dblXs1 = UC.c2dbl(strXs1, ciUS)
+                                            dblYs1 = UC.c2dbl(strYs1, ciUS)
                                         Catch ex As Exception
                                             MessageBox.Show(ex.Message)
                                         End Try
@@ -829,8 +829,8 @@ Partial Public Class AnalyzeMyDesign
                                             ' ==============================================================================================================================
                                             ' 2. Get the X,Ys of Hole #2.
                                             ' ==============================================================================================================================
-                                            dblXs2 = c2dbl(strXs2, ciUS)
-                                            dblYs2 = c2dbl(strYs2, ciUS)
+                                            dblXs2 = UC.c2dbl(strXs2, ciUS)
+                                            dblYs2 = UC.c2dbl(strYs2, ciUS)
                                         Catch ex As Exception
                                             MessageBox.Show(ex.Message)
                                         End Try
@@ -852,8 +852,8 @@ Partial Public Class AnalyzeMyDesign
                                             ' If a diameter fails to parse, the rest of this pair
                                             ' is skipped and it adds no status lines, but it has
                                             ' already been counted in intErrorQty.
-                                            dblD1 = c2dbl(strNumber1, ciUS)
-                                            dblD2 = c2dbl(strNumber2, ciUS)
+                                            dblD1 = UC.c2dbl(strNumber1, ciUS)
+                                            dblD2 = UC.c2dbl(strNumber2, ciUS)
                                             ' =========================================================================================
                                             ' 8. Format Xs1, Ys1, Xs2, Ys2 to at least 3 places (ex; ###.a b c).
                                             ' =========================================================================================
@@ -1002,8 +1002,8 @@ Partial Public Class AnalyzeMyDesign
                                             ' =====================================================================
                                             ' 1. Get the X,Ys of Hole #1.
                                             ' =====================================================================
-                                            dblXs1 = c2dbl(strXs1, ciUS)
-                                            dblYs1 = c2dbl(strYs1, ciUS)
+                                            dblXs1 = UC.c2dbl(strXs1, ciUS)
+                                            dblYs1 = UC.c2dbl(strYs1, ciUS)
                                         Catch ex As Exception
                                             MessageBox.Show(ex.Message)
                                         End Try
@@ -1015,8 +1015,8 @@ Partial Public Class AnalyzeMyDesign
                                             ' =====================================================================
                                             ' 2. Get the X,Ys of Hole #2.
                                             ' =====================================================================
-                                            dblXs2 = c2dbl(strXs2, ciUS)
-                                            dblYs2 = c2dbl(strYs2, ciUS)
+                                            dblXs2 = UC.c2dbl(strXs2, ciUS)
+                                            dblYs2 = UC.c2dbl(strYs2, ciUS)
                                         Catch ex As Exception
                                             MessageBox.Show(ex.Message)
                                         End Try
@@ -1033,7 +1033,7 @@ Partial Public Class AnalyzeMyDesign
                                             ' =========================================================================================
                                             ' 4. Subtract 0.5D1 and 0.5D2 from the Hole Center to Hole Center distance (D). <---------
                                             ' =========================================================================================
-                                            dblSpacing = c2dbl(strNumber1, ciUS) + c2dbl(strNumber2, ciUS)
+                                            dblSpacing = UC.c2dbl(strNumber1, ciUS) + UC.c2dbl(strNumber2, ciUS)
 
                                         Catch ex As Exception
                                             MessageBox.Show(ex.Message)
@@ -1048,7 +1048,7 @@ Partial Public Class AnalyzeMyDesign
                                             ' =====================================================================
                                             ' 6. Convert Dabs to the Geometry Units if required.              <---
                                             ' =====================================================================
-                                            dblAbsolute = ConvertNumber(dblAbsolute, strVMEZUnits, DFMRuleSetUnits_Geometry)
+                                            dblAbsolute = UC.ConvertNumber(dblAbsolute, strVMEZUnits, DFMRuleSetUnits_Geometry)
                                         End If
 
                                         ' Between three and six decimals are shown. Example: 0.06
@@ -1067,9 +1067,9 @@ Partial Public Class AnalyzeMyDesign
                                         xml_HS.AppendChild(xml_HoleSpacing1)
 
                                         Dim xml_HoleDiameter_1 = Doc.CreateElement("HoleDiameter_1")
-                                        Dim dblTemp As Double = c2dbl(strNumber1, ciUS)
+                                        Dim dblTemp As Double = UC.c2dbl(strNumber1, ciUS)
                                         If Not strVMEZUnits = m_DFMRuleSetUnits_Geometry Then
-                                            dblTemp = ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Geometry)
+                                            dblTemp = UC.ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Geometry)
                                             ' The value is rounded to 5 places after conversion,
                                             ' and is not rounded when no conversion is needed.
                                             dblTemp = Math.Round(dblTemp, 5)
@@ -1079,9 +1079,9 @@ Partial Public Class AnalyzeMyDesign
                                         xml_HS.AppendChild(xml_HoleDiameter_1)
 
                                         Dim xml_HoleDiameter_2 = Doc.CreateElement("HoleDiameter_2")
-                                        dblTemp = c2dbl(strNumber2, ciUS)
+                                        dblTemp = UC.c2dbl(strNumber2, ciUS)
                                         If Not strVMEZUnits = m_DFMRuleSetUnits_Geometry Then
-                                            dblTemp = ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Geometry)
+                                            dblTemp = UC.ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Geometry)
                                             dblTemp = Math.Round(dblTemp, 5)
                                         End If
                                         strNumber2 = dblTemp.ToString("###0.000###", m_DFMRuleSetCulture)
@@ -1155,7 +1155,7 @@ Partial Public Class AnalyzeMyDesign
                                             astrNextParts = xml_Item.InnerText.Split(" "c)
                                             strMyPCBArea = astrNextParts(0).Trim
                                             Try
-                                                dblMyPCBArea = c2dbl(strMyPCBArea, m_DFMRuleSetCulture)
+                                                dblMyPCBArea = UC.c2dbl(strMyPCBArea, m_DFMRuleSetCulture)
                                                 ' The loop is left at the first Area that parses; a
                                                 ' failed parse moves on to the next item.
                                                 Exit For
@@ -1188,7 +1188,7 @@ Partial Public Class AnalyzeMyDesign
                                     strMyTotalHoleCount = intMyTotalHoleCount.ToString
                                     ' The Integer text has no group separators, so reading it back
                                     ' in the rule-set culture returns the same number.
-                                    dblMyTotalHoleCount = c2dbl(strMyTotalHoleCount, m_DFMRuleSetCulture)
+                                    dblMyTotalHoleCount = UC.c2dbl(strMyTotalHoleCount, m_DFMRuleSetCulture)
                                 End If
                                 ' Only the first DFMValues of that node is read.
                                 Exit For
@@ -1705,14 +1705,14 @@ Partial Public Class AnalyzeMyDesign
                                             ' are ignored.
                                             If IsACopperLayer(strLayerNumber) Then
                                                 Try
-                                                    dbl_MyMinimumTraceWidth = Math.Min(dbl_MyMinimumTraceWidth, c2dbl(astrNextParts(0).Trim, ciUS))
+                                                    dbl_MyMinimumTraceWidth = Math.Min(dbl_MyMinimumTraceWidth, UC.c2dbl(astrNextParts(0).Trim, ciUS))
                                                 Catch ex As Exception
                                                     MessageBox.Show(ex.Message)
                                                 End Try
                                             ElseIf strLayerNumber = "TopSilkScreen" OrElse _
                                                    strLayerNumber = "BottomSilkScreen" Then
                                                 Try
-                                                    dbl_MyMinimumCharacterThickness = Math.Min(dbl_MyMinimumCharacterThickness, c2dbl(astrNextParts(0).Trim, m_DFMRuleSetCulture))
+                                                    dbl_MyMinimumCharacterThickness = Math.Min(dbl_MyMinimumCharacterThickness, UC.c2dbl(astrNextParts(0).Trim, m_DFMRuleSetCulture))
                                                 Catch ex As Exception
                                                     MessageBox.Show(ex.Message)
                                                 End Try
@@ -1925,27 +1925,27 @@ Partial Public Class AnalyzeMyDesign
                                     ' The hole size and coordinates are converted to the drill
                                     ' units when needed and shown with one to six decimals.
                                     ' Example: 0.1234567 becomes "0.123457".
-                                    dblTemp = c2dbl(strHoleSize, ciUS)
+                                    dblTemp = UC.c2dbl(strHoleSize, ciUS)
                                     If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                        dblTemp = ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                        dblTemp = UC.ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                     End If
                                     strHoleSize = dblTemp.ToString("##0.0#####", m_DFMRuleSetCulture)
                                     xml_HoleDiameter.InnerText = strHoleSize & " " & strUnits
                                     xml_NewDrillVoid.AppendChild(xml_HoleDiameter)
 
                                     Dim xml_XCoordinate As Xml.XmlElement = Doc.CreateElement("XCoordinate")
-                                    dblTemp = c2dbl(strHoleXCoordinate, ciUS)
+                                    dblTemp = UC.c2dbl(strHoleXCoordinate, ciUS)
                                     If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                        dblTemp = ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                        dblTemp = UC.ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                     End If
                                     strHoleXCoordinate = dblTemp.ToString("##0.0#####", m_DFMRuleSetCulture)
                                     xml_XCoordinate.InnerText = strHoleXCoordinate & " " & strUnits
                                     xml_NewDrillVoid.AppendChild(xml_XCoordinate)
 
                                     Dim xml_YCoordinate As Xml.XmlElement = Doc.CreateElement("YCoordinate")
-                                    dblTemp = c2dbl(strHoleYCoordinate, ciUS)
+                                    dblTemp = UC.c2dbl(strHoleYCoordinate, ciUS)
                                     If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                        dblTemp = ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                        dblTemp = UC.ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                     End If
                                     strHoleYCoordinate = dblTemp.ToString("##0.0#####", m_DFMRuleSetCulture)
                                     xml_YCoordinate.InnerText = strHoleYCoordinate & " " & strUnits
@@ -2072,9 +2072,9 @@ Partial Public Class AnalyzeMyDesign
                                                 xml_NewAnnularRing.AppendChild(xml_ToolNumber)
 
                                                 Dim xml_MinimumAnnularRing = Doc.CreateElement("MinimumAnnularRing")
-                                                dblMinimumToolClearance = c2dbl(strMinimumToolClearance, ciUS)
+                                                dblMinimumToolClearance = UC.c2dbl(strMinimumToolClearance, ciUS)
                                                 If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                                    dblMinimumToolClearance = ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                                    dblMinimumToolClearance = UC.ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                                 End If
                                                 ' Strict "<" keeps the first of several equal
                                                 ' minimums. Because the start value is 10000.0, a
@@ -2102,27 +2102,27 @@ Partial Public Class AnalyzeMyDesign
                                                 ' coordinates only after the clearance has been
                                                 ' compared above. Moving that comparison below this
                                                 ' line would compare the wrong value.
-                                                dblMinimumToolClearance = c2dbl(strHoleSize, ciUS)
+                                                dblMinimumToolClearance = UC.c2dbl(strHoleSize, ciUS)
                                                 If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                                    dblMinimumToolClearance = ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                                    dblMinimumToolClearance = UC.ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                                 End If
                                                 strHoleSize = dblMinimumToolClearance.ToString("##0.0#####", m_DFMRuleSetCulture)
                                                 xml_HoleDiameter.InnerText = strHoleSize & " " & m_DFMRuleSetUnits_Drill
                                                 xml_NewAnnularRing.AppendChild(xml_HoleDiameter)
 
                                                 Dim xml_XCoordinate = Doc.CreateElement("XCoordinate")
-                                                dblMinimumToolClearance = c2dbl(strHoleXCoordinate, ciUS)
+                                                dblMinimumToolClearance = UC.c2dbl(strHoleXCoordinate, ciUS)
                                                 If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                                    dblMinimumToolClearance = ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                                    dblMinimumToolClearance = UC.ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                                 End If
                                                 strHoleXCoordinate = dblMinimumToolClearance.ToString("##0.0#####", m_DFMRuleSetCulture)
                                                 xml_XCoordinate.InnerText = strHoleXCoordinate & " " & m_DFMRuleSetUnits_Drill
                                                 xml_NewAnnularRing.AppendChild(xml_XCoordinate)
 
                                                 Dim xml_YCoordinate = Doc.CreateElement("YCoordinate")
-                                                dblMinimumToolClearance = c2dbl(strHoleYCoordinate, ciUS)
+                                                dblMinimumToolClearance = UC.c2dbl(strHoleYCoordinate, ciUS)
                                                 If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                                    dblMinimumToolClearance = ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                                    dblMinimumToolClearance = UC.ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                                 End If
                                                 strHoleYCoordinate = dblMinimumToolClearance.ToString("##0.0#####", m_DFMRuleSetCulture)
                                                 xml_YCoordinate.InnerText = strHoleYCoordinate & " " & m_DFMRuleSetUnits_Drill
@@ -2328,9 +2328,9 @@ Partial Public Class AnalyzeMyDesign
                                                 xml_NewDrillClearance.AppendChild(xml_ToolNumber)
 
                                                 Dim xml_MinimumClearance = Doc.CreateElement("MinimumDrillClearance")
-                                                dblMinimumToolClearance = c2dbl(strMinimumToolClearance, ciUS)
+                                                dblMinimumToolClearance = UC.c2dbl(strMinimumToolClearance, ciUS)
                                                 If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                                    dblMinimumToolClearance = ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                                    dblMinimumToolClearance = UC.ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                                 End If
                                                 Select Case strLayerType
                                                     Case "PlatedDrills"
@@ -2352,27 +2352,27 @@ Partial Public Class AnalyzeMyDesign
                                                 ' The clearance has already been compared above
                                                 ' before the variable is reused for size and
                                                 ' coordinates.
-                                                dblMinimumToolClearance = c2dbl(strHoleSize, ciUS)
+                                                dblMinimumToolClearance = UC.c2dbl(strHoleSize, ciUS)
                                                 If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                                    dblMinimumToolClearance = ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                                    dblMinimumToolClearance = UC.ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                                 End If
                                                 strHoleSize = dblMinimumToolClearance.ToString("##0.0#####", m_DFMRuleSetCulture)
                                                 xml_HoleDiameter.InnerText = strHoleSize & " " & m_DFMRuleSetUnits_Drill
                                                 xml_NewDrillClearance.AppendChild(xml_HoleDiameter)
 
                                                 Dim xml_XCoordinate = Doc.CreateElement("XCoordinate")
-                                                dblMinimumToolClearance = c2dbl(strHoleXCoordinate, ciUS)
+                                                dblMinimumToolClearance = UC.c2dbl(strHoleXCoordinate, ciUS)
                                                 If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                                    dblMinimumToolClearance = ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                                    dblMinimumToolClearance = UC.ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                                 End If
                                                 strHoleXCoordinate = dblMinimumToolClearance.ToString("##0.0#####", m_DFMRuleSetCulture)
                                                 xml_XCoordinate.InnerText = strHoleXCoordinate & " " & m_DFMRuleSetUnits_Drill
                                                 xml_NewDrillClearance.AppendChild(xml_XCoordinate)
 
                                                 Dim xml_YCoordinate = Doc.CreateElement("YCoordinate")
-                                                dblMinimumToolClearance = c2dbl(strHoleYCoordinate, ciUS)
+                                                dblMinimumToolClearance = UC.c2dbl(strHoleYCoordinate, ciUS)
                                                 If Not strVMEZUnits = m_DFMRuleSetUnits_Drill Then
-                                                    dblMinimumToolClearance = ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
+                                                    dblMinimumToolClearance = UC.ConvertNumber(dblMinimumToolClearance, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                                 End If
                                                 strHoleYCoordinate = dblMinimumToolClearance.ToString("##0.0#####", m_DFMRuleSetCulture)
                                                 xml_YCoordinate.InnerText = strHoleYCoordinate & " " & m_DFMRuleSetUnits_Drill
@@ -3026,9 +3026,9 @@ Partial Public Class AnalyzeMyDesign
                         ' two differ. Decimals shown: "in" one to five, "mil" one or two, "cm" one
                         ' to four, "mm" one to three. With any other unit the raw text is kept,
                         ' without a unit label.
-                        dblToolDiameter = c2dbl(strToolSize, ciUS)
+                        dblToolDiameter = UC.c2dbl(strToolSize, ciUS)
                         If Not strVMEZUnits = m_DFMRuleSetUnits_Rout Then
-                            dblToolDiameter = ConvertNumber(dblToolDiameter, strVMEZUnits, m_DFMRuleSetUnits_Rout)
+                            dblToolDiameter = UC.ConvertNumber(dblToolDiameter, strVMEZUnits, m_DFMRuleSetUnits_Rout)
                         End If
                         Select Case m_DFMRuleSetUnits_Rout
                             Case "in"
@@ -3067,9 +3067,9 @@ Partial Public Class AnalyzeMyDesign
 
                     Dim xml_PathLength_BoardOutline = Doc.CreateElement("PathLength")
                     Try
-                        dblBoardOutline_PathLength_Default = c2dbl(strBoardOutline_PathLength_Default, ciUS)
+                        dblBoardOutline_PathLength_Default = UC.c2dbl(strBoardOutline_PathLength_Default, ciUS)
                         If Not strVMEZUnits = m_DFMRuleSetUnits_Rout Then
-                            dblBoardOutline_PathLength_Default = ConvertNumber(dblBoardOutline_PathLength_Default, strVMEZUnits, m_DFMRuleSetUnits_Rout)
+                            dblBoardOutline_PathLength_Default = UC.ConvertNumber(dblBoardOutline_PathLength_Default, strVMEZUnits, m_DFMRuleSetUnits_Rout)
                         End If
                         dblTotalPathLength_Default = dblTotalPathLength_Default + dblBoardOutline_PathLength_Default
                         ' One or two decimals are shown. Example: 12.5 becomes "12.5" and 3
@@ -3106,9 +3106,9 @@ Partial Public Class AnalyzeMyDesign
 
                     Dim xml_PathLength_NonPlatedInternalRouts = Doc.CreateElement("PathLength")
                     Try
-                        dblNonPlatedInternalRouts_PathLength_Default = c2dbl(strNonPlatedInternalRouts_PathLength_Default, ciUS)
+                        dblNonPlatedInternalRouts_PathLength_Default = UC.c2dbl(strNonPlatedInternalRouts_PathLength_Default, ciUS)
                         If Not strVMEZUnits = m_DFMRuleSetUnits_Rout Then
-                            dblNonPlatedInternalRouts_PathLength_Default = ConvertNumber(dblNonPlatedInternalRouts_PathLength_Default, strVMEZUnits, m_DFMRuleSetUnits_Rout)
+                            dblNonPlatedInternalRouts_PathLength_Default = UC.ConvertNumber(dblNonPlatedInternalRouts_PathLength_Default, strVMEZUnits, m_DFMRuleSetUnits_Rout)
                         End If
                         dblTotalPathLength_Default = dblTotalPathLength_Default + dblNonPlatedInternalRouts_PathLength_Default
                         strNonPlatedInternalRouts_PathLength_Default = dblNonPlatedInternalRouts_PathLength_Default.ToString("########0.0#", m_DFMRuleSetCulture) & " " & m_DFMRuleSetUnits_Rout
@@ -3140,9 +3140,9 @@ Partial Public Class AnalyzeMyDesign
 
                     Dim xml_PathLength_PlatedInternalRouts = Doc.CreateElement("PathLength")
                     Try
-                        dblPlatedInternalRouts_PathLength_Default = c2dbl(strPlatedInternalRouts_PathLength_Default, ciUS)
+                        dblPlatedInternalRouts_PathLength_Default = UC.c2dbl(strPlatedInternalRouts_PathLength_Default, ciUS)
                         If Not strVMEZUnits = m_DFMRuleSetUnits_Rout Then
-                            dblPlatedInternalRouts_PathLength_Default = ConvertNumber(dblPlatedInternalRouts_PathLength_Default, strVMEZUnits, m_DFMRuleSetUnits_Rout)
+                            dblPlatedInternalRouts_PathLength_Default = UC.ConvertNumber(dblPlatedInternalRouts_PathLength_Default, strVMEZUnits, m_DFMRuleSetUnits_Rout)
                         End If
                         dblTotalPathLength_Default = dblTotalPathLength_Default + dblPlatedInternalRouts_PathLength_Default
                         strPlatedInternalRouts_PathLength_Default = dblPlatedInternalRouts_PathLength_Default.ToString("########0.0#", m_DFMRuleSetCulture) & _
@@ -3175,9 +3175,9 @@ Partial Public Class AnalyzeMyDesign
 
                     Dim xml_ToolSize_Smallest = Doc.CreateElement("ToolSize")
                     Try
-                        dblToolDiameter = c2dbl(strSmallestToolSize, ciUS)
+                        dblToolDiameter = UC.c2dbl(strSmallestToolSize, ciUS)
                         If Not strVMEZUnits = m_DFMRuleSetUnits_Rout Then
-                            dblToolDiameter = ConvertNumber(dblToolDiameter, strVMEZUnits, m_DFMRuleSetUnits_Rout)
+                            dblToolDiameter = UC.ConvertNumber(dblToolDiameter, strVMEZUnits, m_DFMRuleSetUnits_Rout)
                         End If
                         Select Case m_DFMRuleSetUnits_Rout
                             Case "in"
@@ -3214,9 +3214,9 @@ Partial Public Class AnalyzeMyDesign
 
                     Dim xml_PathLength_BoardOutline_Smallest = Doc.CreateElement("PathLength")
                     Try
-                        dblBoardOutline_PathLength_Smallest = c2dbl(strBoardOutline_PathLength_Smallest, ciUS)
+                        dblBoardOutline_PathLength_Smallest = UC.c2dbl(strBoardOutline_PathLength_Smallest, ciUS)
                         If Not strVMEZUnits = m_DFMRuleSetUnits_Rout Then
-                            dblBoardOutline_PathLength_Smallest = ConvertNumber(dblBoardOutline_PathLength_Smallest, strVMEZUnits, m_DFMRuleSetUnits_Rout)
+                            dblBoardOutline_PathLength_Smallest = UC.ConvertNumber(dblBoardOutline_PathLength_Smallest, strVMEZUnits, m_DFMRuleSetUnits_Rout)
                         End If
                         dblTotalPathLength_Smallest = dblTotalPathLength_Smallest + dblBoardOutline_PathLength_Smallest
                         strBoardOutline_PathLength_Smallest = dblBoardOutline_PathLength_Smallest.ToString("########0.0#", m_DFMRuleSetCulture) & " " & m_DFMRuleSetUnits_Rout
@@ -3248,9 +3248,9 @@ Partial Public Class AnalyzeMyDesign
 
                     Dim xml_PathLength_NonPlatedInternalRouts_Smallest = Doc.CreateElement("PathLength")
                     Try
-                        dblNonPlatedInternalRouts_PathLength_Smallest = c2dbl(strNonPlatedInternalRouts_PathLength_Smallest, ciUS)
+                        dblNonPlatedInternalRouts_PathLength_Smallest = UC.c2dbl(strNonPlatedInternalRouts_PathLength_Smallest, ciUS)
                         If Not strVMEZUnits = m_DFMRuleSetUnits_Rout Then
-                            dblNonPlatedInternalRouts_PathLength_Smallest = ConvertNumber(dblNonPlatedInternalRouts_PathLength_Smallest, strVMEZUnits, m_DFMRuleSetUnits_Rout)
+                            dblNonPlatedInternalRouts_PathLength_Smallest = UC.ConvertNumber(dblNonPlatedInternalRouts_PathLength_Smallest, strVMEZUnits, m_DFMRuleSetUnits_Rout)
                         End If
                         dblTotalPathLength_Smallest = dblTotalPathLength_Smallest + dblNonPlatedInternalRouts_PathLength_Smallest
                         strNonPlatedInternalRouts_PathLength_Smallest = dblNonPlatedInternalRouts_PathLength_Smallest.ToString("########0.0#", m_DFMRuleSetCulture) & " " & _
@@ -3283,9 +3283,9 @@ Partial Public Class AnalyzeMyDesign
 
                     Dim xml_PathLength_PlatedInternalRouts_Smallest = Doc.CreateElement("PathLength")
                     Try
-                        dblPlatedInternalRouts_PathLength_Smallest = c2dbl(strPlatedInternalRouts_PathLength_Smallest, ciUS)
+                        dblPlatedInternalRouts_PathLength_Smallest = UC.c2dbl(strPlatedInternalRouts_PathLength_Smallest, ciUS)
                         If Not strVMEZUnits = m_DFMRuleSetUnits_Rout Then
-                            dblPlatedInternalRouts_PathLength_Smallest = ConvertNumber(dblPlatedInternalRouts_PathLength_Smallest, strVMEZUnits, m_DFMRuleSetUnits_Rout)
+                            dblPlatedInternalRouts_PathLength_Smallest = UC.ConvertNumber(dblPlatedInternalRouts_PathLength_Smallest, strVMEZUnits, m_DFMRuleSetUnits_Rout)
                         End If
                         dblTotalPathLength_Smallest = dblTotalPathLength_Smallest + dblPlatedInternalRouts_PathLength_Smallest
                         strPlatedInternalRouts_PathLength_Smallest = dblPlatedInternalRouts_PathLength_Smallest.ToString("########0.0#", m_DFMRuleSetCulture) & " " & _

@@ -252,7 +252,7 @@ Partial Public Class EZPCBQuote
 
             Case "tsmiSetup_ColorPreferences"
                 Dim fColorPreferences As New ColorPreferences
-                fColorPreferences.CurrentColorPreferences = m_ColorPreferences
+                fColorPreferences.g_ColorPreferences = m_ColorPreferences
                 ' The handler is attached before the modal ShowDialog, so the dialog can raise
                 ' SetEZPCBQuoteProperty_Event while it is open. It is removed afterwards so the
                 ' dialog no longer calls back into this control.

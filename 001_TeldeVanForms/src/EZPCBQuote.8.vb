@@ -642,7 +642,7 @@ Partial Public Class EZPCBQuote
             End If
         End If
         ' Every call makes a new control and attaches the handler to it.
-        Me.DFMWelcomeControl = New DFMControls.Welcome
+        Me.DFMWelcomeControl = New Welcome
         Me.DFMWelcomeControl.SuspendLayout()
 
         AddHandler DFMWelcomeControl.SetEZPCBQuoteProperty_Event, AddressOf Me.SetEZPCBQuoteProperty_EventRaised_From_Welcome
@@ -704,7 +704,7 @@ Partial Public Class EZPCBQuote
                 Me.pnlDFMDetailsBottom.Controls.Clear()
             End If
         End If
-        Me.DFMWelcomeControl_Beta = New DFMControls.Welcome_Beta
+        Me.DFMWelcomeControl_Beta = New Welcome_Beta
         Me.DFMWelcomeControl_Beta.SuspendLayout()
 
         AddHandler DFMWelcomeControl_Beta.SetEZPCBQuoteProperty_Event, AddressOf Me.SetEZPCBQuoteProperty_EventRaised_From_Welcome_Beta
