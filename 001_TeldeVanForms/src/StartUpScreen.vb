@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Holds no code of its own; the layout comes only from the designer file.
 ''' </summary>
-Public Class StartUp_Intro
+Public Class StartUpScreen
 
 End Class

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class StartUp_Intro
+Partial Class StartUpScreen
     Inherits System.Windows.Forms.UserControl
 
     'UserControl overrides dispose to clean up the component list.
@@ -24,11 +24,11 @@ Partial Class StartUp_Intro
     Private Sub InitializeComponent()
         Me.SuspendLayout()
         '
-        'StartUp_Intro
+        'StartUpScreen
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.Name = "StartUp_Intro"
+        Me.Name = "StartUpScreen"
         Me.Size = New System.Drawing.Size(451, 406)
         Me.ResumeLayout(False)
 
