@@ -502,7 +502,7 @@ Public Class GenerateReports
                                         xmlChildNode.InnerText = "" : xmlChildNode.InnerText = Me.GetChildNodeInnerText(strSectionName, "CopperWeight")
 
                                     Case Is = "BoardWidth"
-                                        Dim xmlNodeBoardDimensions As XmlNode = GetDFM_RuleNode(Doc, "Board Dimensions")
+                                        Dim xmlNodeBoardDimensions As XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Board Dimensions")
                                         If Not xmlNodeBoardDimensions Is Nothing Then
                                             If xmlNodeBoardDimensions.HasChildNodes Then
                                                 For Each xmlNode_BoardDimensionsChild As XmlNode In xmlNodeBoardDimensions.ChildNodes
@@ -525,7 +525,7 @@ Public Class GenerateReports
                                         End If
 
                                     Case Is = "BoardHeight"
-                                        Dim xmlNodeBoardDimensions As XmlNode = GetDFM_RuleNode(Doc, "Board Dimensions")
+                                        Dim xmlNodeBoardDimensions As XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Board Dimensions")
                                         If Not xmlNodeBoardDimensions Is Nothing Then
                                             If xmlNodeBoardDimensions.HasChildNodes Then
                                                 For Each xmlNode_BoardDimensionsChild As XmlNode In xmlNodeBoardDimensions.ChildNodes
@@ -545,7 +545,7 @@ Public Class GenerateReports
                                         End If
 
                                     Case Is = "BoardArea"
-                                        Dim xmlNodeBoardDimensions As XmlNode = GetDFM_RuleNode(Doc, "Board Dimensions")
+                                        Dim xmlNodeBoardDimensions As XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Board Dimensions")
                                         If Not xmlNodeBoardDimensions Is Nothing Then
                                             If xmlNodeBoardDimensions.HasChildNodes Then
                                                 For Each xmlNode_BoardDimensionsChild As XmlNode In xmlNodeBoardDimensions.ChildNodes
@@ -569,7 +569,7 @@ Public Class GenerateReports
                             End If
                         Next
                     Case Is = "MinimumTraceWidth"
-                        Dim xmlNodeMinimumTraceWidth As XmlNode = GetDFM_RuleNode(Doc, "Minimum Trace Width")
+                        Dim xmlNodeMinimumTraceWidth As XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Minimum Trace Width")
                         If Not xmlNodeMinimumTraceWidth Is Nothing Then
                             If xmlNodeMinimumTraceWidth.HasChildNodes Then
                                 For Each xmlNode_MinimumTraceWidthChild As XmlNode In xmlNodeMinimumTraceWidth.ChildNodes
@@ -585,7 +585,7 @@ Public Class GenerateReports
                         End If
 
                     Case Is = "MinimumSpacing"
-                        Dim xmlNodeMinimumSpacing As XmlNode = GetDFM_RuleNode(Doc, "Minimum Spacing")
+                        Dim xmlNodeMinimumSpacing As XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Minimum Spacing")
                         If Not xmlNodeMinimumSpacing Is Nothing Then
                             If xmlNodeMinimumSpacing.HasChildNodes Then
                                 For Each xmlNode_MinimumSpacingChild As XmlNode In xmlNodeMinimumSpacing.ChildNodes
@@ -606,8 +606,8 @@ Public Class GenerateReports
                         ' and SmallestPlatedDrillSize in the output.
                         Dim xmlElementToolList As XmlElement = xmlDoc.CreateElement("ToolList")
                         xmlNode.AppendChild(xmlElementToolList)
-                        Dim xmlNodeOnlyDrillToolsOnDrillLayers As XmlNode = GetDFM_RuleNode(Doc, "Only Drill Tools On Drill Layers")
-                        If Not xmlNodeOnlyDrillToolsOnDrillLayers Is Doc.DocumentElement Then
+                        Dim xmlNodeOnlyDrillToolsOnDrillLayers As XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Only Drill Tools On Drill Layers")
+                        If Not xmlNodeOnlyDrillToolsOnDrillLayers Is Nothing Then
                             If xmlNodeOnlyDrillToolsOnDrillLayers.HasChildNodes Then
                                 For Each xmlNode_OnlyDrillToolsOnDrillLayersChild As XmlNode In xmlNodeOnlyDrillToolsOnDrillLayers.ChildNodes
                                     Select Case xmlNode_OnlyDrillToolsOnDrillLayersChild.Name
@@ -691,8 +691,8 @@ Public Class GenerateReports
                         Dim strNonPlatedDrillToolCodesToolType As String = ""
                         Dim xmlElementToolList2 As XmlElement = xmlDoc.CreateElement("ToolList")
                         xmlNode.AppendChild(xmlElementToolList2)
-                        Dim xmlNodeOnlyDrillToolsOnDrillLayers As XmlNode = GetDFM_RuleNode(Doc, "Only Drill Tools On Drill Layers")
-                        If Not xmlNodeOnlyDrillToolsOnDrillLayers Is Doc.DocumentElement Then
+                        Dim xmlNodeOnlyDrillToolsOnDrillLayers As XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Only Drill Tools On Drill Layers")
+                        If Not xmlNodeOnlyDrillToolsOnDrillLayers Is Nothing Then
                             If xmlNodeOnlyDrillToolsOnDrillLayers.HasChildNodes Then
                                 For Each xmlNode_OnlyDrillToolsOnDrillLayersChild As XmlNode In xmlNodeOnlyDrillToolsOnDrillLayers.ChildNodes
                                     Select Case xmlNode_OnlyDrillToolsOnDrillLayersChild.Name
@@ -761,7 +761,7 @@ Public Class GenerateReports
                         End If
 
                     Case Is = "RoutInformation"
-                        Dim xmlNodeFormatRoutData As XmlNode = GetDFM_RuleNode(Doc, "Format Rout Data")
+                        Dim xmlNodeFormatRoutData As XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Format Rout Data")
                         If Not xmlNodeFormatRoutData Is Nothing Then
                             If xmlNodeFormatRoutData.HasChildNodes Then
                                 For Each xmlNodeFormatRoutDataChildNode As XmlNode In xmlNodeFormatRoutData.ChildNodes
@@ -814,37 +814,6 @@ Public Class GenerateReports
             strChildNodeInnerText = xmlChildNode.InnerText
         End If
         Return strChildNodeInnerText
-    End Function
-    ''' <summary>
-    ''' Scans the direct children of AnalyzeMyDesign for the first one holding a Name child whose
-    ''' text equals strDFMRuleName exactly. Returns Nothing only when AnalyzeMyDesign is not found
-    ''' or has no children. When no rule matches, the last child visited is returned, because the
-    ''' node is assigned before its name is tested.
-    ''' </summary>
-    Private Function GetDFM_RuleNode(ByVal xmlDoc As XmlDocument, _
-    ByVal strDFMRuleName As String) As XmlNode
-
-        Dim xmlNodeAnalyzeMyDesign As XmlNode = XMLReportFile.GetXMLNode(xmlDoc, "AnalyzeMyDesign")
-        Dim xmlNodeDFMRule As XmlNode = Nothing
-        If Not xmlNodeAnalyzeMyDesign Is xmlDoc.DocumentElement Then
-            If xmlNodeAnalyzeMyDesign.HasChildNodes Then
-                For Each xmlNode As XmlNode In xmlNodeAnalyzeMyDesign.ChildNodes
-                    'Notice: xmlNode is the Parent node.
-                    xmlNodeDFMRule = xmlNode
-                    If xmlNode.HasChildNodes Then
-                        For Each xmlChildNode As XmlNode In xmlNode.ChildNodes
-                            If xmlChildNode.Name = "Name" Then
-                                If xmlChildNode.InnerText = strDFMRuleName Then
-                                    Return xmlNodeDFMRule
-                                End If
-                            End If
-                        Next
-                    End If
-                Next
-
-            End If
-        End If
-        Return xmlNodeDFMRule
     End Function
     ''' <summary>
     ''' Fixed child element names per section, in output order. Sections without children return an
