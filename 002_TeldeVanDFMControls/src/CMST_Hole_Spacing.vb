@@ -705,6 +705,12 @@ Public Class CMST_Hole_Spacing
         Return strFormattedString
     End Function
     ''' <summary>
+    ''' Rounds to 3 decimals, e.g. 1.23456 gives 1.235. dblIn and dblOut may be the same variable.
+    ''' </summary>
+    Private Sub RoundTo3DecimalPlaces(ByVal dblIn As Double, ByRef dblOut As Double)
+        dblOut = Math.Round(dblIn, 3)
+    End Sub
+    ''' <summary>
     ''' HoleRangeLow and HoleRangeHigh are read as "min - max unit". For example, "0.2 - 2.0 mm"
     ''' gives "0.2" and "2.0". A hyphen is the separator, so neither bound can carry a sign, and a
     ''' value without one raises on astrNextParts(1).
