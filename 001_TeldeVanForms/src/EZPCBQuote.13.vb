@@ -198,10 +198,13 @@ Partial Public Class EZPCBQuote
                     ' The handler lives only while the modal summary is open. ShowDialog blocks
                     ' until it closes, then the handler is removed.
                     AddHandler frmDFMSummary.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_DFMSummary
+                    AddHandler frmDFMSummary.WF_DFMResults_Event, AddressOf WF_DFMResults_EventRaised_FromDFMSummary
+                    DFMDFMSummary = frmDFMSummary
                     frmDFMSummary.XMZFormName = strXMZFormFileName
                     frmDFMSummary.DataSource = DFMSummaryDataSource
                     frmDFMSummary.ShowDialog()
                     RemoveHandler frmDFMSummary.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_DFMSummary
+                    RemoveHandler frmDFMSummary.WF_DFMResults_Event, AddressOf WF_DFMResults_EventRaised_FromDFMSummary
                 ElseIf strPropertyValue = "SaveBinFile" Then
                 Else
                     MessageBox.Show("Additional cases need to be handled in EZPCBQuote; SetEZPCBQuoteProperty_EventRaised;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
