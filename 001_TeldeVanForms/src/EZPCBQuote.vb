@@ -51,10 +51,10 @@ Partial Public Class EZPCBQuote
     Private myLoginWithJobNumberURL As Uri
 
     ''' <summary>
-    ''' Private, so only this class can attach handlers or raise the event. RaiseEvent with no
-    ''' handler attached does nothing.
+    ''' Public, so the host can attach its handler and answer each request with DFMDone. RaiseEvent
+    ''' with no handler attached does nothing.
     ''' </summary>
-    Private Event DoDFM_Event As DoDFMEventHandler
+    Public Event DoDFM_Event As DoDFMEventHandler
 
 #Region "Public Properties"
     Private m_NextButtonStatus As String
