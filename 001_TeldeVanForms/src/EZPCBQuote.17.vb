@@ -213,7 +213,7 @@ Partial Public Class EZPCBQuote
                     If strDetail <> String.Empty Then
                         m_SelectedPCBVendorName = strDetail
                     Else
-                        m_SelectedPCBVendorName = "Sample Circuit Vendor"
+                        m_SelectedPCBVendorName = "RalneRio"
                     End If
 
                 Case "SelectedDFMRuleSetName"
