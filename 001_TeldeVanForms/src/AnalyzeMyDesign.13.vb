@@ -225,7 +225,7 @@ Partial Public Class AnalyzeMyDesign
 
         'Create a new instance of the RijndaelManaged class.
         Dim encAlgorithm As SymmetricAlgorithm = New RijndaelManaged
-        Dim encPassword As String = "ENCRYPTION_PASSWORD_PLACEHOLDER"
+        Dim encPassword As String = "YOUR-ENCRYPTION-PASSPHRASE"
 
         Dim encSalt() As Byte = {0, 0, 0, 0, 0, 0, 0, 0}
 

@@ -1250,7 +1250,7 @@ Friend Class EZQJob
 
     ' Choose an intelligent password...Secure against Rainbow tables...
     Dim sessionKey As SymmetricAlgorithm = New RijndaelManaged
-    Dim pwd As String = "YOUR_XMZ_PASSWORD"
+    Dim pwd As String = "YOUR-ENCRYPTION-PASSPHRASE"
     Dim salt As Byte() = {0, 0, 0, 0, 0, 0, 0, 0}
     Dim key As New Rfc2898DeriveBytes(pwd, salt)
 
