@@ -423,11 +423,10 @@ Partial Public Class EZPCBQuote
             Dim strControlName As String = ""
 
             For Each objRuleControl In Me.DFMRuleControls
-                ' Control names map to tree node names by turning underscores into spaces and then
-                ' dropping the first five characters, so a control named "xxxxxMy_Rule" matches
-                ' the node "My Rule". A name exactly five characters long yields "", and a shorter
-                ' one makes Substring throw.
-                strControlName = objRuleControl.Name.Replace("_", " ").Substring(5)
+                ' Control names map to tree node names by dropping the prefix up to and including
+                ' the first "_" and then turning underscores into spaces, so a control named
+                ' "CMST_My_Rule" matches the node "My Rule".
+                strControlName = objRuleControl.Name.Substring(objRuleControl.Name.IndexOf("_"c) + 1).Replace("_", " ")
                 If strControlName = strNodeName Then
 
                     ' Set the TempDirectory and XMZFormName for EZPCBQuote sub forms before calling TestControlStatus
@@ -570,7 +569,7 @@ Partial Public Class EZPCBQuote
             Dim strControlName As String = ""
 
             For Each objRuleControl In Me.DFMRuleControls
-                strControlName = objRuleControl.Name.Replace("_", " ").Substring(5)
+                strControlName = objRuleControl.Name.Substring(objRuleControl.Name.IndexOf("_"c) + 1).Replace("_", " ")
                 If strControlName = strNodeName Then
 
                     ' Set the TempDirectory and XMZFormName for EZPCBQuote sub forms before calling TestControlStatus

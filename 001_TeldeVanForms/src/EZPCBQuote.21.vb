@@ -192,11 +192,10 @@ Partial Public Class EZPCBQuote
             Dim strDFMReviewName As String = strDFMRuleName.Replace(" "c, "_"c)
             If strDFMReviewName <> "" Then
                 For Each controlRule As DFMUserControl In DFMRuleControls
-                    ' The control's name minus its first five characters must equal the rule name
-                    ' with spaces turned into underscores. For example, rule "Drill Voids" matches
-                    ' a control named "abcdeDrill_Voids". A control name shorter than five
-                    ' characters makes Substring throw.
-                    Dim strDFMName As String = controlRule.Name.Substring(5)
+                    ' The control's name after its prefix, up to and including the first "_", must
+                    ' equal the rule name with spaces turned into underscores. For example, rule
+                    ' "Drill Voids" matches a control named "CMST_Drill_Voids".
+                    Dim strDFMName As String = controlRule.Name.Substring(controlRule.Name.IndexOf("_"c) + 1)
                     If strDFMName = strDFMReviewName Then
                         ruleFound = True
                         AddHandler controlRule.WF_DFMResults_Event, AddressOf WF_DFMResults_EventRaised

@@ -55,10 +55,9 @@ Partial Public Class EZPCBQuote
                 DFMRuleName = DFMRuleName.Replace(" "c, "_"c)
                 Dim boolFound As Boolean = False
                 For Each UC As TeldeVan.DFMControls.DFMUserControl In Me.DFMRuleControls
-                    ' Every control in DFMRuleControls must have a name of at least five
-                    ' characters, because the first five are skipped and the rest is compared with
-                    ' the rule name after spaces become underscores.
-                    If UC.Name.Substring(5) = DFMRuleName Then
+                    ' The control's name after its prefix, up to and including the first "_", is
+                    ' compared with the rule name after spaces become underscores.
+                    If UC.Name.Substring(UC.Name.IndexOf("_"c) + 1) = DFMRuleName Then
                         boolFound = True
                         ' Set_Layer_Polarity is written to the master binary quote file only when
                         ' auto-save is "Yes". Otherwise it goes to the form report like every
@@ -179,7 +178,7 @@ Partial Public Class EZPCBQuote
                 blnFound = True
                 Dim DFMControlName As String = DFMRule.Rule.Replace(" "c, "_"c)
                 For Each UC In Me.DFMRuleControls
-                    Dim strUCName As String = UC.Name.Substring(5)
+                    Dim strUCName As String = UC.Name.Substring(UC.Name.IndexOf("_"c) + 1)
                     If strUCName = DFMControlName Then
                         'Set user control
                         'The user control and the DFM control rule should ALWAYS have the same name,
@@ -392,7 +391,7 @@ Partial Public Class EZPCBQuote
                         End Try
                         Me.AddItemToQuoteLog(Me.lblDFMTitle.Text & " DFM Rule started on ")
 
-                        Select Case UC.Name.Substring(5)
+                        Select Case strUCName
                             Case "Run_DFM_Review"
                                 Me.RunDFMReview(UC, Me.cstrRunDFMReviewNames) 'cstrRunDFMReviewNames() contains the names of the DFM Rules that the user wishes to run
 
@@ -413,7 +412,7 @@ Partial Public Class EZPCBQuote
                                 UC.EZPCBQuoteFileName = m_QuoteFileName
                         End Select
 
-                        If UC.Name.Substring(5) = "Request_Quote" Then
+                        If strUCName = "Request_Quote" Then
                             UC.RuleSetID = SelectedDFMRuleSet.RuleSetID
                             UC.EZPCBQuoteFileName = m_QuoteFileName
                             UC.StartDFMStep(Me.AutoOrManual, Me.strStopAfter, DFMRule.Rule)
