@@ -4,7 +4,7 @@
 #   SMTP       -> Debian's python3-aiosmtpd on 127.0.0.1:1025, each message a file in the Maildir DIR/mail
 #   FTP        -> Debian's python3-pyftpdlib on 127.0.0.1:21, the code's login (FTP_USER), uploads into DIR/ftp
 # and points the host names that the code uses at 127.0.0.1 in /etc/hosts. Run as root; running it again is
-# harmless. Logs are DIR/*.log. TELDEVAN_RULESETS, if set, is the stand-in's --rulesets folder.
+# harmless. Logs are DIR/*.log. TELDEVAN_RULESETS names the rule sets it serves (default: the shipped Default DFM Rule Sets).
 #   services.sh start|stop [DIR]      (DIR defaults to /tmp/teldevan-services)
 set -euo pipefail
 action=${1:-start}
@@ -43,7 +43,7 @@ start)
         dotnet build "$here/SqlServer/SqlServer.vbproj" >"$dir/build.log" 2>&1
         exe=$(ls -t "$here"/SqlServer/bin/*/net48/SqlServer.exe | head -n 1)
     fi
-    launch sql mono "$exe" --data "$dir/sql" ${TELDEVAN_RULESETS:+--rulesets "$TELDEVAN_RULESETS"}
+    launch sql mono "$exe" --data "$dir/sql" --rulesets "${TELDEVAN_RULESETS:-$here/../001_TeldeVanForms/src/Default DFM Rule Sets}"
     launch smtp /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:1025 -c aiosmtpd.handlers.Mailbox "$dir/mail"
     launch ftp /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 21 -w -d "$dir/ftp" -u FTP_USER -P FTP_PASSWORD
     wait_port sql 1433

@@ -10,19 +10,15 @@
 ' Usage: HostViewer [--replies DIR] [file.ezq | file.xml]
 Module HostViewer
 
-    Private m_Window As Form
-    Private m_EZPCBQuote As TeldeVan.Forms.EZPCBQuote
-    Private m_RepliesDirectory As String
-
     <STAThread()>
     Sub Main(ByVal astrArguments As String())
         Dim strFileName As String = ""
-        m_RepliesDirectory = Path.Combine(Application.StartupPath, "replies")
+        Dim strRepliesDirectory As String = Path.Combine(Application.StartupPath, "replies")
         Dim intIndex As Integer = 0
         While intIndex < astrArguments.Length
             If astrArguments(intIndex) = "--replies" AndAlso intIndex + 1 < astrArguments.Length Then
                 intIndex += 1
-                m_RepliesDirectory = Path.GetFullPath(astrArguments(intIndex))
+                strRepliesDirectory = Path.GetFullPath(astrArguments(intIndex))
             ElseIf strFileName = "" AndAlso Not astrArguments(intIndex).StartsWith("--") Then
                 strFileName = astrArguments(intIndex)
             End If
@@ -30,35 +26,52 @@ Module HostViewer
         End While
 
         Application.EnableVisualStyles()
-        m_Window = New Form With {.Text = "Host Viewer", .Size = New Size(1100, 800)}
-        m_EZPCBQuote = New TeldeVan.Forms.EZPCBQuote With {.Dock = DockStyle.Fill}
-        AddHandler m_EZPCBQuote.DoDFM_Event, AddressOf DoDFM_EventRaised
-        m_Window.Controls.Add(m_EZPCBQuote)
+        Application.Run(New HostWindow(strRepliesDirectory, strFileName))
+    End Sub
+
+End Module
+
+''' <summary>The host's window: the plug-in docked in it, every request answered from the replies folder.</summary>
+Public Class HostWindow
+    Inherits Form
+
+    Public ReadOnly EZPCBQuote As TeldeVan.Forms.EZPCBQuote
+    ''' <summary>The folder of reply files; it may be changed between requests.</summary>
+    Public RepliesDirectory As String
+    ''' <summary>Every request received, in order.</summary>
+    Public ReadOnly Requests As New List(Of String)
+
+    Public Sub New(ByVal strRepliesDirectory As String, ByVal strFileName As String)
+        RepliesDirectory = strRepliesDirectory
+        Text = "Host Viewer"
+        Size = New Size(1100, 800)
+        EZPCBQuote = New TeldeVan.Forms.EZPCBQuote With {.Dock = DockStyle.Fill}
+        AddHandler EZPCBQuote.DoDFM_Event, AddressOf DoDFM_EventRaised
+        Controls.Add(EZPCBQuote)
         ' The control's Load has run by the time the window is shown.
-        AddHandler m_Window.Shown, Sub() m_EZPCBQuote.Initialize(strFileName)
-        AddHandler m_Window.FormClosing, Sub(sender As Object, e As FormClosingEventArgs) e.Cancel = Not m_EZPCBQuote.Close()
-        Application.Run(m_Window)
+        AddHandler Shown, Sub() EZPCBQuote.Initialize(strFileName)
+        AddHandler FormClosing, Sub(sender As Object, e As FormClosingEventArgs) e.Cancel = Not EZPCBQuote.Close()
     End Sub
 
     Private Sub DoDFM_EventRaised(ByVal sender As Object, ByVal e As TeldeVan.Forms.EZPCBQuote.DoDFMEventArgs)
         Dim astrFields As String() = e.DFMRule.Split(","c)
         Dim strCommand As String = astrFields(0).Trim
         Console.WriteLine("> " & e.DFMRule)
+        Requests.Add(e.DFMRule)
 
         WriteRequestedFile(strCommand, astrFields)
         Dim strReply As String = ""
-        Dim strReplyFileName As String = Path.Combine(m_RepliesDirectory, strCommand & ".txt")
+        Dim strReplyFileName As String = Path.Combine(RepliesDirectory, strCommand & ".txt")
         If File.Exists(strReplyFileName) Then
             strReply = File.ReadAllText(strReplyFileName)
             Console.WriteLine("< " & strReply.Split(ControlChars.Lf)(0).TrimEnd())
         End If
-        m_EZPCBQuote.DFMDone("Yes", e.DFMRule, strReply)
+        EZPCBQuote.DFMDone("Yes", e.DFMRule, strReply)
 
         ' Closed once the current request has been answered and the plug-in's call has returned.
-        If strCommand = "DFMCancel" Then m_Window.BeginInvoke(New MethodInvoker(AddressOf m_Window.Close))
+        If strCommand = "DFMCancel" Then BeginInvoke(New MethodInvoker(AddressOf Close))
     End Sub
 
-    ''' <summary>
     ''' Writes the file that SaveBinFile and ExportGeometryFile name in their first argument, and
     ''' CreateBitmapFile in its last one. A name without a folder is written in the plug-in's
     ''' TempDirectory, where the rules read it back.
@@ -73,9 +86,9 @@ Module HostViewer
             Case Else
                 Return
         End Select
-        If Not Path.IsPathRooted(strFileName) Then strFileName = m_EZPCBQuote.TempDirectory & "\" & strFileName
+        If Not Path.IsPathRooted(strFileName) Then strFileName = EZPCBQuote.TempDirectory & "\" & strFileName
 
-        Dim strSampleFileName As String = Path.Combine(m_RepliesDirectory, "files", strCommand & Path.GetExtension(strFileName))
+        Dim strSampleFileName As String = Path.Combine(RepliesDirectory, "files", strCommand & Path.GetExtension(strFileName))
         If File.Exists(strSampleFileName) Then
             File.Copy(strSampleFileName, strFileName, True)
         ElseIf strCommand = "CreateBitmapFile" Then
@@ -88,4 +101,4 @@ Module HostViewer
         Console.WriteLine("  wrote " & strFileName)
     End Sub
 
-End Module
+End Class
