@@ -872,9 +872,10 @@ Partial Public Class EZPCBQuote
     End Function
 
     Private Sub SelectInitialPCBVendor()
-        ' Select a PCB Vendor
+        ' Select a PCB Vendor. The setter falls back to RalneRio when the saved vendor is not
+        ' offered, and leaves the name "Error" when that fails too, which Initialize checks.
         If m_SelectedPCBVendorName <> "Error" Then
-            ChangeSelectedPCBVendor(m_SelectedPCBVendorName)
+            SetSelectedVendorName = m_SelectedPCBVendorName
         End If
     End Sub
 

@@ -22,8 +22,8 @@ Partial Public Class EZPCBQuote
 
     ''' <summary>
     ''' Stores the name before trying it, because ChangeSelectedPCBVendor is handed the field. Any
-    ''' status other than "OK" counts as a failure. After a failure the user is told and "PCB
-    ''' Unlimited" is tried in its place. If that fails too, the name ends up as "Error", so callers
+    ''' status other than "OK" counts as a failure. After a failure the user is told and "RalneRio"
+    ''' is tried in its place. If that fails too, the name ends up as "Error", so callers
     ''' reading m_SelectedPCBVendorName must be ready for that value.
     ''' </summary>
     Private WriteOnly Property SetSelectedVendorName As String
