@@ -243,6 +243,9 @@ Partial Public Class EZPCBQuote
             ' fired while nodes are removed.
             Me.blnDontRespondToTreeViewEvents = True
             Me.tvDFM.SuspendLayout()
+            ' The selection goes with the nodes. Mono's TreeView would otherwise still return the
+            ' removed node as SelectedNode, and BeforeSelect would save its page into the new quote.
+            Me.tvDFM.SelectedNode = Nothing
             Me.tvDFM.Nodes.Clear()
             Me.blnDontRespondToTreeViewEvents = False
             Me.tvDFM.ResumeLayout()
