@@ -611,7 +611,8 @@ Partial Public Class EZPCBQuote
 
                     End If
 
-
+                    ' Only the first control whose name matches is used.
+                    Exit For
                 End If
 
             Next objRuleControl

@@ -133,7 +133,7 @@ Partial Public Class EZPCBQuote
 
                     Case "Question"
 
-                    Case "Errors"
+                    Case "Error"
 
                 End Select
             End If

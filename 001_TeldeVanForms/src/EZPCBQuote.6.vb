@@ -107,7 +107,7 @@ Partial Public Class EZPCBQuote
                                 'Is there a setting to stop processing if warnings are found?
                                 'Are we processing a control set to return warnings?
                                 Select Case UC.Name
-                                    Case "Minimum Web"
+                                    Case "CMST_Minimum_Web"
                                         If Me.StopOnSolderMaskWarnings = "Yes" Then
                                             Me.NextButtonStatus = "Disabled"
                                         Else

@@ -122,7 +122,7 @@ Public Class CMST_Align_Remaining_Layers
             Case "OK"
             Case "Warning"
             Case "Error"
-                DFMStatus = "Errors"
+                DFMStatus = "Error"
             Case Else 'Not supposed to happen!
         End Select
         WF_DFMResults("Yes", "")

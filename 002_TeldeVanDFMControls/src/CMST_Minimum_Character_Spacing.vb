@@ -341,7 +341,7 @@ Public Class CMST_Minimum_Character_Spacing
                 ' "inch" is normalised to "in", the spelling the unit Select cases and the rule
                 ' set comparisons use.
                 Select Case strVMEZUnits
-                    'mm, mils, inch, in, cm.
+                    'mm, mil, inch, in, cm.
                     Case "inch"
                         strVMEZUnits = "in"
                     Case Else
@@ -428,11 +428,11 @@ Public Class CMST_Minimum_Character_Spacing
                     ' Rounding happens before the limit comparison. Example: 0.0996 mm rounds to
                     ' 0.10 and is then not below a 0.10 error limit.
                     Select Case DFMRuleSetUnits_Geometry
-                        'mm, mils, inch, in, cm
+                        'mm, mil, inch, in, cm
                         Case "in"
                             'Round it
                             dblMCS = Math.Round(dblMCS, 4)
-                        Case "mils"
+                        Case "mil"
                             'Round it
                             dblMCS = Math.Round(dblMCS, 1)
                         Case "cm"

@@ -307,7 +307,7 @@ Public Class CMST_Minimum_Character_Thickness
                     Select Case DFMRuleSetUnits_Geometry
                         Case "in"
                             dblMeasuredMCT = Math.Round(dblMeasuredMCT, 4)
-                        Case "mils"
+                        Case "mil"
                             dblMeasuredMCT = Math.Round(dblMeasuredMCT, 1)
                         Case "cm"
                             dblMeasuredMCT = Math.Round(dblMeasuredMCT, 3)

@@ -554,7 +554,7 @@ Public Class CMST_Minimum_Drill_Clearance
                     Case "TopCopper", "BottomCopper" 'Outer Layers
                         Select Case MARandMDCHoleRanges
                             Case "TBD", ""
-                                dblEdgeToEdgePad_Requirement_Outer = GetParameterValueFromHoleRange(intNumberOfBoardLayers, "MinimumDrillClearancesOuter", cHoleRange_MinimumDrillPad_Outer)
+                                dblEdgeToEdgePad_Requirement_Outer = GetParameterValueFromHoleRange(c2dbl(strHoleDiameter, ciUS), "MinimumDrillClearancesOuter", cHoleRange_MinimumDrillPad_Outer)
                                 strEdgeToEdgePad_Requirement_Outer = dblEdgeToEdgePad_Requirement_Outer.ToString
                         End Select
                         strEdgeToEdge_RequirementForThisBoard_Outer = strEdgeToEdgeClearance_Requirement_Outer
@@ -565,7 +565,7 @@ Public Class CMST_Minimum_Drill_Clearance
                     Case Else 'Inner Layers.
                         Select Case MARandMDCHoleRanges
                             Case "TBD", ""
-                                dblEdgeToEdgePad_Requirement_Inner = GetParameterValueFromHoleRange(intNumberOfBoardLayers, "MinimumDrillClearancesInner", cHoleRange_MinimumDrillPad_Outer)
+                                dblEdgeToEdgePad_Requirement_Inner = GetParameterValueFromHoleRange(c2dbl(strHoleDiameter, ciUS), "MinimumDrillClearancesInner", cHoleRange_MinimumDrillPad_Outer)
                                 strEdgeToEdgePad_Requirement_Inner = dblEdgeToEdgePad_Requirement_Inner.ToString
                         End Select
                         ' On inner layers this variable carries the inner requirement despite its

@@ -1183,7 +1183,7 @@ Public Class CMST_Minimum_Spacing
                         ' unrounded.
                         Case "in"
                             dblMS = Math.Round(dblMS, 6)
-                        Case "mils"
+                        Case "mil"
                             dblMS = Math.Round(dblMS, 3)
                         Case "cm"
                             dblMS = Math.Round(dblMS, 5)
@@ -1325,7 +1325,7 @@ Public Class CMST_Minimum_Spacing
                     Select Case DFMRuleSetUnits_Geometry
                         Case "in"
                             dblMS = Math.Round(dblMS, 6)
-                        Case "mils"
+                        Case "mil"
                             dblMS = Math.Round(dblMS, 3)
                         Case "cm"
                             dblMS = Math.Round(dblMS, 5)
@@ -1469,7 +1469,7 @@ Public Class CMST_Minimum_Spacing
                     Select Case DFMRuleSetUnits_Geometry
                         Case "in"
                             dblMS = Math.Round(dblMS, 6)
-                        Case "mils"
+                        Case "mil"
                             dblMS = Math.Round(dblMS, 3)
                         Case "cm"
                             dblMS = Math.Round(dblMS, 5)
@@ -1594,7 +1594,7 @@ Public Class CMST_Minimum_Spacing
                     Select Case DFMRuleSetUnits_Geometry
                         Case "in"
                             dblMS = Math.Round(dblMS, 6)
-                        Case "mils"
+                        Case "mil"
                             dblMS = Math.Round(dblMS, 3)
                         Case "cm"
                             dblMS = Math.Round(dblMS, 5)
@@ -1686,7 +1686,7 @@ Public Class CMST_Minimum_Spacing
                 Select Case DFMRuleSetUnits_Geometry
                     Case "in"
                         dblMS = Math.Round(dblMS, 6)
-                    Case "mils"
+                    Case "mil"
                         dblMS = Math.Round(dblMS, 3)
                     Case "cm"
                         dblMS = Math.Round(dblMS, 5)

@@ -1321,7 +1321,7 @@ Public Class CMST_Minimum_Trace_Width
                     Select Case DFMRuleSetUnits_Geometry
                         Case "in"
                             dblSegmentLength = Math.Round(dblSegmentLength, 6)
-                        Case "mils"
+                        Case "mil"
                             dblSegmentLength = Math.Round(dblSegmentLength, 3)
                         Case "cm"
                             dblSegmentLength = Math.Round(dblSegmentLength, 5)
@@ -1514,7 +1514,7 @@ Public Class CMST_Minimum_Trace_Width
                     Select Case DFMRuleSetUnits_Geometry
                         Case "in"
                             dblSegmentLength = Math.Round(dblSegmentLength, 6)
-                        Case "mils"
+                        Case "mil"
                             dblSegmentLength = Math.Round(dblSegmentLength, 3)
                         Case "cm"
                             dblSegmentLength = Math.Round(dblSegmentLength, 5)
@@ -1727,7 +1727,7 @@ Public Class CMST_Minimum_Trace_Width
                     Select Case DFMRuleSetUnits_Geometry
                         Case "in"
                             dblSegmentLength = Math.Round(dblSegmentLength, 6)
-                        Case "mils"
+                        Case "mil"
                             dblSegmentLength = Math.Round(dblSegmentLength, 3)
                         Case "cm"
                             dblSegmentLength = Math.Round(dblSegmentLength, 5)
@@ -1892,7 +1892,7 @@ Public Class CMST_Minimum_Trace_Width
                     Select Case DFMRuleSetUnits_Geometry
                         Case "in"
                             dblSegmentLength = Math.Round(dblSegmentLength, 6)
-                        Case "mils"
+                        Case "mil"
                             dblSegmentLength = Math.Round(dblSegmentLength, 3)
                         Case "cm"
                             dblSegmentLength = Math.Round(dblSegmentLength, 5)
@@ -2005,7 +2005,7 @@ Public Class CMST_Minimum_Trace_Width
                 Select Case DFMRuleSetUnits_Geometry
                     Case "in"
                         dblSegmentLength = Math.Round(dblSegmentLength, 6)
-                    Case "mils"
+                    Case "mil"
                         dblSegmentLength = Math.Round(dblSegmentLength, 3)
                     Case "cm"
                         dblSegmentLength = Math.Round(dblSegmentLength, 5)
@@ -2248,9 +2248,9 @@ Public Class CMST_Minimum_Trace_Width
                 astrNextParts = strNext.Split("|")
 
                 'Calculate the minimum trace width value
-                strMTW = astrNextParts(7).Trim 'strMTW = "0.0041 mils"
+                strMTW = astrNextParts(7).Trim 'strMTW = "0.0041 mil"
 
-                ' "0.0041 mils" splits to "0.0041".
+                ' "0.0041 mil" splits to "0.0041".
                 strSpaceBreaker = strMTW.Split(" ")
 
                 strMTW = strSpaceBreaker(0).Trim

@@ -202,7 +202,7 @@ Public Class CMST_Outline_Is_Unbroken_Path
                     If blnRunningDFMReview Then Return "Error"
 
                     cstrLabelDetails.Add("None")
-                    cstrErrorMarkers.Add("ShowNextError| " & strBoardOutlineNumber & "| Position, 0.000000, 0.000000, No Board Outline Found")
+                    cstrErrorMarkers.Add("ShowNextError| " & strBoardOutlineNumber & "| Position| 0.000000| 0.000000| No Board Outline Found")
 
                 Case "Open"
                     lblExistsStatus.ImageIndex = 0

@@ -1369,9 +1369,9 @@ Public Class DFMUserControl
         If strTopSilkScreenColor <> "None" Then cstrLayerNames.Add("Top SilkScreen")
         If strTopSolderMaskColor <> "None" Then cstrLayerNames.Add("Top SolderMask")
         Select Case strSelectedSpec
-            Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+            Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                 cstrLayerNames.Add("Top Copper")
-            Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+            Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                 cstrLayerNames.Add("Bottom Copper")
             Case Else
                 If intNumberOfBoardLayers = 2 Then
