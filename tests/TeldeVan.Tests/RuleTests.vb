@@ -43,6 +43,19 @@ Public Class RuleTests
             End Sub
     End Sub
 
+    ''' <summary>A replies folder: the sample replies with the files of data/rules/&lt;name&gt; over them.</summary>
+    Private Shared Function Replies(ByVal strName As String) As String
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "replies-" & Guid.NewGuid().ToString("N"))
+        For Each strSource As String In {Program.SampleReplies, DataFolder(strName)}
+            For Each strFile As String In Directory.GetFiles(strSource, "*", SearchOption.AllDirectories)
+                Dim strTarget As String = Path.Combine(strFolder, strFile.Substring(strSource.Length + 1))
+                Directory.CreateDirectory(Path.GetDirectoryName(strTarget))
+                File.Copy(strFile, strTarget, True)
+            Next
+        Next
+        Return strFolder
+    End Function
+
     Private Shared Function DataFolder(ByVal strName As String) As String
         Return Path.Combine(Application.StartupPath, "data", "rules", strName)
     End Function
@@ -199,6 +212,171 @@ Public Class RuleTests
                        Assert.Equal(0, Node(host, "Board Dimensions").ImageIndex)
                        Assert.Equal(3, Node(host, "Align Copper Layers").ImageIndex)
                        Assert.Equal(3, Node(host, "Align Remaining Layers").ImageIndex)
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DrillAndRoutRulesCheckTheHoles()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim host As HostWindow = StartQuote(dialogs)
+                       Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
+                       ' The board has plated internal routs.
+                       Rule(Of PUCM_Select_Specs)(host).chkPlatedInternalRouts.Checked = True
+
+                       StepTo(host, "Only Drill Tools On Drill Layers")
+                       Assert.Equal(1, Sent(host, "OnlyNCTools, 2, NTH"))
+                       Dim tools As CMST_Only_Drill_Tools_On_Drill_Layers = Rule(Of CMST_Only_Drill_Tools_On_Drill_Layers)(host)
+                       Assert.Equal("2 Errors", q.lblErrors.Text)
+                       Assert.Equal("1", tools.lblNotNCErrors_PlatedDrills.Text)
+                       Assert.Equal("1", tools.lblUnmappedErrors_PlatedDrills.Text)
+
+                       NextRule(host)
+                       Assert.Equal("Drill Data Is Correct Size", RuleShown(host))
+                       Assert.Equal("180", Report(host, "Only_Drill_Tools_On_Drill_Layers/PlatedDrills/TotalHoleCount"))
+                       Assert.Equal("0.0135 in", Report(host, "Only_Drill_Tools_On_Drill_Layers/PlatedDrills/SmallestDrillSize"))
+                       Dim size As CMST_Drill_Data_Is_Correct_Size = Rule(Of CMST_Drill_Data_Is_Correct_Size)(host)
+                       Assert.Equal("OK", size.DFMStatus)
+                       Assert.Equal("4 in", size.txtDx.Text)
+
+                       NextRule(host)
+                       Assert.Equal("Drill Data To Board Outline", RuleShown(host))
+                       Assert.Equal("OK", Rule(Of CMST_Drill_Data_To_Board_Outline)(host).DFMStatus)
+
+                       ' The rout layer's slots become drill hits; Do Now moves them to the plated drill layer.
+                       NextRule(host)
+                       Assert.Equal("Convert Rout To Drill", RuleShown(host))
+                       Dim convert As CMST_Convert_Rout_To_Drill = Rule(Of CMST_Convert_Rout_To_Drill)(host)
+                       Assert.Equal(1, Sent(host, "PathsToHoles, 0.002, 0.250, Plated, 12"))
+                       Assert.Equal("180", convert.txtElementsFound_PlatedRouts.Text)
+                       Assert.True(dialogs.SeenText("180 elements on the ""Plated Internal Routs"" layer have been converted"))
+                       Assert.False(q.btnNext.Enabled)
+                       host.RepliesDirectory = Replies("routs-moved")
+                       convert.btnDoNow.PerformClick()
+                       Assert.Equal(1, Sent(host, "TransferHoles, PTH, 12, 2"))
+                       Assert.Equal("OK", convert.DFMStatus)
+                       host.RepliesDirectory = Program.SampleReplies
+
+                       ' T05 (0.033 in) is no preset size.
+                       NextRule(host)
+                       Assert.Equal("Only Preset Sizes", RuleShown(host))
+                       Assert.Equal("Error", Rule(Of CMST_Only_Preset_Sizes)(host).DFMStatus)
+
+                       ' The outline's and the internal rout layer's paths each leave an open end.
+                       StepTo(host, "Format Rout Data")
+                       Assert.Equal("2 Warnings", q.lblWarnings.Text)
+                       Dim format As CMST_Format_Rout_Data = Rule(Of CMST_Format_Rout_Data)(host)
+                       format.btnAcceptResults.PerformClick()
+
+                       NextRule(host)
+                       Assert.Equal("Hole Density", RuleShown(host))
+                       Assert.Equal("14.0 in", Report(host, "Format_Rout_Data/BoardOutlineRouts/TotalPathLength"))
+                       Dim density As CMST_Hole_Density = Rule(Of CMST_Hole_Density)(host)
+                       Assert.Equal("15.00 Holes / sq in", density.txtHD.Text)
+                       Assert.Equal("OK", density.DFMStatus)
+
+                       ' One pair 0.0065 in apart (error), one 0.012 in (warning).
+                       NextRule(host)
+                       Assert.Equal("Hole Spacing", RuleShown(host))
+                       Assert.Equal("15.00 Holes / sq in", Report(host, "Hole_Density/Density"))
+                       Assert.Equal(1, Sent(host, "HoleSpacing, 2, 100.0, 0.020"))
+                       Assert.Equal("1 Errors", q.lblErrors.Text)
+                       Assert.Equal("1 Warnings", q.lblWarnings.Text)
+
+                       NextRule(host)
+                       Assert.Equal("Intersecting Holes", RuleShown(host))
+                       Assert.Equal("1 Errors", q.lblErrors.Text)
+                   End Using
+               End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub CopperRulesCheckClearancesAndWidths()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim host As HostWindow = StartQuote(dialogs)
+                       Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
+
+                       ' A 0.040 in hole without copper on top; the void is filled with a pad 0.001 in larger.
+                       StepTo(host, "Drill Voids")
+                       Assert.True(dialogs.SeenText("Drill Voids were found in your design.  Do you want to automatically fill the voids?"))
+                       Assert.Equal(1, Sent(host, "InsertElements, "))
+                       Assert.StartsWith("Pad, True, 0.041, ", File.ReadAllLines(q.TempDirectory & "\CopperVoidPads.txt")(0))
+                       Assert.Equal("OK", Rule(Of CMST_Drill_Voids)(host).DFMStatus)
+
+                       ' Findings come back alike for the outer and the inner layers' request, so each counts twice.
+                       NextRule(host)
+                       Assert.Equal("Minimum Annular Ring", RuleShown(host))
+                       Assert.Equal("2 Errors", q.lblErrors.Text)
+
+                       NextRule(host)
+                       Assert.Equal("Minimum Drill Clearance", RuleShown(host))
+                       Assert.Equal("2", Report(host, "Minimum_Annular_Ring/Error_Count"))
+                       Assert.Equal("2 Errors", q.lblErrors.Text)
+                       Assert.Equal("0.005 in", Rule(Of CMST_Minimum_Drill_Clearance)(host).lblCD.Text)
+
+                       NextRule(host)
+                       Assert.Equal("Minimum Edge Clearance", RuleShown(host))
+                       Assert.Equal("2", Report(host, "Minimum_Drill_Clearance/Error_Count"))
+                       Assert.Equal(1, Sent(host, "MinimumEdgeClearance, 1, 0.00995, 6, 9"))
+                       Assert.Equal("2 Errors", q.lblErrors.Text)
+
+                       NextRule(host)
+                       Assert.Equal("Minimum Trace Width", RuleShown(host))
+                       Assert.Equal("2", Report(host, "Minimum_Edge_Clearance/Error_Count"))
+                       Assert.Equal("Error", Rule(Of CMST_Minimum_Trace_Width)(host).DFMStatus)
+                       Dim strTraceErrors As String = q.lblErrors.Text
+
+                       NextRule(host)
+                       Assert.Equal("Minimum Spacing", RuleShown(host))
+                       Assert.Equal(strTraceErrors, Report(host, "Minimum_Trace_Width/Error_Count") & " Errors")
+                       Assert.Equal("0.0035 in", Report(host, "Minimum_Trace_Width/MinimumTraceWidthByLayer/MTWByLayer[LayerName='TopCopper']/MinimumTraceWidth"))
+                       Assert.Equal("Error", Rule(Of CMST_Minimum_Spacing)(host).DFMStatus)
+                       Dim strSpacingErrors As String = q.lblErrors.Text
+
+                       NextRule(host)
+                       Assert.Equal(strSpacingErrors, Report(host, "Minimum_Spacing/Error_Count") & " Errors")
+                       Assert.Equal("0.003 in", Report(host, "Minimum_Spacing/MinimumSpacingByLayer/MSByLayer[LayerName='TopCopper']/MinimumSpacing"))
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SilkscreenAndMaskRulesWarn()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim host As HostWindow = StartQuote(dialogs)
+                       Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
+
+                       ' Silkscreen findings are warnings; Next stays open (StopOnSilkScreenWarnings = No).
+                       StepTo(host, "Minimum Character Thickness")
+                       Assert.Equal(1, Sent(host, "MinimumTraceWidth, 0.005, 0.006, 4"))
+                       Assert.Equal("0 Errors", q.lblErrors.Text)
+                       Assert.Equal("2 Warnings", q.lblWarnings.Text)
+                       Assert.Equal("Warning", Rule(Of CMST_Minimum_Character_Thickness)(host).DFMStatus)
+                       Assert.True(q.btnNext.Enabled)
+
+                       NextRule(host)
+                       Assert.Equal("Minimum Character Spacing", RuleShown(host))
+                       Assert.Equal("1 Warnings", q.lblWarnings.Text)
+                       Assert.True(q.btnNext.Enabled)
+
+                       ' The top mask's web is 0.0035 in wide.
+                       NextRule(host)
+                       Assert.Equal("Minimum Web", RuleShown(host))
+                       Dim web As CMST_Minimum_Web = Rule(Of CMST_Minimum_Web)(host)
+                       Assert.Equal("3 Warnings", q.lblWarnings.Text)
+                       Assert.Equal("TopSolderMask", web.lblLayerName.Text)
+                       Assert.True(q.btnNext.Enabled)
+
+                       NextRule(host)
+                       Assert.Equal("3", Report(host, "Minimum_Web/Warning_Count"))
+                       Assert.Equal(2, Node(host, "Minimum Web").ImageIndex)
                    End Using
                End Sub)
     End Sub
