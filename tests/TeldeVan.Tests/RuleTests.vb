@@ -43,10 +43,10 @@ Public Class RuleTests
             End Sub
     End Sub
 
-    ''' <summary>A replies folder: the sample replies with the files of data/rules/&lt;name&gt; over them.</summary>
-    Private Shared Function Replies(ByVal strName As String) As String
+    ''' <summary>A replies folder: the sample replies with the files of the data/rules folders over them, in order.</summary>
+    Private Shared Function Replies(ByVal ParamArray astrNames As String()) As String
         Dim strFolder As String = Path.Combine(Path.GetTempPath(), "replies-" & Guid.NewGuid().ToString("N"))
-        For Each strSource As String In {Program.SampleReplies, DataFolder(strName)}
+        For Each strSource As String In {Program.SampleReplies}.Concat(astrNames.Select(AddressOf DataFolder))
             For Each strFile As String In Directory.GetFiles(strSource, "*", SearchOption.AllDirectories)
                 Dim strTarget As String = Path.Combine(strFolder, strFile.Substring(strSource.Length + 1))
                 Directory.CreateDirectory(Path.GetDirectoryName(strTarget))
@@ -377,6 +377,61 @@ Public Class RuleTests
                        NextRule(host)
                        Assert.Equal("3", Report(host, "Minimum_Web/Warning_Count"))
                        Assert.Equal(2, Node(host, "Minimum Web").ImageIndex)
+                   End Using
+               End Sub)
+    End Sub
+
+
+    <Fact>
+    Public Sub SecondRepliesFolderGivesOtherResults()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       ' A 15 x 12 in board whose outline layer is empty at first.
+                       Dim host As HostWindow = StartQuote(dialogs, Replies("other", "outline-none"))
+                       Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
+
+                       StepTo(host, "Board Dimensions")
+                       Assert.Equal("15.000 in", Rule(Of CMST_Board_Dimensions)(host).txtXMaximumMyBoard.Text)
+                       Assert.Equal("180.0 sq in", Rule(Of CMST_Board_Dimensions)(host).txtXYMaximumMyBoard.Text)
+
+                       ' No outline: one error, its marker at the origin, and no ignoring it.
+                       NextRule(host)
+                       Assert.Equal("Outline Is Unbroken Path", RuleShown(host))
+                       Dim outline As CMST_Outline_Is_Unbroken_Path = Rule(Of CMST_Outline_Is_Unbroken_Path)(host)
+                       Assert.Equal("Error", outline.DFMStatus)
+                       Assert.Equal("1 Errors", q.lblErrors.Text)
+                       Assert.False(q.btnIgnoreErrors.Enabled)
+                       Assert.Equal(1, Sent(host, "ShowErrors, True, ErrorMarkers.txt"))
+                       Assert.Equal("1, Position, 0.000000, 0.000000", File.ReadAllLines(q.TempDirectory & "\ErrorMarkers.txt")(1))
+
+                       ' The outline is drawn in the host and checked again.
+                       host.RepliesDirectory = DataFolder("other")
+                       outline.btnReCheck.PerformClick()
+                       Assert.Equal("OK", outline.DFMStatus)
+                       Assert.True(q.btnNext.Enabled)
+
+                       ' Every layer lies well inside the larger outline.
+                       NextRule(host)
+                       Assert.Equal("Align Copper Layers", RuleShown(host))
+                       Assert.Equal("OK", Rule(Of CMST_Align_Copper_Layers)(host).DFMStatus)
+
+                       StepTo(host, "Only Drill Tools On Drill Layers")
+                       Assert.Equal("OK", Rule(Of CMST_Only_Drill_Tools_On_Drill_Layers)(host).DFMStatus)
+                       Assert.Equal("0 Errors", q.lblErrors.Text)
+
+                       ' 7280 holes on 180 sq in.
+                       StepTo(host, "Hole Density")
+                       Dim density As CMST_Hole_Density = Rule(Of CMST_Hole_Density)(host)
+                       Assert.Equal("40.44 Holes / sq in", density.txtHD.Text)
+                       Assert.Equal("Error", density.DFMStatus)
+                       Assert.False(q.btnNext.Enabled)
+                       density.btn10PercentSurchargeOK.PerformClick()
+
+                       NextRule(host)
+                       Assert.Equal("Hole Spacing", RuleShown(host))
+                       Assert.Equal("True", Report(host, "Hole_Density/SurchargeAccepted"))
+                       Assert.Equal("0 Errors", q.lblErrors.Text)
                    End Using
                End Sub)
     End Sub
