@@ -436,4 +436,77 @@ Public Class RuleTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The test rules of vendor "Test", chosen in SmartDFM.cfg (the Welcome screen offers four
+    ''' vendors) and read offline from the installed rule sets. Each panel sends its request when its
+    ''' button is pressed and lists the reply. The panels report no status, so Next stays disabled
+    ''' on them and the test selects their tree nodes.
+    ''' </summary>
+    <Fact>
+    Public Sub TestVendorRulesListTheHostsReplies()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Directory.CreateDirectory(Program.DataDirectory)
+                   File.WriteAllLines(Path.Combine(Program.DataDirectory, "SmartDFM.cfg"), {
+                       "TeldeVan EZPCBQuote Configuration File", "EZPCBQuote Version = 1.0.0.0", "",
+                       "Start, Application Settings",
+                       "strTempDirectory = ", "strDFMBinFilesDirectory = ", "strDFMRulesDirectory = ",
+                       "strMyQuoteFilesDirectory = ", "strMyBinFilesDirectory = ",
+                       "strReportDirectory = " & Program.DataDirectory, "StopAfterXErrors = 5000",
+                       "tsmiQuote_WorkOffline = Checked", "SelectedVendorName = Test", "SelectedDFMRuleSetName = Standard",
+                       "End, Application Settings"})
+                   Using dialogs As New Dialogs
+                       Dim host As HostWindow = StartQuote(dialogs)
+                       Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
+
+                       Assert.Equal("Get F10 Layer Names", RuleShown(host))
+                       Dim names As TEST_Get_F10_Layer_Names = Rule(Of TEST_Get_F10_Layer_Names)(host)
+                       names.btnGetF10LayerNames.PerformClick()
+                       Assert.Equal("12, PlatedInternalRouts, RPI, Positive, Paint", names.lstGetF10LayerNames.Items.Cast(Of String)().Last())
+
+                       q.btnNext.PerformClick()
+                       Assert.Equal("Get Dimensions", RuleShown(host))
+                       Dim dimensions As TEST_Get_Dimensions = Rule(Of TEST_Get_Dimensions)(host)
+                       dimensions.btnGetDimensions.PerformClick()
+                       Assert.Equal(1, Sent(host, "GetDimensions, All, All, Centerline, False"))
+                       Assert.Equal("1, 0.0000, 0.0000, 4.0000, 3.0000", dimensions.lstDFMResults.Items(0))
+
+                       q.tvDFM.SelectedNode = Node(host, "Select Elements Delimited By")
+                       Rule(Of TEST_Select_Elements_Delimited_By)(host).btnSelectElements.PerformClick()
+                       Assert.Equal(1, Sent(host, "SelectElementsDelimitedBy, 1, False, Any, False, 2"))
+
+                       q.tvDFM.SelectedNode = Node(host, "Traces To Polygon")
+                       Dim traces As TEST_Traces_To_Polygon = Rule(Of TEST_Traces_To_Polygon)(host)
+                       traces.txtBoardOutlineLayerNumber.Text = "1"
+                       traces.btnConvert.PerformClick()
+                       Assert.Equal(1, Sent(host, "TracesToPolygon, 1"))
+
+                       q.tvDFM.SelectedNode = Node(host, "Geometry Rules")
+                       Dim geometry As TEST_Geometry_Rules = Rule(Of TEST_Geometry_Rules)(host)
+                       geometry.btnPerformTest.PerformClick()
+                       Assert.Equal(1, Sent(host, "MinimumTraceWidth, 0.008, 1"))
+                       Assert.Equal(3, geometry.lstDFMResults.Items.Count)
+                       Assert.True(File.Exists(q.TempDirectory & "\TempMarkers.txt"))
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>The Select Specs page names a one-sided board without mask "1LayerCopperOnTopWithoutMask".</summary>
+    <Fact>
+    Public Sub OneLayerBoardWithoutMaskHasOnlyTopCopperToIdentify()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim host As HostWindow = StartQuote(dialogs)
+                       Rule(Of PUCM_Select_Specs)(host).opt1LayerCopperOnTopWithoutMask.Checked = True
+
+                       StepTo(host, "Identify Layers")
+                       Assert.Equal("1LayerCopperOnTopWithoutMask", Report(host, "Select_Specs/SelectedSpec"))
+                       Dim rows As List(Of String) = Program.Find(Of Label)(Rule(Of LOST_Identify_Layers)(host).pnlBottom).Select(Function(lbl) lbl.Text).ToList()
+                       Assert.Contains("Top Copper", rows)
+                       Assert.DoesNotContain("Bottom Copper", rows)
+                   End Using
+               End Sub)
+    End Sub
+
 End Class
