@@ -1,6 +1,3 @@
-Imports System.Security.Cryptography
-Imports System.Xml
-
 ''' <summary>
 ''' J4: the DFM rule checks, run from the rule tree after Start the way a user steps through them
 ''' (Next, Ignore Errors, the rules' own buttons), on the host stand-in's sample replies of a 4-layer
@@ -75,8 +72,7 @@ Public Class RuleTests
 
     ''' <summary>
     ''' Presses Next until the rule shows, as a user does: errors are ignored, Identify Layers is
-    ''' filled by Auto Load and the inner layers picked by hand, Format Rout Data's warnings are
-    ''' accepted.
+    ''' filled by Auto Load and Set, Format Rout Data's warnings are accepted.
     ''' </summary>
     Private Shared Sub StepTo(ByVal host As HostWindow, ByVal strRule As String)
         Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
@@ -113,14 +109,14 @@ Public Class RuleTests
     End Sub
 
     ''' <summary>Reads the form report as the program does: TempDirectory\EZPCBQuoteForms.xmz, decrypted with its passphrase.</summary>
-    Private Shared Function FormReport(ByVal host As HostWindow) As XmlDocument
-        Dim rijndael As New RijndaelManaged()
-        Dim deriveBytes As New Rfc2898DeriveBytes("YOUR-ENCRYPTION-PASSPHRASE", New Byte() {0, 0, 0, 0, 0, 0, 0, 0})
+    Private Shared Function FormReport(ByVal host As HostWindow) As Xml.XmlDocument
+        Dim rijndael As New Security.Cryptography.RijndaelManaged()
+        Dim deriveBytes As New Security.Cryptography.Rfc2898DeriveBytes("YOUR-ENCRYPTION-PASSPHRASE", New Byte() {0, 0, 0, 0, 0, 0, 0, 0})
         rijndael.Key = deriveBytes.GetBytes(rijndael.LegalKeySizes(0).MinSize \ 8)
         rijndael.IV = deriveBytes.GetBytes(rijndael.LegalBlockSizes(0).MinSize \ 8)
-        Dim doc As New XmlDocument
+        Dim doc As New Xml.XmlDocument
         Using fs As New FileStream(host.EZPCBQuote.TempDirectory & "\EZPCBQuoteForms.xmz", FileMode.Open, FileAccess.Read),
-              cs As New CryptoStream(fs, rijndael.CreateDecryptor(), CryptoStreamMode.Read),
+              cs As New Security.Cryptography.CryptoStream(fs, rijndael.CreateDecryptor(), Security.Cryptography.CryptoStreamMode.Read),
               sr As New StreamReader(cs, System.Text.Encoding.UTF8)
             doc.LoadXml(sr.ReadToEnd().Trim().Trim(ChrW(0)))
         End Using
@@ -128,7 +124,7 @@ Public Class RuleTests
     End Function
 
     Private Shared Function Report(ByVal host As HostWindow, ByVal strPath As String) As String
-        Dim xn As XmlNode = FormReport(host).SelectSingleNode("/PCBData/DFMRules/" & strPath)
+        Dim xn As Xml.XmlNode = FormReport(host).SelectSingleNode("/PCBData/DFMRules/" & strPath)
         Return If(xn Is Nothing, Nothing, xn.InnerText)
     End Function
 
