@@ -1,8 +1,9 @@
 ' Stand-in for the host PCB CAM viewer that loads the EZPCBQuote plug-in; the viewer itself is not
 ' available here. It does the host's part and no more: it creates EZPCBQuote, docks it in a window,
 ' calls Initialize once the control has loaded, and answers every DoDFM request synchronously with
-' DFMDone("Yes", request, reply). The reply is the text of <replies>\<command>.txt, where the command
-' is the request's text before its first comma; a missing file is an empty reply. Requests that name
+' DFMDone("Yes", request, reply). The reply is the text of <replies>\<command>.<first argument>.txt or
+' else <replies>\<command>.txt, where the command is the request's text before its first comma and
+' the first argument the text up to the next comma; a missing file is an empty reply. Requests that name
 ' a file the host must write (SaveBinFile, ExportGeometryFile, CreateBitmapFile) get a copy of
 ' <replies>\files\<command><extension>, or an empty file or a blank bitmap. DFMCancel closes the
 ' window. Each request and the first line of its reply are printed to standard output.
@@ -61,7 +62,10 @@ Public Class HostWindow
 
         WriteRequestedFile(strCommand, astrFields)
         Dim strReply As String = ""
-        Dim strReplyFileName As String = Path.Combine(RepliesDirectory, strCommand & ".txt")
+        ' A request whose first argument needs its own answer (GetDimensions of one layer or of All)
+        ' finds it in <command>.<argument>.txt.
+        Dim strReplyFileName As String = Path.Combine(RepliesDirectory, strCommand & If(astrFields.Length > 1, "." & astrFields(1).Trim, "") & ".txt")
+        If Not File.Exists(strReplyFileName) Then strReplyFileName = Path.Combine(RepliesDirectory, strCommand & ".txt")
         If File.Exists(strReplyFileName) Then
             strReply = File.ReadAllText(strReplyFileName)
             Console.WriteLine("< " & strReply.Split(ControlChars.Lf)(0).TrimEnd())

@@ -14,31 +14,10 @@ Public Class RuleTests
         dialogs.Answer = Function(frm, strText) If(strText.Contains("delete the offending elements") OrElse strText.Contains("abandon the DFM checks"),
                                                    DialogResult.No, Dialogs.DefaultAnswer(frm))
         Dim host As HostWindow = Program.Start("", strReplies)
-        AnswerAllLayerDimensions(host)
         host.EZPCBQuote.btnStart.PerformClick()
         Assert.True(UI.WaitFor(Function() RuleShown(host) <> ""), "Start showed no rule")
         Return host
     End Function
-
-    ''' <summary>
-    ''' Align Copper/Remaining Layers ask for the outline's extents ("GetDimensions, &lt;BOL&gt;, ...":
-    ''' one line, as Board Dimensions wants it) and then for every layer's ("GetDimensions, All,
-    ''' ..."). The host stand-in answers per command, so the request after the outline's is
-    ''' answered from data/rules/align, as the host would answer it.
-    ''' </summary>
-    Private Shared Sub AnswerAllLayerDimensions(ByVal host As HostWindow)
-        Dim strOwnFolder As String = Nothing
-        AddHandler host.EZPCBQuote.DoDFM_Event,
-            Sub(sender As Object, e As TeldeVan.Forms.EZPCBQuote.DoDFMEventArgs)
-                If strOwnFolder IsNot Nothing Then
-                    host.RepliesDirectory = strOwnFolder
-                    strOwnFolder = Nothing
-                ElseIf e.DFMRule.StartsWith("GetDimensions, 1, All, Centerline") AndAlso RuleShown(host).StartsWith("Align") Then
-                    strOwnFolder = host.RepliesDirectory
-                    host.RepliesDirectory = DataFolder("align")
-                End If
-            End Sub
-    End Sub
 
     ''' <summary>A replies folder: the sample replies with the files of the data/rules folders over them, in order.</summary>
     Private Shared Function Replies(ByVal ParamArray astrNames As String()) As String
