@@ -470,7 +470,7 @@ Public Class AMUS_General_PCB_Info
                     ' Single-sided specs put the first mask process on the copper side and "None"
                     ' on the other. All other specs mask both sides. The mask combos are locked
                     ' either way.
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
 
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = False
@@ -478,7 +478,7 @@ Public Class AMUS_General_PCB_Info
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
 
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
 
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
@@ -536,7 +536,7 @@ Public Class AMUS_General_PCB_Info
 
                 Select Case specName
 
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
 
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = False
@@ -544,7 +544,7 @@ Public Class AMUS_General_PCB_Info
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
 
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
 
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False

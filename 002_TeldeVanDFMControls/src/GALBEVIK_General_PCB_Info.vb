@@ -495,14 +495,14 @@ Public Class GALBEVIK_General_PCB_Info
                 cboSelectCopperWeight.Enabled = False
 
                 Select Case strStackup
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         ' Index 1 is the first solder mask process, because "None" sits at index
                         ' 0.
                         cboSolderMaskTop.SelectedIndex = 1 'Default, cannot be changed.
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None" 'Default, cannot be changed.
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None" 'Default, cannot be changed.
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedIndex = 1 'Default, cannot be changed.
@@ -580,12 +580,12 @@ Public Class GALBEVIK_General_PCB_Info
                 End If
 
                 Select Case strStackup
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         cboSolderMaskTop.SelectedIndex = 1 'Default, cannot be changed.
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None" 'Default, cannot be changed.
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None" 'Default, cannot be changed.
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedIndex = 1 'Default, cannot be changed.

@@ -431,7 +431,7 @@ Public Class LOCM_General_PCB_Info
                 cboSelectCopperWeight.Enabled = False
 
                 Select Case strSelectedSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         ' Index 1 is the first solder mask process, after None. This needs at
                         ' least one entry in SolderMaskProcesses. On single-sided specs the side
                         ' without copper is forced to None.
@@ -439,7 +439,7 @@ Public Class LOCM_General_PCB_Info
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedIndex = 1
@@ -494,12 +494,12 @@ Public Class LOCM_General_PCB_Info
                 End If
 
                 Select Case strSelectedSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedIndex = 1

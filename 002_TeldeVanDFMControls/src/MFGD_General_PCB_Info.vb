@@ -486,7 +486,7 @@ Public Class MFGD_General_PCB_Info
                 cboSelectCopperWeight.SelectedIndex = 0
                 cboSelectCopperWeight.Enabled = False
                 Select Case strSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
 
                         ' Index 1 is the first entry of SolderMaskProcesses, after "None".
                         ' Example: with SolderMaskProcesses {"Green"} the list is "None", "Green"
@@ -497,7 +497,7 @@ Public Class MFGD_General_PCB_Info
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
 
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
 
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
@@ -573,14 +573,14 @@ Public Class MFGD_General_PCB_Info
 
 
                 Select Case strSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
 
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
 
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
 
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False

@@ -379,7 +379,7 @@ Public Class PCCM_General_PCB_Info
                 Me.cboSelectCopperWeight.SelectedIndex = 0
                 Me.cboSelectCopperWeight.Enabled = False
                 Select Case strSelectedSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         ' Index 1 is the first solder mask process after "None".
                         ' SolderMaskProcesses must hold at least one entry or this throws.
                         Me.cboSolderMaskTop.SelectedIndex = 1
@@ -387,7 +387,7 @@ Public Class PCCM_General_PCB_Info
                         Me.cboSolderMaskBottom.SelectedItem = "None"
                         Me.cboSolderMaskBottom.Enabled = False
 
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         Me.cboSolderMaskTop.SelectedItem = "None"
                         Me.cboSolderMaskTop.Enabled = False
                         Me.cboSolderMaskBottom.SelectedIndex = 1
@@ -434,12 +434,12 @@ Public Class PCCM_General_PCB_Info
                 End If
 
                 Select Case strSelectedSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         Me.cboSolderMaskTop.SelectedIndex = 1
                         Me.cboSolderMaskTop.Enabled = False
                         Me.cboSolderMaskBottom.SelectedItem = "None"
                         Me.cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         Me.cboSolderMaskTop.SelectedItem = "None"
                         Me.cboSolderMaskTop.Enabled = False
                         Me.cboSolderMaskBottom.SelectedIndex = 1

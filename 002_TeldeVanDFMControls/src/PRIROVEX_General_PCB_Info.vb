@@ -435,14 +435,14 @@ Public Class PRIROVEX_General_PCB_Info
 
                 'Copper Layers Rules for Silk Screen and Solder Mask
                 Select Case strLC
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         ' Index 1 is the first entry from SolderMaskProcesses, because "None" sits
                         ' at index 0.
                         Me.cboSolderMaskTop.SelectedIndex = 1
                         Me.cboSolderMaskTop.Enabled = False
                         Me.cboSolderMaskBottom.SelectedItem = "None"
                         Me.cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         Me.cboSolderMaskTop.SelectedItem = "None"
                         Me.cboSolderMaskTop.Enabled = False
                         Me.cboSolderMaskBottom.SelectedIndex = 1
@@ -492,12 +492,12 @@ Public Class PRIROVEX_General_PCB_Info
 
                 'Copper Layers Rules for Silk Screen and Solder Mask
                 Select Case strLC
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         Me.cboSolderMaskTop.SelectedIndex = 1
                         Me.cboSolderMaskTop.Enabled = False
                         Me.cboSolderMaskBottom.SelectedItem = "None"
                         Me.cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         Me.cboSolderMaskTop.SelectedItem = "None"
                         Me.cboSolderMaskTop.Enabled = False
                         Me.cboSolderMaskBottom.SelectedIndex = 1

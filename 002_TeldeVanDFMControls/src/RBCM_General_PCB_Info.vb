@@ -309,14 +309,14 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
                 ' One-sided specs get mask only on the copper side and "None" on the other. Every
                 ' other spec masks both sides.
                 Select Case strSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         ' Index 1 is the first solder mask process, so SolderMaskProcesses needs
                         ' at least one entry here and in the matching branches below.
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedIndex = 1
@@ -404,12 +404,12 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
                 cboSelectCopperWeight_InnerLayers.Enabled = True
 
                 Select Case strSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = True
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = True
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = True
                         cboSolderMaskBottom.SelectedIndex = 1

@@ -405,7 +405,7 @@ Public Class SOLTAVIK_General_PCB_Info
                 cboSelectCopperWeight.Enabled = False
 
                 Select Case StrSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         ' Index 1 is the first entry of SolderMaskProcesses, because "None" is at
                         ' 0. For example, {"Green"} gives the items {"None", "Green"}, and index 1
                         ' selects "Green".
@@ -413,7 +413,7 @@ Public Class SOLTAVIK_General_PCB_Info
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedIndex = 1
@@ -451,12 +451,12 @@ Public Class SOLTAVIK_General_PCB_Info
 
                 Select Case StrSpec
 
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedIndex = 1

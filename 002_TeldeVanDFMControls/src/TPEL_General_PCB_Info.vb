@@ -284,14 +284,14 @@ Public Class TPEL_General_PCB_Info
                 cboSelectCopperWeight_InnerLayers.Enabled = True
                 '----------------------------------------------------------------------------
                 Select Case strSelectedSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         ' Index 1 is the first SolderMaskProcesses entry, since "None" sits at 0.
                         ' This needs at least one solder mask process.
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         ' Bottom-only boards get no top mask and the choice is locked under
                         ' Standard. Under Advanced the same defaults apply but stay editable.
                         cboSolderMaskTop.SelectedItem = "None"
@@ -377,12 +377,12 @@ Public Class TPEL_General_PCB_Info
                 cboSelectCopperWeight_InnerLayers.Enabled = True
                 'Get Types of solder mask on top and bottom
                 Select Case strSelectedSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = True
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = True
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = True
                         cboSolderMaskBottom.SelectedIndex = 1

@@ -396,7 +396,7 @@ Public Class VACM_General_PCB_Info
                 cboSelectCopperWeight.SelectedIndex = 0
                 cboSelectCopperWeight.Enabled = False
                 Select Case strSelectedSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         ' Index 1 is the first solder mask process after "None".
                         ' SolderMaskProcesses must hold at least one entry or this index is out of
                         ' range.
@@ -404,7 +404,7 @@ Public Class VACM_General_PCB_Info
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedIndex = 1
@@ -457,12 +457,12 @@ Public Class VACM_General_PCB_Info
                 End If
 
                 Select Case strSelectedSpec
-                    Case "1LayerCopperOnTop", "1LayerCopperOnTopWithMask"
+                    Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         cboSolderMaskTop.SelectedIndex = 1
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
                         cboSolderMaskBottom.Enabled = False
-                    Case "1LayerCopperOnBottom", "1LayerCopperOnBottomWithMask"
+                    Case "1LayerCopperOnBottomWithoutMask", "1LayerCopperOnBottomWithMask"
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedIndex = 1
