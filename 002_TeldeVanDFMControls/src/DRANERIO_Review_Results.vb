@@ -110,6 +110,9 @@ Public Class DRANERIO_Review_Results
     '---------------------------- LoadDFMControlFromFormReport
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
         ' Handlers must be attached only once. A second AddHandler would make each click and
         ' change run twice.
         If blnMeLoadedAlready = False Then

@@ -140,6 +140,9 @@ Partial Public Class GALBEVIK_Review_Results
     End Sub
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
 
         ' Populate Me form controls from form control value string
         '  Called every time the DFM Form is loaded.

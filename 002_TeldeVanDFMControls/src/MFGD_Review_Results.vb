@@ -91,6 +91,9 @@ Public Class MFGD_Review_Results
     End Sub
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
         ' Handlers are added only on the first load. Adding them again on a rerun would run each
         ' handler more than once per event.
         If blnMeLoadedAlready Then

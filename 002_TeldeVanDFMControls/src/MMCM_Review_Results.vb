@@ -83,6 +83,9 @@ Public Class MMCM_Review_Results
 
     End Sub
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
         ' The guard keeps the handlers from being attached twice, which would run each click
         ' handler twice.
         If Not blnMeLoadedAlready Then

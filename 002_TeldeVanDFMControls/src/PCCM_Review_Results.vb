@@ -140,6 +140,9 @@ Public Class PCCM_Review_Results
 
 #Region "LoadDFMControlFromFormReport Function"
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
         ' Guards against adding the handlers again, which would make every click and check change
         ' run twice.
         If blnMeLoadedAlready = False Then

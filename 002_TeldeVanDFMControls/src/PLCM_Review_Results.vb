@@ -109,6 +109,9 @@ Public Class PLCM_Review_Results
     End Sub
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
         ' Handlers are attached only once. A second call would attach them again, and each event
         ' would then run twice.
         If blnMeLoadedAlready = False Then

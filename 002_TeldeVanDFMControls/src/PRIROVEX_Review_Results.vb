@@ -99,6 +99,9 @@ Public Class PRIROVEX_Review_Results
     End Sub
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
         ' Called each time the report is loaded; the flag keeps handlers and the default choice
         ' from being set again.
         If blnMeLoadedAlready = False Then

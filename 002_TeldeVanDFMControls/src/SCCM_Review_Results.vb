@@ -113,6 +113,9 @@ Public Class SCCM_Review_Results
     End Sub
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
 
         ' Handlers are added only once; a second add would make each event run twice.
         If blnMeLoadedAlready = False Then

@@ -104,6 +104,9 @@ Public Class SOLTAVIK_Review_Results
     End Sub
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
         ''strControlText is unused in this module
         If blnMeLoadedAlready = False Then
  

@@ -98,6 +98,9 @@ Public Class TWCM_Review_Results
     End Sub
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
 
         'If the form reports that the control was already created, do not reload it 
         If blnMeLoadedAlready Then

@@ -112,6 +112,9 @@ Public Class VACM_Review_Results
 #Region "Required Subs and Functions"
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
+        ' The host reads ErrorQty right after this load, before StartDFMStep runs PerformCheck.
+        CreateRulesWithStatusCollections()
+        ErrorQty = cstrRulesWithStatus_Error.Count
 
         ' Handlers are attached only once, because every AddHandler adds another subscription and
         ' one OK click would then run btnButton_Click several times.
