@@ -412,7 +412,7 @@ Partial Public Class EZPCBQuote
                                 UC.EZPCBQuoteFileName = m_QuoteFileName
                         End Select
 
-                        If strUCName = "Request_Quote" Then
+                        If strUCName = "Request_Quote" OrElse strUCName = "Request_Quote_2" Then
                             UC.RuleSetID = SelectedDFMRuleSet.RuleSetID
                             UC.EZPCBQuoteFileName = m_QuoteFileName
                             UC.StartDFMStep(Me.AutoOrManual, Me.strStopAfter, DFMRule.Rule)

@@ -676,9 +676,9 @@ Public Class CYSALIX_Request_Quote
             ' "C:\Jobs\1042.ezj".
             strBinFileName = strBinFileName & "\" & MyWebJobData.JobNumber.ToString & ".ezj"
             Dim strMsg As String = ""
-            ' Vendor users always upload. TeldeVan users move the file into the locked-files
+            ' TeldeVan users always upload. Vendor users move the file into the locked-files
             ' folder, or upload it when no such folder exists. Any other category does nothing.
-            If MyWebUserData.UserCatagory = TeldeVan.Comm.WebComm.WebServices.UserType.VendorUser Then
+            If MyWebUserData.UserCatagory = TeldeVan.Comm.WebComm.WebServices.UserType.TeldeVanUser Then
                 ' Try to Upload .BIN file
                 Try
                     Dim frmParent As New Form
@@ -688,13 +688,13 @@ Public Class CYSALIX_Request_Quote
                     strMsg = "Job details successfully submitted to TeldeVan."
                     MessageBox.Show(strMsg, "Job Details OK", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     SetEZPCBQuoteProperty("JobNumber", MyWebJobData.JobNumber.ToString)
-                    SetEZPCBQuoteProperty("ShowQuoteWindow", "")
+                    SetEZPCBQuoteProperty("ShowQuoteWindow", strQuoteParametersFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try
                 Exit Sub
             End If
-            If MyWebUserData.UserCatagory = TeldeVan.Comm.WebComm.WebServices.UserType.TeldeVanUser Then
+            If MyWebUserData.UserCatagory = TeldeVan.Comm.WebComm.WebServices.UserType.VendorUser Then
                 ' The folder is asked for only while no path is stored. An OK choice is saved
                 ' through SetEZPCBQuoteProperty for later runs. Cancel leaves the path empty, so
                 ' Directory.Exists fails below and the file is uploaded instead.

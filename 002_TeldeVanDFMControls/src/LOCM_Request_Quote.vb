@@ -157,11 +157,11 @@ Public Class LOCM_Request_Quote
                     cstrDFMResults.Clear()
                 End If
                 ' The old collection is cleared, then replaced by the one ReadDFMResultsFile
-                ' returns. Item(0) is taken as the user ID.
+                ' returns. Item(0) is the DFM version info and Item(1) the user ID.
                 cstrDFMResults = ReadDFMResultsFile(strReturnedFromVMEZQ)
 
-                If cstrDFMResults.Count > 0 Then
-                    lblEZPCBQuoteUserID.Text = cstrDFMResults.Item(0).Trim
+                If cstrDFMResults.Count > 1 Then
+                    lblEZPCBQuoteUserID.Text = cstrDFMResults.Item(1).Trim
                     ' "???" marks a missing ID. BuildMyWebUserData tests the same literal, so the
                     ' two checks must match.
                     If lblEZPCBQuoteUserID.Text = "???" Then
@@ -919,7 +919,7 @@ Public Class LOCM_Request_Quote
                     strMessage = "Job details successfully submitted to TeldeVan."
                     'Update EZPCBQuote with the JobNumber
                     SetEZPCBQuoteProperty("JobNumber", MyWebJobData.JobNumber.ToString)
-                    SetEZPCBQuoteProperty("ShowQuoteWindow", "")
+                    SetEZPCBQuoteProperty("ShowQuoteWindow", strQuoteParametersFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try

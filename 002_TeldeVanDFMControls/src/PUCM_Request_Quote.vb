@@ -110,10 +110,11 @@ Public Class PUCM_Request_Quote
         Me.AutoOrManual = strAutoOrManual
         Me.StopAfter = strStopAfter
         Me.DFMTitle = strDFMTitle
-        ' The form report is loaded only the first time, so returning to the step does not
-        ' overwrite what the user has typed.
+        ' The form report is loaded and the handlers are added only the first time, so returning
+        ' to the step neither overwrites what the user has typed nor doubles each click.
         If Me.blnMeLoadedAlready = False Then
             Me.LoadDFMControlFromFormReport("")
+            Me.AddEventHandlers()
             Me.blnMeLoadedAlready = True
         End If
         Me.PerformCheck()
@@ -123,8 +124,6 @@ Public Class PUCM_Request_Quote
     ''' version, defaults the job name, and rebuilds the quote parameters file.
     ''' </summary>
     Private Sub PerformCheck()
-        Me.AddEventHandlers()
-
         ' Set initial values.
         Select Case Me.UploadJobToTeldeVan
             Case "Checked"
@@ -1057,7 +1056,7 @@ Public Class PUCM_Request_Quote
 
                     ' Load the Quote request into a Web Browser interface control in a 
                     ' floating MDI child form for User viewing.
-                    Me.SetEZPCBQuoteProperty("ShowQuoteWindow", "")
+                    Me.SetEZPCBQuoteProperty("ShowQuoteWindow", strQuoteParametersFileName)
 
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)

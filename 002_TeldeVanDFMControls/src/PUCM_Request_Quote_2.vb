@@ -145,8 +145,8 @@ Public Class PUCM_Request_Quote_2
     End Sub
 
     ''' <summary>
-    ''' The form report is read only on the first start, so entering the step again keeps what the
-    ''' user typed.
+    ''' The form report is read and the handlers are added only on the first start, so entering the
+    ''' step again keeps what the user typed and does not double each click.
     ''' </summary>
     Public Overrides Sub StartDFMStep(ByVal strAutoOrManual As String, ByVal strStopAfter As String, ByVal strDFMTitle As String)
 
@@ -156,6 +156,7 @@ Public Class PUCM_Request_Quote_2
 
         If blnMeLoadedAlready = False Then
             LoadDFMControlFromFormReport("")
+            AddEventHandlers()
             blnMeLoadedAlready = True
         End If
 
@@ -164,8 +165,6 @@ Public Class PUCM_Request_Quote_2
 
     End Sub
     Private Sub PerformCheck()
-        AddEventHandlers()
-
         ' CheckState.ToString gives "Checked", "Unchecked" or "Indeterminate". Anything but the
         ' first two, including an unset property, checks the box.
         Select Case UploadJobToTeldeVan
@@ -1020,7 +1019,7 @@ Public Class PUCM_Request_Quote_2
                     MessageBox.Show(strUploadMessage, "Job Details OK", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
                     SetEZPCBQuoteProperty("JobNumber", MyWebJobData.JobNumber.ToString)
-                    SetEZPCBQuoteProperty("ShowQuoteWindow", "")
+                    SetEZPCBQuoteProperty("ShowQuoteWindow", strQuoteParametersFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try

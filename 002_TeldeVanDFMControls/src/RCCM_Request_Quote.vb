@@ -900,7 +900,7 @@ Public Class RCCM_Request_Quote
                     ' These run only after the upload returns without an exception, so a failed
                     ' upload does not open the quote window.
                     SetEZPCBQuoteProperty("JobNumber", MyWebJobData.JobNumber.ToString)
-                    SetEZPCBQuoteProperty("ShowQuoteWindow", "")
+                    SetEZPCBQuoteProperty("ShowQuoteWindow", strQuoteParametersFileName)
                     Refresh()
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
