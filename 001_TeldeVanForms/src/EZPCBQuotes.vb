@@ -119,8 +119,9 @@ Partial Public Class EZPCBQuote
                     Case "GetUserID"
                         If Not cstrDFMResults.Count = 0 Then cstrDFMResults.Clear()
                         cstrDFMResults = ReadDFMResultsFile(strReturnedFromVMEZQ)
-                        If Not cstrDFMResults.Count = 0 Then
-                            strMyUserID = cstrDFMResults(0).Trim
+                        ' Line 0 is the DFM version info and line 1 the user ID, as the rule controls read it.
+                        If cstrDFMResults.Count > 1 Then
+                            strMyUserID = cstrDFMResults(1).Trim
                         End If
                     Case "GetDongleLockingCode"
                         If Not cstrDFMResults.Count = 0 Then cstrDFMResults.Clear()
