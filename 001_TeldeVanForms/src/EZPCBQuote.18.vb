@@ -65,12 +65,8 @@ Partial Public Class EZPCBQuote
                 swWriteToFile.WriteLine("AutoCorrectDrillVoids = " & AutoCorrectDrillVoids)
                 swWriteToFile.WriteLine("AutomaticallyMaximizeQuoteWindow = " & AutomaticallyMaximizeQuoteWindow)
                 swWriteToFile.WriteLine("LastLoadedEZPCBQuoteFileName = " & LastLoadedEZPCBQuoteFileName)
-                ' This renames the in-memory SelectedPCBVendor too, not just the saved line, so
-                ' the rest of the session sees the replacement name.
-                If SelectedPCBVendor.Name = "TouchPad" Then
-                    SelectedPCBVendor.Name = "RalneRio"
-                End If
-                swWriteToFile.WriteLine("SelectedVendorName = " & SelectedPCBVendor.Name)
+                ' TouchPad is saved as RalneRio; only the saved line changes, the selected vendor keeps its name.
+                swWriteToFile.WriteLine("SelectedVendorName = " & If(SelectedPCBVendor.Name = "TouchPad", "RalneRio", SelectedPCBVendor.Name))
                 swWriteToFile.WriteLine("SelectedDFMRuleSetName = " & SelectedDFMRuleSet.RuleSetName)
                 swWriteToFile.WriteLine("strLayerReviewLocation = " & strLayerReviewLocation)
                 swWriteToFile.WriteLine("strQuoteBrowserLocation = " & strQuoteBrowserLocation)
