@@ -165,6 +165,32 @@ Public Class QuoteFileTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub CloseSavesANamedQuoteWithoutAskingWhenAutoSaveIsOn()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Dim strQuote As String = Path.Combine(Program.DataDirectory, "MyQuoteFiles", "AutoSaved.ezq")
+                   Using dialogs As New Dialogs
+                       dialogs.Answer = SettingsTests.UserDoes(Of Setup_Options)(Sub(dlg)
+                                                                                    dlg.chkAutoSaveEZPCBQuoteFile.Checked = True
+                                                                                    dlg.OK_Button.PerformClick()
+                                                                                End Sub, FileDialogAnswer(strQuote))
+                       Dim host As HostWindow = Program.Start()
+                       host.EZPCBQuote.tsmiSetup_Options.PerformClick()
+                       StartQuoteOnSavablePage(host.EZPCBQuote)
+                       host.EZPCBQuote.tsmiQuote_SaveAs.PerformClick()
+                       host.EZPCBQuote.btnBack.PerformClick()
+                       UI.Pump()
+                       File.SetLastWriteTime(strQuote, Date.Now.AddDays(-1))
+
+                       host.Close()
+                       Assert.True(host.IsDisposed)
+                       Assert.False(dialogs.SeenText("Save Changes?"))
+                       Assert.True(File.GetLastWriteTime(strQuote) > Date.Now.AddHours(-1))
+                   End Using
+               End Sub)
+    End Sub
+
     ''' <summary>J23: SaveEZQFile, ComputeHC and CursorPosition as the host calls them.</summary>
     <Fact>
     Public Sub HostCallsSaveEZQFileComputeHCAndCursorPosition()
