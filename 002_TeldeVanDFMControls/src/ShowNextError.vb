@@ -93,7 +93,7 @@ Public Class ShowNextError
 
     ''' <summary>
     ''' Writes the markers from intStartIndex to intEndIndex, both inclusive and zero-based, to
-    ''' TempDirectory + strMarkerFileName. Returns "OK" on success, or shows a message box and
+    ''' TempDirectory\strMarkerFileName. Returns "OK" on success, or shows a message box and
     ''' returns "Error".
     ''' </summary>
     Friend Function CreateErrorMarkerFile(ByVal cstrErrorMarkers As Collection(Of String), _
@@ -101,20 +101,20 @@ Public Class ShowNextError
                                           ByVal intEndIndex As Integer, _
                                           ByVal strMarkerFileName As String) As String
         Try
-            ' The folder and file name are joined with no separator added, so TempDirectory must
-            ' already end in one. An existing file is overwritten.
-            Dim srErrorMarkers As New System.IO.StreamWriter(TempDirectory + strMarkerFileName)
+            ' The folder and file name are joined with a separator, since TempDirectory ends in
+            ' none. An existing file is overwritten.
+            Dim srErrorMarkers As New System.IO.StreamWriter(TempDirectory & "\" & strMarkerFileName)
             ' The header count is the size of the whole collection, not of the range written. With
             ' 12 markers and a range of 3 to 5, it still reads "12 Error Markers".
             srErrorMarkers.WriteLine(cstrErrorMarkers.Count & " Error Markers created on " & Now().ToShortDateString & ", " & Now.ToShortTimeString)
             For intLoop = intStartIndex To intEndIndex
                 strNext = cstrErrorMarkers.Item(intLoop)
-                ' Each marker is a comma-separated line whose third field is its type. A marker
+                ' Each marker is a "|"-separated line whose third field is its type. A marker
                 ' with fewer than three fields throws, and the catch below handles it.
-                astrNextParts = strNext.Split(","c)
+                astrNextParts = strNext.Split("|"c)
                 Select Case astrNextParts(2).Trim
-                    ' The first field is dropped and the rest are trimmed. For example, "7, A,
-                    ' Position, 10, 20" is written as "A, Position, 10, 20".
+                    ' The first field is dropped and the rest are trimmed. For example, "7| A|
+                    ' Position| 10| 20" is written as "A, Position, 10, 20".
                     Case "Position"
 
                         strNext = (astrNextParts(1).Trim & ", " & astrNextParts(2).Trim & ", " & astrNextParts(3).Trim & ", " & astrNextParts(4).Trim)

@@ -69,6 +69,10 @@ Public Class ShowNextError_MinimumEdgeClearance
         AddHandler chkShowWarnings.CheckStateChanged, AddressOf chkCB_CheckStateChanged
     End Sub
 
+    Private Sub ShowNextError_MinimumEdgeClearance_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        AddEventHandlers()
+    End Sub
+
     Private Sub chkCB_CheckStateChanged(ByVal sender As System.Object, ByVal ea As System.EventArgs)
         ' Throws if the sender is not a CheckBox; only the two show boxes are wired to this
         ' handler.

@@ -20,7 +20,18 @@ Public Class ShowNextError_MinimumSpacing
     Dim m_clrErrors As Color = Color.FromArgb(255, 128, 128)
     Dim m_clrWarnings As Color = Color.FromArgb(255, 255, 128)
 
-    Private strSelectedCostType As String = ""
+    ''' <summary>
+    ''' The cost tier chosen on this panel. It is the base SelectedCostType, which
+    ''' frmShowNextError reads for the counts it shows.
+    ''' </summary>
+    Private Property strSelectedCostType() As String
+        Get
+            Return SelectedCostType
+        End Get
+        Set(ByVal value As String)
+            SelectedCostType = value
+        End Set
+    End Property
 
     Friend Overrides Sub UpdateLabels(ByVal strLabelDetails As String)
 

@@ -24,7 +24,19 @@ Public Class ShowNextError_MinimumTraceWidth
     'Member variables to track user inputs
     Dim strErrorsOrWarningsOrBoth As String = ""
     Dim strErrorMarkerFileName As String = "\" & "ErrorMarkers.txt"
-    Dim strSelectedCostType As String = ""
+
+    ''' <summary>
+    ''' The cost tier chosen on this panel. It is the base SelectedCostType, which
+    ''' frmShowNextError reads for the counts it shows.
+    ''' </summary>
+    Private Property strSelectedCostType() As String
+        Get
+            Return SelectedCostType
+        End Get
+        Set(ByVal value As String)
+            SelectedCostType = value
+        End Set
+    End Property
 
     'Color Palette
     Dim m_clrZeroErrorsOrWarnings As Color = Color.FromArgb(128, 255, 128)

@@ -1179,15 +1179,16 @@ Public Class frmShowNextError
                                         m_StartIndex = 1
                                         m_EndIndex = ErrorCount + WarningCount
                                     Else
-                                        ' For warnings only, m_StartIndex is the last error, so
+                                        ' For warnings only, the range starts at the first
+                                        ' warning. A number below it is set to the last error, so
                                         ' the increment below lands on the first warning. Example:
-                                        ' 4 errors and 3 warnings give a range of 4 to 7; from 0
-                                        ' the number is raised to 4 and then shows 5, i.e. "1 of 3
-                                        ' Warnings".
-                                        m_StartIndex = ErrorCount
+                                        ' 4 errors and 3 warnings give a range of 5 to 7; from 0
+                                        ' the number is set to 4 and then shows 5, i.e. "1 of 3
+                                        ' Warnings", and 7 is followed by 5.
+                                        m_StartIndex = ErrorCount + 1
                                         m_EndIndex = ErrorCount + WarningCount
                                         If intErrorNumber < m_StartIndex Then
-                                            intErrorNumber = m_StartIndex
+                                            intErrorNumber = ErrorCount
                                         End If
                                     End If
                                 End If
@@ -1220,10 +1221,10 @@ Public Class frmShowNextError
                                         m_StartIndex = 1
                                         m_EndIndex = ErrorCount + WarningCount
                                     Else
-                                        m_StartIndex = ErrorCount
+                                        m_StartIndex = ErrorCount + 1
                                         m_EndIndex = ErrorCount + WarningCount
                                         If intErrorNumber < m_StartIndex Then
-                                            intErrorNumber = m_StartIndex
+                                            intErrorNumber = ErrorCount
                                         End If
                                     End If
                                 End If
@@ -1253,10 +1254,10 @@ Public Class frmShowNextError
                                         m_StartIndex = 1
                                         m_EndIndex = ErrorCount + WarningCount
                                     Else
-                                        m_StartIndex = ErrorCount
+                                        m_StartIndex = ErrorCount + 1
                                         m_EndIndex = ErrorCount + WarningCount
                                         If intErrorNumber < m_StartIndex Then
-                                            intErrorNumber = m_StartIndex
+                                            intErrorNumber = ErrorCount
                                         End If
                                     End If
                                 End If
@@ -1285,10 +1286,10 @@ Public Class frmShowNextError
                                         m_StartIndex = 1
                                         m_EndIndex = ErrorCount + WarningCount
                                     Else
-                                        m_StartIndex = ErrorCount
+                                        m_StartIndex = ErrorCount + 1
                                         m_EndIndex = ErrorCount + WarningCount
                                         If intErrorNumber < m_StartIndex Then
-                                            intErrorNumber = m_StartIndex
+                                            intErrorNumber = ErrorCount
                                         End If
                                     End If
                                 End If
