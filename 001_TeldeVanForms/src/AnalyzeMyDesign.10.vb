@@ -1075,6 +1075,10 @@ Partial Public Class AnalyzeMyDesign
                 EvaluateResults = intStatus
                 Exit Function
 
+            ' Nothing is measured for Convert Rout To Drill, so it passes.
+            Case "Convert Rout To Drill"
+                blnDFMRuleFinished = True
+
                 'Align Remaining Layers
             Case "Align Remaining Layers"
                 'Update the report XML section for this test

@@ -118,7 +118,7 @@ Partial Public Class AnalyzeMyDesign
                                         m_MinimumCharacterThickness_Error = Xml_SecondLevelNode.InnerText
 
                                     Case "MinimumCharacterThickness_Warning"
-                                        m_MinimumCharacterSpacing_Warning = Xml_SecondLevelNode.InnerText
+                                        m_MinimumCharacterThickness_Warning = Xml_SecondLevelNode.InnerText
 
                                     Case "MinimumCharacterSpacing_Error"
                                         m_MinimumCharacterSpacing_Error = Xml_SecondLevelNode.InnerText
@@ -239,7 +239,7 @@ Partial Public Class AnalyzeMyDesign
             UC.MinimumDrillClearance_Inner = m_MinimumDrillClearance_Inner
             UC.MinimumDrillPad_Inner = m_MinimumDrillPad_Inner
             UC.MinimumCharacterThickness_Error = m_MinimumCharacterThickness_Error
-            UC.MinimumCharacterThickness_Warning = m_MinimumCharacterSpacing_Warning
+            UC.MinimumCharacterThickness_Warning = m_MinimumCharacterThickness_Warning
             UC.MinimumCharacterSpacing_Error = m_MinimumCharacterSpacing_Error
             UC.MinimumCharacterSpacing_Warning = m_MinimumCharacterSpacing_Warning
             UC.MinimumWebStraights_Warning = m_MinimumWebStraights_Warning

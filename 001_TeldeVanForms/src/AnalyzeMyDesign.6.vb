@@ -310,7 +310,9 @@ Partial Class AnalyzeMyDesign
             Case "Align Copper Layers"
 
                 WF_DFMResults("", "GetDimensions, All, All, Full, True")
-            Case "Align Remaining Layers"
+            ' Convert Rout To Drill changes the data rather than measuring it, so there is nothing to
+            ' collect for it.
+            Case "Align Remaining Layers", "Convert Rout To Drill"
 
                 blnDFMRuleFinished = True
             Case "Minimum Trace Width"

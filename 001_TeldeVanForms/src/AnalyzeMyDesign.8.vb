@@ -1581,8 +1581,8 @@ Partial Public Class AnalyzeMyDesign
                 End If
                 blnDFMRuleFinished = True
 
-            Case "Align Remaining Layers" ' ################################################################################################################################
-                ' Nothing is written for this rule; it is only marked finished. Minimum Web,
+            Case "Align Remaining Layers", "Convert Rout To Drill" ' ################################################################################################
+                ' Nothing is written for these rules; they are only marked finished. Minimum Web,
                 ' Minimum Character Thickness and Minimum Character Spacing below do the same.
                 blnDFMRuleFinished = True
 
