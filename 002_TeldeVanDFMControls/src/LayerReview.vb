@@ -219,7 +219,9 @@ Public Class LayerReview
 
   Private Sub tmrReviewDelay_Tick(ByVal sender As Object, ByVal ea As System.EventArgs)
     intTimeDelay = GetTimerInterval()
-    If intTimeDelay <> 0 Then
+    ' With the splitter at the top, its position may read -1 (the panel above has no height
+    ' left, as under Mono); that falls back to the minimum delay like 0.
+    If intTimeDelay > 0 Then
       tmrReviewDelay.Interval = GetTimerInterval()
     Else
       tmrReviewDelay.Interval = intMinimumTimeDelay
