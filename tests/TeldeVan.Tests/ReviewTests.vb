@@ -1,9 +1,10 @@
 Imports System.Reflection
 
 ''' <summary>
-''' J5–J8: reviewing the errors one by one, the DFM Analyzer and Layer Review. The replies in
-''' data/review are a 4-layer board whose inner layers are the last two, with hole-spacing
-''' findings; a test lays the files of one of its subfolders over them for the rule it looks at.
+''' J5–J8: reviewing the errors one by one, the DFM review, the DFM Analyzer and Layer Review.
+''' The DFM review runs on the host stand-in's sample replies. The replies in data/review are a
+''' 4-layer board whose inner layers are the last two, with findings for the analyzer; a test lays
+''' the files of one of its subfolders over them for the rule it looks at.
 ''' </summary>
 Public Class ReviewTests
 
@@ -189,6 +190,83 @@ Public Class ReviewTests
                    End Using
                End Sub)
     End Sub
+
+    ''' <summary>
+    ''' J6: on the sample board, Next from the last rule runs the DFM review of every checked rule;
+    ''' its page marks each rule, the form report keeps status and counts, and Review DFM Results
+    ''' shows the outcome and reruns the first rule in error.
+    ''' </summary>
+    <Fact>
+    Public Sub RunDFMReviewChecksEveryRuleAndReviewDFMResultsShowsTheOutcome()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim reviewed As New Dictionary(Of String, Integer)
+                       ' Elements outside the outline are kept: the stand-in host hands them back on
+                       ' every check. The review's own page is read while its message shows.
+                       dialogs.Answer = Function(frm, strText)
+                                            If strText.Contains("delete the offending elements") Then Return DialogResult.No
+                                            If strText.StartsWith("DFM Review Completed") Then
+                                                For Each tn As TreeNode In Program.Find(Of CMST_Run_DFM_Review)(Application.OpenForms.OfType(Of HostWindow)().Single()).Single().tvDFMRulesToVerify.Nodes
+                                                    reviewed(tn.Name) = tn.ImageIndex
+                                                Next
+                                            End If
+                                            Return Dialogs.DefaultAnswer(frm)
+                                        End Function
+                       Dim host As HostWindow = Program.Start()
+                       Dim quote As EZPCBQuote = host.EZPCBQuote
+                       quote.btnStart.PerformClick()
+                       For intStep As Integer = 1 To 40
+                           If quote.lblDFMTitle.Text = "Review DFM Results" Then Exit For
+                           If Not quote.btnNext.Enabled Then
+                               Select Case quote.lblDFMTitle.Text
+                                   Case "Identify Layers"
+                                       ' Auto Load, then Set from the layer shown in the viewer for the inner layers.
+                                       Dim identify As LOST_Identify_Layers = Program.Find(Of LOST_Identify_Layers)(host).Single()
+                                       identify.btnAutoLoadByLayerType.PerformClick()
+                                       identify.optVisibleInVMEZ.PerformClick()
+                                       For Each chk As CheckBox In identify.pnlBottom.Controls.OfType(Of CheckBox)().Where(Function(c) Not c.Checked).ToList()
+                                           DirectCast(identify.pnlBottom.Controls("btnSet" & chk.Name.Substring(3)), Button).PerformClick()
+                                       Next
+                                   Case "Format Rout Data"
+                                       Program.Find(Of CMST_Format_Rout_Data)(host).Single().btnAcceptResults.PerformClick()
+                                   Case Else
+                                       quote.btnIgnoreErrors.PerformClick()
+                               End Select
+                           End If
+                           Assert.True(quote.btnNext.Enabled, quote.lblDFMTitle.Text & " did not let the quote go on")
+                           quote.btnNext.PerformClick()
+                       Next
+                       Assert.True(dialogs.SeenText("One or more errors were encountered during the DFM Review process."))
+                       ' 0 OK, 2 Warning, 3 Error, as each rule's own check found it.
+                       Assert.Equal(24, reviewed.Count)
+                       Assert.Equal({0, 3, 2}, {reviewed("Board Dimensions"), reviewed("Minimum Trace Width"), reviewed("Minimum Character Thickness")})
+
+                       Dim report As Xml.XmlDocument = FormReport(host)
+                       Dim traceWidth As Xml.XmlNode = report.SelectSingleNode("/PCBData/DFMRules/Run_DFM_Review/DFM_Rule[Name='Minimum_Trace_Width']")
+                       Assert.Equal({"Error", "2", "0"}, {"Status", "ErrorQty", "WarningQty"}.Select(Function(s) traceWidth(s).InnerText))
+
+                       Dim results As CMST_Review_DFM_Results = Program.Find(Of CMST_Review_DFM_Results)(host).Single()
+                       Assert.Equal("The DFM Review Found Errors", results.lblReviewDFMResults_Details.Text)
+                       results.btnRerunDFMCheck.PerformClick()
+                       Assert.Equal(report.SelectSingleNode("/PCBData/DFMRules/Run_DFM_Review/DFM_Rule[Status='Error']/Name").InnerText.Replace("_", " "), quote.lblDFMTitle.Text)
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>Reads the form report as the program does: TempDirectory\EZPCBQuoteForms.xmz, decrypted with its passphrase.</summary>
+    Private Shared Function FormReport(ByVal host As HostWindow) As Xml.XmlDocument
+        Dim rijndael As New Security.Cryptography.RijndaelManaged()
+        Dim deriveBytes As New Security.Cryptography.Rfc2898DeriveBytes("YOUR-ENCRYPTION-PASSPHRASE", New Byte(7) {})
+        rijndael.Key = deriveBytes.GetBytes(rijndael.LegalKeySizes(0).MinSize \ 8)
+        rijndael.IV = deriveBytes.GetBytes(rijndael.LegalBlockSizes(0).MinSize \ 8)
+        Dim doc As New Xml.XmlDocument
+        Using cs As New Security.Cryptography.CryptoStream(File.OpenRead(host.EZPCBQuote.TempDirectory & "\EZPCBQuoteForms.xmz"), rijndael.CreateDecryptor(), Security.Cryptography.CryptoStreamMode.Read),
+              sr As New StreamReader(cs)
+            doc.LoadXml(sr.ReadToEnd().Trim().Trim(ChrW(0)))
+        End Using
+        Return doc
+    End Function
 
     ''' <summary>
     ''' J7: the analyzer checks the design against the rule set and marks every rule in its tree;
