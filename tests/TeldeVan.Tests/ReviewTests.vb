@@ -269,7 +269,8 @@ Public Class ReviewTests
     End Function
 
     ''' <summary>
-    ''' J7: the analyzer checks the design against the rule set and marks every rule in its tree;
+    ''' J7: the analyzer checks the design against the rule set, marks every rule in its tree and
+    ''' writes the statuses to the form report;
     ''' Run Selected Rule opens that rule's page, where Ignore Errors lets the quote go on; Generate
     ''' Reports, Send, Get a Quote and Start New Job each reach their dialog or step.
     ''' </summary>
@@ -312,6 +313,7 @@ Public Class ReviewTests
                        Assert.Equal(0, images(7))
                        Assert.Equal(3, images(12))
                        Assert.DoesNotContain(1, images)
+                       Assert.Equal("Error", FormReport(host).SelectSingleNode("/PCBData/AnalyzeMyDesign/DFMResults/DFMRuleSet[Name='Standard']/DFMRule[Name='Hole Spacing']/Status").InnerText)
                        Assert.Equal({"Hole Spacing", "2 Errors", "3 Warnings"}, {quote.lblDFMTitle.Text, quote.lblErrors.Text, quote.lblWarnings.Text})
                        Assert.False(quote.btnNext.Enabled)
                        quote.btnIgnoreErrors.PerformClick()
