@@ -298,6 +298,36 @@ Partial Public Class AnalyzeMyDesign
 #End Region
 #Region "Functions Being Called On This User Control/Form"
     ''' <summary>
+    ''' Shows the request for quotes from the favorite PCB manufacturers with this form's quote settings.
+    ''' Its property changes reach the host through this form while it is open.
+    ''' </summary>
+    Friend Sub RequestQuoteFromMyFavoritePCBManufacturers()
+        Dim frmRequestQuote As New RequestQuoteFromFavoritePCBManufacturers
+        frmRequestQuote.VMEZ_VersionNumber = m_VMEZ_VersionNumber
+        frmRequestQuote.EZPCBQuoteFileName = m_EZPCBQuoteFileName
+        frmRequestQuote.XMZFormFileName = m_strXMZFormName
+        frmRequestQuote.ExcelXMLParametersFileName = m_ExcelXMLParametersFilename
+        frmRequestQuote.ActiveDFMRuleName = m_ActiveDFMRuleName
+        frmRequestQuote.DataDirectory = m_DataDirectory
+        frmRequestQuote.QuoteDirectory = m_QuoteDirectory
+        frmRequestQuote.RuleSetID = m_RuleSetID
+        frmRequestQuote.EZPCBQuoteUserID = m_EZPCBQuoteUserID
+        frmRequestQuote.MyQuoteReturnEmailAddresses = m_MyQuoteReturnEmailAddresses
+        frmRequestQuote.FavoritePCBManufacturerIDs = m_FavoritePCBManufacturerIDs
+        frmRequestQuote.RFQDefaultBoardQty_0 = m_RFQDefaultBoardQty_0
+        frmRequestQuote.RFQDefaultBoardQty_1 = m_RFQDefaultBoardQty_1
+        frmRequestQuote.RFQDefaultDelivery_0 = m_RFQDefaultDelivery_0
+        frmRequestQuote.RFQDefaultDelivery_1 = m_RFQDefaultDelivery_1
+        frmRequestQuote.ReturnQuoteVia = m_ReturnQuoteVia
+        frmRequestQuote.QuoteBrowser_Location = m_QuoteBrowser_Location
+        frmRequestQuote.QuoteBrowser_Size = m_QuoteBrowser_Size
+        frmRequestQuote.DontShowQuoteProcessMessage = m_DontShowQuoteProcessMessage
+        frmRequestQuote.QuoteProcessMessage_FileOptions = m_QuoteProcessMessage_FileOptions
+        AddHandler frmRequestQuote.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_RequestQuoteFromMyFavoritePCBManufacturers
+        frmRequestQuote.ShowDialog()
+        RemoveHandler frmRequestQuote.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_RequestQuoteFromMyFavoritePCBManufacturers
+    End Sub
+    ''' <summary>
     ''' Quote settings go through the form's property setters first, then the stored field is
     ''' forwarded, so the host receives the value as the setter left it.
     ''' </summary>
@@ -330,6 +360,12 @@ Partial Public Class AnalyzeMyDesign
             Case "ReturnQuoteVia"
                 ReturnQuoteVia = PropertyValue
                 SetEZPCBQuoteProperty("ReturnQuoteVia", m_ReturnQuoteVia)
+            Case "DontShowQuoteProcessMessage"
+                m_DontShowQuoteProcessMessage = PropertyValue
+                SetEZPCBQuoteProperty("DontShowQuoteProcessMessage", m_DontShowQuoteProcessMessage)
+            Case "QuoteProcessMessage_FileOptions"
+                m_QuoteProcessMessage_FileOptions = PropertyValue
+                SetEZPCBQuoteProperty("QuoteProcessMessage_FileOptions", m_QuoteProcessMessage_FileOptions)
             Case "JobNumber", "JobName", "SaveMasterBinFile", "SaveTempBinFile"
                 SetEZPCBQuoteProperty(PropertyToSet, PropertyValue)
             Case "StartNewJob"

@@ -240,7 +240,7 @@ Partial Public Class AnalyzeMyDesign
     Private m_RFQDefaultDelivery_0 As String = ""
     Private m_RFQDefaultDelivery_1 As String = ""
     Private m_ReturnQuoteVia As String = ""
-    Private m_DontShowQuoteProcessMessage As String = ""
+    Private m_DontShowQuoteProcessMessage As String = "False"
     Private m_QuoteProcessMessage_FileOptions As String = ""
     Private m_PrintedReportStyle As String = ""
     Private m_QuoteBrowser_Location As String = ""

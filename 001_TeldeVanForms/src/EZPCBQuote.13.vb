@@ -66,7 +66,10 @@ Partial Public Class EZPCBQuote
             Case "AssignNewJobNumber"
                 Dim objDFMUserControl As New DFMUserControl
                 objDFMUserControl = CType(sender, DFMUserControl)
-                AssignNewJobNumber(objDFMUserControl, strPropertyValue)
+                ' The fuller AssignNewJobNumber also stores the quote parameters; the page gets the
+                ' job number it writes into its quote parameters file.
+                AssignNewJobNumber(strPropertyValue)
+                objDFMUserControl.JobNumber = JobNumber
             Case "JobNumber"
                 JobNumber = strPropertyValue
             Case "JobName"

@@ -121,9 +121,11 @@ Partial Public Class EZPCBQuote
 
             Case "GetAQuote"
                 Select Case SelectedPCBVendor.ID
-                    ' This vendor skips the review dialog and selects the Request Quote node
-                    ' instead. No job number is assigned, and settings are not saved.
+                    ' This vendor skips the review dialog: quotes are requested from the favorite
+                    ' PCB manufacturers, and the Request Quote node is selected. No job number is
+                    ' assigned here, and settings are not saved.
                     Case "300"
+                        CType(sender, AnalyzeMyDesign).RequestQuoteFromMyFavoritePCBManufacturers()
 
                         For Each tnDFM As TreeNode In tvDFM.Nodes
                             If tnDFM.Nodes.Count > 0 Then
@@ -188,6 +190,7 @@ Partial Public Class EZPCBQuote
 
                 Select Case SelectedPCBVendor.ID
                     Case "300"
+                        objAnalyzeMyDesignSender.RequestQuoteFromMyFavoritePCBManufacturers()
 
                         For Each tnDFM As TreeNode In tvDFM.Nodes
                             If tnDFM.Nodes.Count > 0 Then
@@ -290,6 +293,9 @@ Partial Public Class EZPCBQuote
             Case "ReturnQuoteVia"
                 m_ReturnQuoteVia = strPropertyValue
                 SaveConfigFile(strSavedSettingsFileName, False)
+            Case "DontShowQuoteProcessMessage", "QuoteProcessMessage_FileOptions"
+                ' AnalyzeMyDesign keeps these for the quote requests made while it is open; no
+                ' setting of this control holds them.
 
             Case "JobNumber"
                 JobNumber = strPropertyValue

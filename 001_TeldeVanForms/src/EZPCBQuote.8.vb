@@ -338,16 +338,21 @@ Partial Public Class EZPCBQuote
             sqlCMD.CommandText &= " WHERE LockingCode = @LockingCode"
             sqlCMD.Parameters.AddWithValue("@LockingCode", If(strCAMMasterID, ""))
 
-            sqlDR = sqlCMD.ExecuteReader
+            Try
+                sqlDR = sqlCMD.ExecuteReader
 
-            ' Only whether a matching row exists matters; no column is read.
-            If sqlDR.HasRows = False Then
-                'We found nothing
-                If sqlDR IsNot Nothing Then sqlDR.Close()
-                If sqlCNN IsNot Nothing Then sqlCNN.Close()
-                Return "Invalid Locking Code"
+                ' Only whether a matching row exists matters; no column is read.
+                If sqlDR.HasRows = False Then
+                    'We found nothing
+                    If sqlDR IsNot Nothing Then sqlDR.Close()
+                    If sqlCNN IsNot Nothing Then sqlCNN.Close()
+                    Return "Invalid Locking Code"
 
-            End If
+                End If
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+                Return "Exeption During SQL Connection"
+            End Try
             '<<<<<<<<<<<<<<<<<<<<<<<< WE ARE NOW READY TO ALTER THE CONTENTS OF THE FILE >>>>>>>>>>>>>>>>>>>>>>>>>
 
             Dim strMasterBinFile As String = ""

@@ -1,6 +1,8 @@
 ' Stand-in for the maker's SOAP client TeldeVan.Comm.WebComm.WebServices (not available here).
 ' It does the service's work locally, in the folder that the setting TELDEVAN_COMM_DIR names
-' (default: LocalAppData\TeldeVan\CommStandIn): job numbers, job data, the event log.
+' (default: LocalAppData\TeldeVan\CommStandIn): job numbers, job data, the event log. Like the
+' service, it also enters each new job with its keys in dbo.Jobs of the MyPCBQuote catalog (the SQL
+' stand-in), where the plug-in then stores the job's password.
 ' IsVendorLockCode checks a lock code, so like a licence server it always answers False.
 Namespace WebComm
 
@@ -113,6 +115,22 @@ Namespace WebComm
             add("SymmetricKey", Convert.ToBase64String(JobData.SymmetricKey))
             add("SymmetricIV", Convert.ToBase64String(JobData.SymmetricIV))
             doc.Save(Path.Combine(DataDirectory, intJobNumber.ToString & ".job.xml"))
+
+            Dim builder As New SqlClient.SqlConnectionStringBuilder With {.DataSource = "sql.quoteserver.example", .InitialCatalog = "MyPCBQuote", .UserID = "service", .Password = "service"}
+            ' A folder started afresh numbers its jobs again from the start: its job replaces the old row.
+            Using cn As New SqlClient.SqlConnection(builder.ConnectionString),
+                  del As New SqlClient.SqlCommand("DELETE FROM dbo.Jobs WHERE JobNumber = @JobNumber", cn),
+                  cmd As New SqlClient.SqlCommand("INSERT INTO dbo.Jobs (JobNumber, SymKey, SymIV, SymKeyLen, SymIVLen) VALUES (@JobNumber, @SymKey, @SymIV, @SymKeyLen, @SymIVLen)", cn)
+                cmd.Parameters.AddWithValue("@JobNumber", intJobNumber)
+                cmd.Parameters.AddWithValue("@SymKey", Convert.ToBase64String(JobData.SymmetricKey))
+                cmd.Parameters.AddWithValue("@SymIV", Convert.ToBase64String(JobData.SymmetricIV))
+                cmd.Parameters.AddWithValue("@SymKeyLen", JobData.SymmetricKey.Length)
+                cmd.Parameters.AddWithValue("@SymIVLen", JobData.SymmetricIV.Length)
+                del.Parameters.AddWithValue("@JobNumber", intJobNumber)
+                cn.Open()
+                del.ExecuteNonQuery()
+                cmd.ExecuteNonQuery()
+            End Using
             Return JobData
         End Function
 
