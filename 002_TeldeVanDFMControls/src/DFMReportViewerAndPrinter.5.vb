@@ -514,7 +514,8 @@ Partial Public Class DFMReportViewerAndPrinter
                                 Select Case xmlnodeGeneral_PCB_InfoChild.Name
                                     Case "BoardThickness"
                                         lblBoardThickness.Text = xmlnodeGeneral_PCB_InfoChild.InnerText
-                                    Case "CopperWeight"
+                                    ' Pages that give inner and outer copper apart are shown by the outer weight.
+                                    Case "CopperWeight", "CopperWeight_Outer"
                                         lblCopperWeight.Text = xmlnodeGeneral_PCB_InfoChild.InnerText
                                     Case "NumberOfBoardLayers"
                                         lblNumberOfBoardLayers.Text = xmlnodeGeneral_PCB_InfoChild.InnerText
@@ -1572,7 +1573,7 @@ Partial Public Class DFMReportViewerAndPrinter
                             intPresent = strItemLength.IndexOf(" "c)
                             strItemLength = strItemLength.Substring(0, intPresent)
                             strUnits = strTotalPathLengthBoardOutline.Substring(intPresent + 1).Trim
-                            sngSumOfLength = c2dbl(strItemLength, ciDFMRuleSetCulture)
+                            sngSumOfLength = UC.c2dbl(strItemLength, ciDFMRuleSetCulture)
 
                             strItemLength = strTotalPathLengthNonPlated
                             ' "0" is the starting value of strTotalPathLengthNonPlated and
@@ -1583,7 +1584,7 @@ Partial Public Class DFMReportViewerAndPrinter
                             If strItemLength <> "0" Then
                                 intPresent = strItemLength.IndexOf(" "c)
                                 strItemLength = strItemLength.Substring(0, intPresent)
-                                sngItemCount = c2dbl(strItemLength, ciDFMRuleSetCulture)
+                                sngItemCount = UC.c2dbl(strItemLength, ciDFMRuleSetCulture)
                                 sngSumOfLength = sngSumOfLength + sngItemCount
                             End If
                             strItemLength = strTotalPathLengthPlated
@@ -1593,7 +1594,7 @@ Partial Public Class DFMReportViewerAndPrinter
                             If strItemLength <> "0" Then
                                 intPresent = strItemLength.IndexOf(" "c)
                                 strItemLength = strItemLength.Substring(0, intPresent)
-                                sngItemCount = c2dbl(strItemLength, ciDFMRuleSetCulture)
+                                sngItemCount = UC.c2dbl(strItemLength, ciDFMRuleSetCulture)
                                 sngSumOfLength = sngSumOfLength + sngItemCount
                             End If
                             ' Worked example: "120.5 mm", "30.0 mm" and "0" give 150.5 and the
@@ -1610,19 +1611,19 @@ Partial Public Class DFMReportViewerAndPrinter
                             ' Path counts follow the same "0" rule as lengths. A group left at
                             ' its starting "0" adds nothing to the sum.
                             If strItemCount <> "0" Then
-                                sngPathCount = c2dbl(strItemCount, ciDFMRuleSetCulture)
+                                sngPathCount = UC.c2dbl(strItemCount, ciDFMRuleSetCulture)
                                 sngSumOfCount = sngSumOfCount + sngPathCount
                             End If
 
                             strItemCount = strTotalPathCountNonPlated
                             If strItemCount <> "0" Then
-                                sngPathCount = c2dbl(strItemCount, ciDFMRuleSetCulture)
+                                sngPathCount = UC.c2dbl(strItemCount, ciDFMRuleSetCulture)
                                 sngSumOfCount = sngSumOfCount + sngPathCount
                             End If
 
                             strItemCount = strTotalPathCountPlated
                             If strItemCount <> "0" Then
-                                sngPathCount = c2dbl(strItemCount, ciDFMRuleSetCulture)
+                                sngPathCount = UC.c2dbl(strItemCount, ciDFMRuleSetCulture)
                                 sngSumOfCount = sngSumOfCount + sngPathCount
                             End If
                             ' Counts are summed as Double but shown with no decimals. For

@@ -474,7 +474,7 @@ Partial Class DFMReportViewerAndPrinter
                     End If
 
                     'DFM Rules, Board Dimensions
-                    xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Board Dimensions")
+                    xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Board Dimensions")
                     ' GetDFM_RuleNode gives Nothing when the rule is absent, and the width, height
                     ' and area labels then stay empty. Values come from every DFMValues child, so
                     ' a repeated Width leaves the last one shown.
@@ -818,7 +818,7 @@ Partial Class DFMReportViewerAndPrinter
                         lblBoardOutline_hasRouteData.Parent = pnlContents
 
                         'Board Dimensions for the Layers
-                        xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Board Dimensions")
+                        xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Board Dimensions")
                         If xmlDFMRuleNode IsNot Nothing Then
                             For Each xmlDFM_RuleChildNode As System.Xml.XmlNode In xmlDFMRuleNode.ChildNodes
                                 If xmlDFM_RuleChildNode.Name = "DFMValues" Then
@@ -841,7 +841,7 @@ Partial Class DFMReportViewerAndPrinter
                         End If
 
                         'Rout information
-                        xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Format Rout Data")
+                        xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Format Rout Data")
                         If xmlDFMRuleNode IsNot Nothing Then
 
                             Dim strWarnings As String = ""
@@ -955,7 +955,7 @@ Partial Class DFMReportViewerAndPrinter
                             lblPlatedDrills_Smallest.Parent = pnlContents
 
                             'Plated Through Holes
-                            xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Only Drill Tools On Drill Layers")
+                            xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Only Drill Tools On Drill Layers")
                             If xmlDFMRuleNode IsNot Nothing Then
                                 For Each xmlDFM_RuleChildNode As System.Xml.XmlNode In xmlDFMRuleNode.ChildNodes
                                     If xmlDFM_RuleChildNode.Name = "DFMValues" Then
@@ -1012,7 +1012,7 @@ Partial Class DFMReportViewerAndPrinter
                             lblNonPlatedDrills_Smallest.Parent = pnlContents
 
                             'NonPlated Through Holes
-                            xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Only Drill Tools On Drill Layers")
+                            xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Only Drill Tools On Drill Layers")
                             If xmlDFMRuleNode IsNot Nothing Then
                                 For Each xmlDFM_RuleChildNode As System.Xml.XmlNode In xmlDFMRuleNode.ChildNodes
                                     If xmlDFM_RuleChildNode.Name = "DFMValues" Then
@@ -1076,7 +1076,7 @@ Partial Class DFMReportViewerAndPrinter
                             lblNonPlatedInternalRouts_Warnings.Parent = pnlContents
 
                             'Get NonPlatedInternalRouts Data
-                            xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Format Rout Data")
+                            xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Format Rout Data")
                             If xmlDFMRuleNode IsNot Nothing Then
 
                                 For Each xmlDFM_RuleChildNode As System.Xml.XmlNode In xmlDFMRuleNode.ChildNodes
@@ -1191,7 +1191,7 @@ Partial Class DFMReportViewerAndPrinter
                             lblPlatedInternalRouts_Warnings.Parent = pnlContents
 
                             'Get PlatedInternalRouts Data
-                            xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Format Rout Data")
+                            xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Format Rout Data")
                             If xmlDFMRuleNode IsNot Nothing Then
 
                                 For Each xmlDFM_RuleChildNode As System.Xml.XmlNode In xmlDFMRuleNode.ChildNodes
@@ -1257,7 +1257,7 @@ Partial Class DFMReportViewerAndPrinter
                         ' A layer name or value that itself contains "|" is cut at that character.
                         Dim lstMS_Label_Text As New System.Collections.ObjectModel.Collection(Of String)     'To contain LayerName | MS
 
-                        xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Minimum Trace Width")
+                        xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Minimum Trace Width")
                         If xmlDFMRuleNode IsNot Nothing Then
                             Dim blnDisplay As Boolean = False
                             For Each xmlDFM_RuleChildNode As System.Xml.XmlNode In xmlDFMRuleNode.ChildNodes
@@ -1298,7 +1298,7 @@ Partial Class DFMReportViewerAndPrinter
                         End If
 
                         'Get MinSpacing Data
-                        xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Minimum Spacing")
+                        xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Minimum Spacing")
                         If xmlDFMRuleNode IsNot Nothing Then
                             Dim blnDisplay As Boolean = False
                             For Each xmlDFM_RuleChildNode As System.Xml.XmlNode In xmlDFMRuleNode.ChildNodes
@@ -1402,7 +1402,7 @@ Partial Class DFMReportViewerAndPrinter
                     Dim intNumberOfNonPlatedTools As Integer = 0
                     Dim intTotalRows As Integer = 0
 
-                    xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Only Drill Tools On Drill Layers")
+                    xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Only Drill Tools On Drill Layers")
                     If xmlDFMRuleNode IsNot Nothing Then
                         Dim intPanelWidth As Integer = pnlContents.Width - intContentsLeft
                         Dim intColumnWidth As Integer = 60
@@ -1937,7 +1937,7 @@ Partial Class DFMReportViewerAndPrinter
                     Dim strTotalNumberOfNonPlatedInternalRoutsWarnings As String = ""
                     Dim strTotalNumberOfPlatedInternalRoutsWarnings As String = ""
 
-                    xmlDFMRuleNode = GetDFM_RuleNode(xmlHeaderInfo, "Format Rout Data")
+                    xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Format Rout Data")
                     If xmlDFMRuleNode IsNot Nothing Then 'Now look for Format Rout Data Misc Info (Default Tool Size)
 
                         ' The total row and the appended summary text below are built inside this

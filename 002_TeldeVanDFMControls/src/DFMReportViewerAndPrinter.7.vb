@@ -883,7 +883,7 @@ Partial Public Class DFMReportViewerAndPrinter
                           strRoutToolSizeUnits_Smallest = aTemp(1).Trim
 
                           Try
-                            dPathLength = c2dbl(aTemp(0).Trim, ciDFMRuleSetCulture)
+                            dPathLength = UC.c2dbl(aTemp(0).Trim, ciDFMRuleSetCulture)
                             dPathLength_Default += dPathLength
                           Catch ex As Exception
                             MessageBox.Show(ex.Message)
@@ -974,7 +974,7 @@ Partial Public Class DFMReportViewerAndPrinter
 
         ' In this layout, rule sections are found by their display name, and a missing rule leaves
         ' its fields untouched.
-        Dim BoardDimensionsNode As Xml.XmlNode = GetDFM_RuleNode(Doc, "Board Dimensions")
+        Dim BoardDimensionsNode As Xml.XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Board Dimensions")
 
         If BoardDimensionsNode IsNot Nothing Then
           If BoardDimensionsNode.HasChildNodes Then
@@ -1005,7 +1005,7 @@ Partial Public Class DFMReportViewerAndPrinter
         'MinimumTraceWidth
         If cstrMTW.Count <> 0 Then cstrMTW.Clear()
 
-        Dim MinimumTraceWidthNode As Xml.XmlNode = GetDFM_RuleNode(Doc, "Minimum Trace Width")
+        Dim MinimumTraceWidthNode As Xml.XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Minimum Trace Width")
 
         ' below block changed to only do 1 node once ( instead or 3 times if 3 layers ) TFS 1915
         If MinimumTraceWidthNode IsNot Nothing Then
@@ -1044,7 +1044,7 @@ Partial Public Class DFMReportViewerAndPrinter
         'MinimumSpacing
         If cstrMS.Count <> 0 Then cstrMS.Clear()
 
-        Dim MinimumSpacingNode As Xml.XmlNode = GetDFM_RuleNode(Doc, "Minimum Spacing")
+        Dim MinimumSpacingNode As Xml.XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Minimum Spacing")
 
         If MinimumSpacingNode IsNot Nothing Then
 
@@ -1082,7 +1082,7 @@ Partial Public Class DFMReportViewerAndPrinter
 
         End If
 
-        Dim OnlyDrillToolsOnDrillLayersNode As Xml.XmlNode = GetDFM_RuleNode(Doc, "Only Drill Tools On Drill Layers")
+        Dim OnlyDrillToolsOnDrillLayersNode As Xml.XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Only Drill Tools On Drill Layers")
 
         If OnlyDrillToolsOnDrillLayersNode IsNot Nothing Then
           If OnlyDrillToolsOnDrillLayersNode.HasChildNodes Then
@@ -1160,7 +1160,7 @@ Partial Public Class DFMReportViewerAndPrinter
         End If
 
         'FormatRoutData
-        Dim FormatRoutDataNode As Xml.XmlNode = GetDFM_RuleNode(Doc, "Format Rout Data")
+        Dim FormatRoutDataNode As Xml.XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Format Rout Data")
 
         If FormatRoutDataNode IsNot Nothing Then
 
@@ -1381,11 +1381,12 @@ Partial Public Class DFMReportViewerAndPrinter
         End If
 
 
+        ' The results are the children of AnalyzeMyDesign, DFMResults, which holds no DFM_Rule Name.
         ' Each child holds a layer Name followed by its DFMRule entries. Each entry gives one line
         ' in the form "layer | rule | status", for example "Top | Minimum Spacing | Pass".
-        Dim TopCopperImageNode2 As Xml.XmlNode = GetDFM_RuleNode(Doc, "DFM Results")
+        Dim TopCopperImageNode2 As Xml.XmlNode = XMLReportFile.GetXMLNode(Doc, "AnalyzeMyDesign, DFMResults")
 
-        If TopCopperImageNode2 IsNot Nothing Then
+        If TopCopperImageNode2 IsNot Doc.DocumentElement Then
           If TopCopperImageNode2.HasChildNodes Then
 
             Dim strResultLayerName As String = ""
