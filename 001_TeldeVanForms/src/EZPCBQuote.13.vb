@@ -270,6 +270,9 @@ Partial Public Class EZPCBQuote
             Case "PrintedReportStyle"
                 strPrintedReportStyle = strPropertyValue
                 SaveConfigFile(strSavedSettingsFileName, False)
+            Case "SaveDFMReportFile"
+                ' The report viewer of the Generate Reports page saves the report as GenerateReports does.
+                SetEZPCBQuoteProperty_EventRaised_From_GenerateReports(sender, New GenerateReports.SetEZPCBQuoteProperty_EventArgs(strPropertyToSet, strPropertyValue))
             Case "RunDFMRule"
                 lblDFMTitle.Text = strPropertyValue
                 blnRunningDFMReview = True

@@ -178,6 +178,9 @@ Partial Public Class EZPCBQuote
                     CreateTopCopperAndBoardOutlineBitmapString()
                     .TopCopperAndBoardOutlineImage = GetTopCopperAndBoardOutlineImage()
                 End With
+            Case "SaveDFMReportFile"
+                ' Saved as the viewer opened from GenerateReports saves it.
+                SetEZPCBQuoteProperty_EventRaised_From_GenerateReports(sender, New GenerateReports.SetEZPCBQuoteProperty_EventArgs(strPropertyToSet, strValueToSet))
             Case Else
                 MessageBox.Show("Additional cases need to be handled in EZPCBQuote; SetEZPCBQuoteProperty_EventRaised_From_DFMSummary;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select

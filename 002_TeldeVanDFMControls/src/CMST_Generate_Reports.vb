@@ -608,6 +608,8 @@ Public Class CMST_Generate_Reports
     End Sub
 
     Private Function GetBitmapFileNames() As Collection(Of String)
+        ' With None selected no bitmap is made, and the host and the folder are left untouched.
+        If GraphicSketchLayerNumbers = "None" Then Return New Collection(Of String)
         ' Created on first use; a creation failure is reported and the method goes on.
         Dim strBitmapFileDirectory As String = String.Concat(TempDirectory, "\Bitmap Files")
         If Not System.IO.Directory.Exists(strBitmapFileDirectory) Then
@@ -858,6 +860,8 @@ Public Class CMST_Generate_Reports
                 ' viewer.
                 PrintedReportStyle = strPropertyValue
                 SetEZPCBQuoteProperty("PrintedReportStyle", PrintedReportStyle)
+            Case "SaveDFMReportFile"
+                SetEZPCBQuoteProperty("SaveDFMReportFile", strPropertyValue)
             Case Else
                 MessageBox.Show("Additional cases need to be handled in GenerateReports; SetEZPCBQuoteProperty_EventRaised_From_AnalyzeMyDesign;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select

@@ -498,8 +498,10 @@ Public Class GenerateReports
                                     Case Is = "CopperThicknessInner", "CopperThicknessOuter"
                                         strSectionName = "General_PCB_Info"
                                         ' Inner and outer copper thickness both receive the single
-                                        ' CopperWeight value.
+                                        ' CopperWeight value; pages that give the two apart write
+                                        ' CopperWeight_Inner and CopperWeight_Outer instead.
                                         xmlChildNode.InnerText = "" : xmlChildNode.InnerText = Me.GetChildNodeInnerText(strSectionName, "CopperWeight")
+                                        If xmlChildNode.InnerText = "" Then xmlChildNode.InnerText = Me.GetChildNodeInnerText(strSectionName, "CopperWeight_" & xmlChildNode.Name.Substring(15))
 
                                     Case Is = "BoardWidth"
                                         Dim xmlNodeBoardDimensions As XmlNode = XMLReportFile.GetDFM_RuleNode(Doc, "Board Dimensions")
