@@ -1,0 +1,373 @@
+''' <summary>
+''' J9–J11: Generate Reports (the rule page and the analyzer's form), the DFM Report Viewer and
+''' Printer, and the DFM Summary, each on the form report of a run made from the start.
+''' </summary>
+Public Class ReportTests
+
+    ''' <summary>The rules run before the reports: enough for every section to find its node.</summary>
+    Private Shared ReadOnly RulesToRun As String() = {"Board Dimensions", "Minimum Trace Width", "Minimum Spacing"}
+
+    ''' <summary>J9: the Generate Reports page, its XML parameters, bitmaps and report viewer.</summary>
+    <Fact>
+    Public Sub GenerateReportsPageShowsAndPrintsTheReportOfThisRun()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim steps As New Steps(dialogs)
+                       Dim strXMLShown As String = ""
+                       steps.Add("XMLViewerAndPrinter", Sub(frm) strXMLShown = DirectCast(frm, TeldeVan.DFMControls.XMLViewerAndPrinter).txtXMLParameters.Text)
+                       Dim viewers As New List(Of TeldeVan.DFMControls.DFMReportViewerAndPrinter)
+                       Dim astrShown As String() = Nothing
+                       Dim pagesByStyle As New Dictionary(Of String, Integer)
+                       Dim bmpPage As Drawing.Bitmap = Nothing
+                       Dim blnBitmapsWritten As Boolean = False
+                       Dim strSavedFile As String = Path.Combine(Program.DataDirectory, "Report.ezq")
+                       steps.Add("DFMReportViewerAndPrinter",
+                                 Sub(frm)
+                                     Dim viewer = DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter)
+                                     viewers.Add(viewer)
+                                     If viewers.Count > 1 Then Return
+                                     astrShown = LabelTexts(viewer)
+                                     blnBitmapsWritten = viewer.BitmapFileNames.All(AddressOf File.Exists)
+                                     For Each strStyle As String In viewer.tscboReportStyle.Items
+                                         viewer.tscboReportStyle.SelectedItem = strStyle
+                                         Dim preview As Preview = Preview.Of(steps, viewer)
+                                         pagesByStyle(strStyle) = preview.Pages
+                                         If bmpPage Is Nothing Then bmpPage = preview.Page
+                                     Next
+                                     SaveAs(steps, viewer, strSavedFile)
+                                 End Sub)
+                       Dim host As HostWindow = StartAndRunRules()
+
+                       SelectRule(host, "Generate Reports")
+                       Dim page = Program.Find(Of TeldeVan.DFMControls.CMST_Generate_Reports)(host).Single()
+                       Dim strParameters As String = File.ReadAllText(Path.Combine(host.EZPCBQuote.TempDirectory, "XMLParameters.xml"))
+                       Assert.Contains("<PCBVendorName>RalneRio</PCBVendorName>", strParameters)
+                       Assert.Contains("<BoardThickness>0.062 in</BoardThickness>", strParameters)
+                       Assert.Contains("<MTWRequirement>0.004 in</MTWRequirement>", strParameters)
+                       page.btnXMLParametersFile_View.PerformClick()
+                       Assert.Contains("<PCBVendorName>RalneRio</PCBVendorName>", strXMLShown)
+
+                       ' All layers, the sample board's 11, each drawn by the host.
+                       page.optIncludeGraphicSketches_All.Checked = True
+                       host.Requests.Clear()
+                       page.btnDFMReportFile_View.PerformClick()
+                       steps.Check()
+                       Dim astrBitmaps As String() = host.Requests.Where(Function(r) r.StartsWith("CreateBitmapFile") AndAlso r.Contains("Bitmap Files")).ToArray()
+                       Assert.Equal(11, astrBitmaps.Length)
+                       Assert.Equal(11, viewers(0).BitmapFileNames.Count)
+                       Assert.True(blnBitmapsWritten)
+                       Assert.Equal("CMST_GenerateReports", viewers(0).DataSource)
+                       ' The sections show this run's form report.
+                       Assert.Contains("RalneRio", astrShown)
+                       Assert.Contains("0.062 in", astrShown)
+                       Assert.Contains("4.000 in", astrShown)
+                       Assert.Contains("1.0 oz", astrShown)
+                       ' The report's first page, then the layer images as each style places them.
+                       Assert.True(Ink(bmpPage) > 1000, "the previewed page is blank")
+                       Assert.Equal(1, pagesByStyle("Default Style"))
+                       Assert.Equal(1 + 11, pagesByStyle("Enhanced - One Image Per Page"))
+                       Assert.Equal(2, pagesByStyle("Enhanced - All Images on One Page"))
+                       ' Save As keeps the report as a quote file, as the analyzer's viewer does.
+                       Assert.False(dialogs.SeenText("Additional cases"), String.Join(vbLf, dialogs.Seen))
+                       Assert.NotEqual(AscW("<"c), File.ReadAllBytes(strSavedFile)(0))
+
+                       ' Without sketches the host is asked for no bitmap.
+                       page.optIncludeGraphicSketches_None.Checked = True
+                       host.Requests.Clear()
+                       page.btnDFMReportFile_View.PerformClick()
+                       steps.Check()
+                       Assert.Equal(2, viewers.Count)
+                       Assert.Empty(viewers(1).BitmapFileNames)
+                       Assert.DoesNotContain(host.Requests, Function(r) r.StartsWith("CreateBitmapFile") OrElse r.StartsWith("SetFrame,"))
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' J9 from the analyzer: its Generate Reports form and report viewer, then the DFM Summary
+    ''' (J11) of the analyzed run.
+    ''' </summary>
+    <Fact>
+    Public Sub AnalyzerReportsAndSummaryShowTheAnalyzedRun()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim steps As New Steps(dialogs)
+                       Dim strParameters As String = ""
+                       Dim viewer As TeldeVan.DFMControls.DFMReportViewerAndPrinter = Nothing
+                       Dim astrShown As String() = Nothing
+                       Dim summary As DFMSummary = Nothing
+                       steps.Add("AnalyzeMyDesign",
+                                 Sub(frm)
+                                     Dim analyzer = DirectCast(frm, AnalyzeMyDesign)
+                                     analyzer.btnStart.PerformClick()
+                                     Assert.True(UI.WaitFor(Function() analyzer.btnGenerateReports.Enabled), "the analysis did not finish")
+                                     analyzer.btnGenerateReports.PerformClick()
+                                 End Sub)
+                       steps.Add("GenerateReports",
+                                 Sub(frm)
+                                     Dim form = DirectCast(frm, TeldeVan.DFMControls.GenerateReports)
+                                     strParameters = File.ReadAllText(Path.Combine(form.TempDirectory, "XMLParameters.xml"))
+                                     form.btnDFMReportFile_View.PerformClick()
+                                 End Sub)
+                       steps.Add("DFMReportViewerAndPrinter",
+                                 Sub(frm)
+                                     viewer = DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter)
+                                     astrShown = LabelTexts(viewer)
+                                 End Sub)
+                       steps.Add("DFMSummary", Sub(frm) summary = ShowTabs(frm))
+                       Dim host As HostWindow = Program.Start()
+                       Program.Find(Of Welcome)(host).Single().optAnalyzeMyDesign.Checked = True
+                       RunRules(host)
+                       steps.Check()
+
+                       ' RalneRio's page writes the copper weights inner and outer apart.
+                       Assert.Contains("<CopperThicknessInner>1.0 oz</CopperThicknessInner>", strParameters)
+                       Assert.Contains("<CopperThicknessOuter>1.0 oz</CopperThicknessOuter>", strParameters)
+                       Assert.Equal("AnalyzeMyDesign", viewer.DataSource)
+                       Assert.Contains("RalneRio", astrShown)
+                       Assert.Contains("Standard Rule Set", astrShown)
+                       Assert.Contains("Board Dimensions", astrShown)
+
+                       SelectRule(host, "Review DFM Results")
+                       Program.Find(Of TeldeVan.DFMControls.CMST_Review_DFM_Results)(host).Single().btnReviewDFMReport.PerformClick()
+                       steps.Check()
+                       Assert.Equal("AnalyzeMyDesign", summary.DataSource)
+                       Assert.Contains("Board Dimensions", Program.Find(Of TreeView)(summary.ucDFMResults).Single().Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                       Assert.Contains("1.0 oz", LabelTexts(summary.ucGeneralPCBInfo))
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>J10: Tools' viewer on a report file: its sections, preview, print to the PDF queue, page setup, Save As.</summary>
+    <Fact>
+    Public Sub ReportViewerShowsPrintsAndSavesAReportFile()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim steps As New Steps(dialogs)
+                       Dim astrShown As String() = Nothing
+                       Dim preview As Preview = Nothing
+                       Dim strPrinted As String = Nothing
+                       Dim blnPageSetupShown As Boolean = False
+                       Dim strSavedFile As String = Path.Combine(Program.DataDirectory, "Report.ezq")
+                       steps.Add("Page Setup", Sub(frm) blnPageSetupShown = True)
+                       steps.Add("DFMReportViewerAndPrinter",
+                                 Sub(frm)
+                                     Dim viewer = DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter)
+                                     astrShown = LabelTexts(viewer)
+                                     viewer.tscboReportStyle.SelectedItem = "Default Style"
+                                     preview = Preview.Of(steps, viewer)
+                                     strPrinted = Print(steps, viewer)
+                                     viewer.tsmiFile_PageSetup.PerformClick()
+                                     SaveAs(steps, viewer, strSavedFile)
+                                 End Sub)
+                       ' The report file the analyzer of an earlier run wrote (EZPCBQuoteExcelQuoteParameters).
+                       Dim host As HostWindow = Program.Start(Path.Combine(Application.StartupPath, "data", "reports", "ExcelQuoteParameters.xml"))
+                       steps.Check()
+
+                       Assert.Contains("RalneRio", astrShown)
+                       Assert.Contains("HASL", astrShown)
+                       Assert.Contains("1.0 oz", astrShown)
+                       Assert.True(preview.Pages > 0)
+                       Assert.True(Ink(preview.Page) > 1000, "the previewed page is blank")
+                       Assert.StartsWith("%PDF", File.ReadAllText(strPrinted))
+                       Assert.True(blnPageSetupShown)
+                       Assert.False(dialogs.SeenText("Additional cases"), String.Join(vbLf, dialogs.Seen))
+                       Assert.True(File.Exists(strSavedFile))
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>J11: Review DFM Report on the rule tree opens the summary of this run's form report.</summary>
+    <Fact>
+    Public Sub ReviewDFMReportShowsTheSummaryOfThisRun()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim steps As New Steps(dialogs)
+                       Dim summary As DFMSummary = Nothing
+                       steps.Add("DFMSummary", Sub(frm) summary = ShowTabs(frm))
+                       Dim host As HostWindow = StartAndRunRules()
+                       SelectRule(host, "Review DFM Results")
+                       Program.Find(Of TeldeVan.DFMControls.CMST_Review_DFM_Results)(host).Single().btnReviewDFMReport.PerformClick()
+                       steps.Check()
+
+                       Assert.Equal("EZPCBQuote", summary.DataSource)
+                       Assert.Equal({"DFM Results", "General PCB Info", "Layer StackUp", "Drill Details"}, summary.tcSummary.TabPages.Cast(Of TabPage).Select(Function(tpPage) tpPage.Text))
+                       Dim astrGeneral As String() = LabelTexts(summary.ucGeneralPCBInfo)
+                       Assert.Contains("0.062 in", astrGeneral)
+                       Assert.Contains("4.000 in", astrGeneral)
+                       Assert.Contains("1.0 oz", astrGeneral)
+                       Assert.Contains("L6, TopCopper (CPU) PP", LabelTexts(summary.ucLayerStackUp))
+                       Assert.Contains("12.0 sq in", LabelTexts(summary.ucDrillDetails))
+                   End Using
+               End Sub)
+    End Sub
+
+#Region "Helpers"
+
+    ''' <summary>Starts the program and runs a few rules of the sample board from the start.</summary>
+    Private Shared Function StartAndRunRules() As HostWindow
+        Dim host As HostWindow = Program.Start()
+        RunRules(host)
+        Return host
+    End Function
+
+    ''' <summary>
+    ''' Start, Next to General PCB Info, Identify Layers by their types, then RulesToRun from the
+    ''' rule tree.
+    ''' </summary>
+    Private Shared Sub RunRules(ByVal host As HostWindow)
+        host.EZPCBQuote.btnStart.PerformClick()
+        UI.Pump()
+        host.EZPCBQuote.btnNext.PerformClick()
+        UI.Pump()
+        SelectRule(host, "Identify Layers")
+        Program.Find(Of TeldeVan.DFMControls.LOST_Identify_Layers)(host).Single().btnAutoLoadByLayerType.PerformClick()
+        For Each strRule As String In RulesToRun
+            SelectRule(host, strRule)
+        Next
+    End Sub
+
+    ''' <summary>Clicks the rule's node in the rule tree.</summary>
+    Private Shared Sub SelectRule(ByVal host As HostWindow, ByVal strRule As String)
+        Dim tvDFM As TreeView = host.EZPCBQuote.tvDFM
+        tvDFM.SelectedNode = tvDFM.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).Single(Function(n) n.Name = strRule)
+        UI.Pump()
+    End Sub
+
+    ''' <summary>Shows each tab of the summary in turn, as a user looking through it does.</summary>
+    Private Shared Function ShowTabs(ByVal frm As Form) As DFMSummary
+        Dim summary As DFMSummary = DirectCast(frm, DFMSummary)
+        For Each tpPage As TabPage In summary.tcSummary.TabPages
+            summary.tcSummary.SelectedTab = tpPage
+            UI.Pump(100)
+        Next
+        Return summary
+    End Function
+
+    Private Shared Function LabelTexts(ByVal root As Control) As String()
+        Return Program.Find(Of Label)(root).Select(Function(lbl) lbl.Text).ToArray()
+    End Function
+
+    ''' <summary>The pixels of a page that are neither white nor the preview's background.</summary>
+    Private Shared Function Ink(ByVal bmp As Drawing.Bitmap) As Integer
+        Dim intInk As Integer = 0
+        For intX As Integer = 0 To bmp.Width - 1
+            For intY As Integer = 0 To bmp.Height - 1
+                If bmp.GetPixel(intX, intY).GetBrightness() < 0.3 Then intInk += 1
+            Next
+        Next
+        Return intInk
+    End Function
+
+    ''' <summary>Print on the viewer, OK in the print dialog; the PDF the default printer wrote.</summary>
+    Private Shared Function Print(ByVal steps As Steps, ByVal viewer As TeldeVan.DFMControls.DFMReportViewerAndPrinter) As String
+        Dim strPrintDirectory As String = Path.Combine(Environment.GetEnvironmentVariable("TELDEVAN_SERVICES"), "print")
+        Dim dtStart As Date = Date.Now.AddSeconds(-1)
+        steps.Add("Print", Sub(frm) Program.Find(Of Button)(frm).Single(Function(btn) btn.Text = "OK").PerformClick())
+        viewer.tsmiFile_Print.PerformClick()
+        Dim strPrinted As String = Nothing
+        Assert.True(UI.WaitFor(Function()
+                                   strPrinted = Directory.GetFiles(strPrintDirectory, "*.pdf").FirstOrDefault(Function(f) File.GetLastWriteTime(f) >= dtStart)
+                                   Return strPrinted IsNot Nothing
+                               End Function), "no PDF in " & strPrintDirectory)
+        Return strPrinted
+    End Function
+
+    ''' <summary>Save As on the viewer, the file name typed into the save dialog.</summary>
+    Private Shared Sub SaveAs(ByVal steps As Steps, ByVal viewer As TeldeVan.DFMControls.DFMReportViewerAndPrinter, ByVal strFileName As String)
+        steps.Add("Save As", Sub(frm)
+                                 Program.Find(Of ComboBox)(frm).Single(Function(cbo) cbo.GetType() Is GetType(ComboBox) AndAlso cbo.DropDownStyle = ComboBoxStyle.DropDown).Text = strFileName
+                                 Program.Find(Of Button)(frm).Single(Function(btn) btn.Text = "Save").PerformClick()
+                             End Sub)
+        viewer.tsmiFile_SaveAs.PerformClick()
+    End Sub
+
+    ''' <summary>Print Preview on a report viewer: the pages it printed and its first page as shown.</summary>
+    Private Class Preview
+        Public Pages As Integer
+        Public Page As Drawing.Bitmap
+
+        Public Shared Function [Of](ByVal steps As Steps, ByVal viewer As TeldeVan.DFMControls.DFMReportViewerAndPrinter) As Preview
+            Dim preview As New Preview
+            Dim blnPrinted As Boolean = False
+            Dim countPage As Drawing.Printing.PrintPageEventHandler = Sub(sender, e) preview.Pages += 1
+            Dim endPrint As Drawing.Printing.PrintEventHandler = Sub(sender, e) blnPrinted = True
+            Dim beginPrint As Drawing.Printing.PrintEventHandler = Sub(sender, e) preview.Pages = 0
+            steps.Add("PrintPreviewDialog",
+                      Sub(frm)
+                          Dim ctlPreview As PrintPreviewControl = DirectCast(frm, PrintPreviewDialog).PrintPreviewControl
+                          ' At 100 %, as the preview's zoom offers; drawing the control prints the pages to
+                          ' preview if its painting has not yet.
+                          ctlPreview.Zoom = 1.0
+                          UI.Pump()
+                          preview.Page = New Drawing.Bitmap(ctlPreview.Width, ctlPreview.Height)
+                          ctlPreview.DrawToBitmap(preview.Page, New Drawing.Rectangle(0, 0, ctlPreview.Width, ctlPreview.Height))
+                          Assert.True(blnPrinted, "the preview printed no pages")
+                      End Sub)
+            AddHandler viewer.PrintDocument1.PrintPage, countPage
+            AddHandler viewer.PrintDocument1.EndPrint, endPrint
+            AddHandler viewer.PrintDocument1.BeginPrint, beginPrint
+            viewer.tsmiFile_PrintPreview.PerformClick()
+            RemoveHandler viewer.PrintDocument1.PrintPage, countPage
+            RemoveHandler viewer.PrintDocument1.EndPrint, endPrint
+            RemoveHandler viewer.PrintDocument1.BeginPrint, beginPrint
+            Return preview
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Answers the program's dialogs as Dialogs does, except those given a step: once such a dialog
+    ''' shows and its Load has finished, its step runs outside the watcher, so that it may open
+    ''' further dialogs. The dialog is cancelled when its step has finished, unless the step closed
+    ''' it; a dialog shown again (the viewer keeps its preview) gets its step again. A failure in a
+    ''' step is kept and thrown by Check.
+    ''' </summary>
+    Friend Class Steps
+        Private ReadOnly m_Steps As New Dictionary(Of String, Action(Of Form))
+        Private ReadOnly m_Started As New HashSet(Of Form)
+        Private m_Failure As Exception
+
+        Public Sub New(ByVal dialogs As Dialogs)
+            dialogs.Answer = AddressOf Answer
+        End Sub
+
+        ''' <summary>The step for dialogs of this title, or of the type so named.</summary>
+        Public Sub Add(ByVal strTitleOrTypeName As String, ByVal stepToRun As Action(Of Form))
+            m_Steps(strTitleOrTypeName) = stepToRun
+        End Sub
+
+        Public Sub Check()
+            If m_Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(m_Failure).Throw()
+        End Sub
+
+        Private Function Answer(ByVal frm As Form, ByVal strText As String) As DialogResult?
+            Dim strName As String = If(m_Steps.ContainsKey(frm.Text), frm.Text, frm.GetType().Name)
+            If Dialogs.IsMessageBox(frm) OrElse Not m_Steps.ContainsKey(strName) Then Return Dialogs.DefaultAnswer(frm)
+            ' A dialog's Load has finished once none of its message boxes is open.
+            If Application.OpenForms.Cast(Of Form)().Any(AddressOf Dialogs.IsMessageBox) Then Return Nothing
+            If m_Started.Add(frm) Then frm.BeginInvoke(New MethodInvoker(Sub() Run(frm, m_Steps(strName))))
+            Return Nothing
+        End Function
+
+        ''' <summary>The step's dialog is closed here rather than by the watcher, which answers a dialog only once.</summary>
+        Private Sub Run(ByVal frm As Form, ByVal stepToRun As Action(Of Form))
+            ' Mono keeps a dialog's last result when it is shown again.
+            Dim resultBefore As DialogResult = frm.DialogResult
+            Try
+                stepToRun(frm)
+            Catch ex As Exception
+                If m_Failure Is Nothing Then m_Failure = ex
+            Finally
+                If frm.Visible AndAlso frm.DialogResult = resultBefore Then frm.Close()
+                m_Started.Remove(frm)
+            End Try
+        End Sub
+    End Class
+
+#End Region
+
+End Class
