@@ -29,9 +29,6 @@ Partial Public Class DFMReportViewerAndPrinter
         intPageNumberToPrint = 1
         If blnPreview Then
             PrintPreviewDialog1.Document = PrintDocument1
-            ' The pages are printed anew, in the style now chosen; Mono's preview would otherwise
-            ' show again the pages of its last showing.
-            PrintPreviewDialog1.PrintPreviewControl.InvalidatePreview()
             ' The preview fills the screen's working area, which leaves the taskbar visible.
             PrintPreviewDialog1.Size = New Size(My.Computer.Screen.WorkingArea.Width, My.Computer.Screen.WorkingArea.Height)
             ' Mono's preview leaves its own controller on the document, which a later Print would
