@@ -48,14 +48,15 @@ Public Class ReportTests
                        page.btnXMLParametersFile_View.PerformClick()
                        Assert.Contains("<PCBVendorName>RalneRio</PCBVendorName>", strXMLShown)
 
-                       ' All layers, the sample board's 11, each drawn by the host.
+                       ' All layers of the board, each drawn by the host.
+                       Dim intLayers As Integer = File.ReadAllLines(Path.Combine(host.RepliesDirectory, "GetF10LayerNames.txt")).Count(Function(strLine) strLine.Trim <> "")
                        page.optIncludeGraphicSketches_All.Checked = True
                        host.Requests.Clear()
                        page.btnDFMReportFile_View.PerformClick()
                        steps.Check()
                        Dim astrBitmaps As String() = host.Requests.Where(Function(r) r.StartsWith("CreateBitmapFile") AndAlso r.Contains("Bitmap Files")).ToArray()
-                       Assert.Equal(11, astrBitmaps.Length)
-                       Assert.Equal(11, viewers(0).BitmapFileNames.Count)
+                       Assert.Equal(intLayers, astrBitmaps.Length)
+                       Assert.Equal(intLayers, viewers(0).BitmapFileNames.Count)
                        Assert.True(blnBitmapsWritten)
                        Assert.Equal("CMST_GenerateReports", viewers(0).DataSource)
                        ' The sections show this run's form report.
@@ -66,7 +67,7 @@ Public Class ReportTests
                        ' The report's first page, then the layer images as each style places them.
                        Assert.True(Ink(bmpPage) > 1000, "the previewed page is blank")
                        Assert.Equal(1, pagesByStyle("Default Style"))
-                       Assert.Equal(1 + 11, pagesByStyle("Enhanced - One Image Per Page"))
+                       Assert.Equal(1 + intLayers, pagesByStyle("Enhanced - One Image Per Page"))
                        Assert.Equal(2, pagesByStyle("Enhanced - All Images on One Page"))
                        ' Save As keeps the report as a quote file, as the analyzer's viewer does.
                        Assert.False(dialogs.SeenText("Additional cases"), String.Join(vbLf, dialogs.Seen))
