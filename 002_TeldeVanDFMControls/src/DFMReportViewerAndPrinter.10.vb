@@ -31,7 +31,11 @@ Partial Public Class DFMReportViewerAndPrinter
             PrintPreviewDialog1.Document = PrintDocument1
             ' The preview fills the screen's working area, which leaves the taskbar visible.
             PrintPreviewDialog1.Size = New Size(My.Computer.Screen.WorkingArea.Width, My.Computer.Screen.WorkingArea.Height)
+            ' Mono's preview leaves its own controller on the document, which a later Print would
+            ' print into; the document's controller is given back.
+            Dim pcPrintController As PrintController = PrintDocument1.PrintController
             PrintPreviewDialog1.ShowDialog()
+            PrintDocument1.PrintController = pcPrintController
         Else
             DialogResult = PrintDialog1.ShowDialog()
             ' A cancelled print dialog prints nothing.
