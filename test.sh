@@ -10,6 +10,7 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null; then
     bash "$root/stubs/services.sh" start "$services"
     trap 'bash "$root/stubs/services.sh" stop "$services"' EXIT
 fi
+bash "$root/stubs/printer.sh" "$services/print"
 # The program keeps its settings and files in the user's folders: the tests get their own.
 export HOME="$(mktemp -d)" XDG_DATA_HOME= XDG_CONFIG_HOME= MONO_IOMAP=all TELDEVAN_SERVICES="$services"
 cd tests/TeldeVan.Tests/bin/Debug/net48
