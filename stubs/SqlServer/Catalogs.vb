@@ -1,6 +1,5 @@
 ' Part of the SQL Server stand-in (see Program.vb): the catalogs, kept as SQLite files, and the few changes
 ' that the T-SQL the plug-in sends needs before SQLite runs it.
-Imports System.Text.RegularExpressions
 
 Module Catalogs
 

@@ -9,9 +9,6 @@
 ' --data     folder of the database files (default: <temp>/teldevan-sql)
 ' --rulesets folder of plain rule-set XML, <Vendor name>/<Rule set name>.xml, loaded into dbo.VendorRuleSets
 ' Any login and password are accepted. Each statement is logged to standard output.
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Threading
 
 Module Program
 

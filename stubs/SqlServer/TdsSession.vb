@@ -2,8 +2,6 @@
 ' System.Data.SqlClient speaks it: PRELOGIN (answered "encryption not supported", so nothing is encrypted),
 ' LOGIN7, SQL batches and sp_executesql RPCs. Results go back as COLMETADATA, ROW and DONE tokens, failures
 ' as ERROR tokens.
-Imports System.Globalization
-Imports System.Net.Sockets
 
 Friend Class TdsSession
 

@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Threading
-
 ''' <summary>
 ''' Runs a test's body on its own STA thread, as the host viewer runs the plug-in, and pumps
 ''' that thread's messages while the test waits for the program.
@@ -40,6 +37,14 @@ Public NotInheritable Class UI
     ''' <summary>Pumps messages for a while.</summary>
     Public Shared Sub Pump(Optional ByVal intMilliseconds As Integer = 300)
         WaitFor(Function() False, intMilliseconds)
+    End Sub
+
+    ''' <summary>
+    ''' A click on an item of a context menu. Windows raises the strip's ItemClicked from the item's
+    ''' PerformClick; Mono raises it only from a mouse click, so it is raised here as that click does.
+    ''' </summary>
+    Public Shared Sub ClickContextMenuItem(ByVal strip As ContextMenuStrip, ByVal item As ToolStripItem)
+        GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(strip, {New ToolStripItemClickedEventArgs(item)})
     End Sub
 
 End Class

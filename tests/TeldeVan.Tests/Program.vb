@@ -44,4 +44,23 @@ Public NotInheritable Class Program
         Return found
     End Function
 
+    ''' <summary>The .xmz recipe of EZPCBQuote.24.vb: Rijndael, key and IV from Rfc2898DeriveBytes of a passphrase and eight zero bytes.</summary>
+    Public Shared Function Encrypt(ByVal abytData As Byte(), Optional ByVal strKey As String = "YOUR-ENCRYPTION-PASSPHRASE", Optional ByVal blnDecrypt As Boolean = False) As Byte()
+        Using rijndael As New Security.Cryptography.RijndaelManaged
+            Dim keyGenerator As New Security.Cryptography.Rfc2898DeriveBytes(strKey, New Byte(7) {})
+            rijndael.Key = keyGenerator.GetBytes(rijndael.LegalKeySizes(0).MinSize \ 8)
+            rijndael.IV = keyGenerator.GetBytes(rijndael.LegalBlockSizes(0).MinSize \ 8)
+            Dim transform As Security.Cryptography.ICryptoTransform = If(blnDecrypt, rijndael.CreateDecryptor(), rijndael.CreateEncryptor())
+            Return transform.TransformFinalBlock(abytData, 0, abytData.Length)
+        End Using
+    End Function
+
+    ''' <summary>Reads the form report as the program does: TempDirectory\EZPCBQuoteForms.xmz, decrypted with its passphrase.</summary>
+    Public Shared Function FormReport(ByVal host As HostWindow) As Xml.XmlDocument
+        Dim abytXML As Byte() = Encrypt(File.ReadAllBytes(host.EZPCBQuote.TempDirectory & "\EZPCBQuoteForms.xmz"), blnDecrypt:=True)
+        Dim doc As New Xml.XmlDocument
+        doc.LoadXml(System.Text.Encoding.UTF8.GetString(abytXML).Trim().Trim(ChrW(0)))
+        Return doc
+    End Function
+
 End Class

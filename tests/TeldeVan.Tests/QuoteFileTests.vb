@@ -1,6 +1,3 @@
-Imports System.Runtime.Serialization.Formatters.Binary
-Imports System.Security.Cryptography
-
 ''' <summary>J12 and J23: quote files (.ezq) from the Quote menu and the host, and the host's other calls.</summary>
 Public Class QuoteFileTests
 

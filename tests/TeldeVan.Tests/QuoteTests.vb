@@ -1,7 +1,3 @@
-Imports System.Data.SqlClient
-Imports System.Reflection
-Imports System.Runtime.Serialization.Formatters.Binary
-
 ''' <summary>J14–J18: get a quote, request quotes from favourite manufacturers, budgetary quote, send my file, unlock a job.</summary>
 Public Class QuoteTests
 

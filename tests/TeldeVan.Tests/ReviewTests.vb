@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' J5–J8: reviewing the errors one by one, the DFM review, the DFM Analyzer and Layer Review.
 ''' The DFM review runs on the host stand-in's sample replies. The replies in data/review are a
@@ -242,7 +240,7 @@ Public Class ReviewTests
                        Assert.Equal(24, reviewed.Count)
                        Assert.Equal({0, 3, 2}, {reviewed("Board Dimensions"), reviewed("Minimum Trace Width"), reviewed("Minimum Character Thickness")})
 
-                       Dim report As Xml.XmlDocument = FormReport(host)
+                       Dim report As Xml.XmlDocument = Program.FormReport(host)
                        Dim traceWidth As Xml.XmlNode = report.SelectSingleNode("/PCBData/DFMRules/Run_DFM_Review/DFM_Rule[Name='Minimum_Trace_Width']")
                        Assert.Equal({"Error", "2", "0"}, {"Status", "ErrorQty", "WarningQty"}.Select(Function(s) traceWidth(s).InnerText))
 
@@ -253,20 +251,6 @@ Public Class ReviewTests
                    End Using
                End Sub)
     End Sub
-
-    ''' <summary>Reads the form report as the program does: TempDirectory\EZPCBQuoteForms.xmz, decrypted with its passphrase.</summary>
-    Private Shared Function FormReport(ByVal host As HostWindow) As Xml.XmlDocument
-        Dim rijndael As New Security.Cryptography.RijndaelManaged()
-        Dim deriveBytes As New Security.Cryptography.Rfc2898DeriveBytes("YOUR-ENCRYPTION-PASSPHRASE", New Byte(7) {})
-        rijndael.Key = deriveBytes.GetBytes(rijndael.LegalKeySizes(0).MinSize \ 8)
-        rijndael.IV = deriveBytes.GetBytes(rijndael.LegalBlockSizes(0).MinSize \ 8)
-        Dim doc As New Xml.XmlDocument
-        Using cs As New Security.Cryptography.CryptoStream(File.OpenRead(host.EZPCBQuote.TempDirectory & "\EZPCBQuoteForms.xmz"), rijndael.CreateDecryptor(), Security.Cryptography.CryptoStreamMode.Read),
-              sr As New StreamReader(cs)
-            doc.LoadXml(sr.ReadToEnd().Trim().Trim(ChrW(0)))
-        End Using
-        Return doc
-    End Function
 
     ''' <summary>
     ''' J7: the analyzer checks the design against the rule set, marks every rule in its tree and
@@ -313,7 +297,7 @@ Public Class ReviewTests
                        Assert.Equal(0, images(7))
                        Assert.Equal(3, images(12))
                        Assert.DoesNotContain(1, images)
-                       Assert.Equal("Error", FormReport(host).SelectSingleNode("/PCBData/AnalyzeMyDesign/DFMResults/DFMRuleSet[Name='Standard']/DFMRule[Name='Hole Spacing']/Status").InnerText)
+                       Assert.Equal("Error", Program.FormReport(host).SelectSingleNode("/PCBData/AnalyzeMyDesign/DFMResults/DFMRuleSet[Name='Standard']/DFMRule[Name='Hole Spacing']/Status").InnerText)
                        Assert.Equal({"Hole Spacing", "2 Errors", "3 Warnings"}, {quote.lblDFMTitle.Text, quote.lblErrors.Text, quote.lblWarnings.Text})
                        Assert.False(quote.btnNext.Enabled)
                        quote.btnIgnoreErrors.PerformClick()

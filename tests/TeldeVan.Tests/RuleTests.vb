@@ -87,23 +87,8 @@ Public Class RuleTests
         Next
     End Sub
 
-    ''' <summary>Reads the form report as the program does: TempDirectory\EZPCBQuoteForms.xmz, decrypted with its passphrase.</summary>
-    Private Shared Function FormReport(ByVal host As HostWindow) As Xml.XmlDocument
-        Dim rijndael As New Security.Cryptography.RijndaelManaged()
-        Dim deriveBytes As New Security.Cryptography.Rfc2898DeriveBytes("YOUR-ENCRYPTION-PASSPHRASE", New Byte() {0, 0, 0, 0, 0, 0, 0, 0})
-        rijndael.Key = deriveBytes.GetBytes(rijndael.LegalKeySizes(0).MinSize \ 8)
-        rijndael.IV = deriveBytes.GetBytes(rijndael.LegalBlockSizes(0).MinSize \ 8)
-        Dim doc As New Xml.XmlDocument
-        Using fs As New FileStream(host.EZPCBQuote.TempDirectory & "\EZPCBQuoteForms.xmz", FileMode.Open, FileAccess.Read),
-              cs As New Security.Cryptography.CryptoStream(fs, rijndael.CreateDecryptor(), Security.Cryptography.CryptoStreamMode.Read),
-              sr As New StreamReader(cs, System.Text.Encoding.UTF8)
-            doc.LoadXml(sr.ReadToEnd().Trim().Trim(ChrW(0)))
-        End Using
-        Return doc
-    End Function
-
     Private Shared Function Report(ByVal host As HostWindow, ByVal strPath As String) As String
-        Dim xn As Xml.XmlNode = FormReport(host).SelectSingleNode("/PCBData/DFMRules/" & strPath)
+        Dim xn As Xml.XmlNode = Program.FormReport(host).SelectSingleNode("/PCBData/DFMRules/" & strPath)
         Return If(xn Is Nothing, Nothing, xn.InnerText)
     End Function
 
@@ -140,7 +125,7 @@ Public Class RuleTests
 
                        NextRule(host)
                        Assert.Equal("Set Layer Polarity", RuleShown(host))
-                       Assert.Equal(9, FormReport(host).SelectNodes("/PCBData/DFMRules/Identify_Layers/Layer").Count)
+                       Assert.Equal(9, Program.FormReport(host).SelectNodes("/PCBData/DFMRules/Identify_Layers/Layer").Count)
                        Assert.Equal("SIG", Report(host, "Identify_Layers/Layer[LayerName='2']/LayerType"))
 
                        NextRule(host)

@@ -1,8 +1,3 @@
-Imports System.Reflection
-Imports System.Security.Cryptography
-Imports System.Text
-Imports System.Xml
-
 ''' <summary>
 ''' J19–J22: settings, information dialogs, log in and out, and a rule set that carries an expiry
 ''' date (ED).
@@ -37,15 +32,6 @@ Public Class SettingsTests
     End Function
 
     ''' <summary>
-    ''' A click on an item of the checklist toolbar's context menu. Windows raises the strip's
-    ''' ItemClicked from the item's PerformClick; Mono raises it only from a mouse click, so it is
-    ''' raised here as that click does.
-    ''' </summary>
-    Private Shared Sub ClickContextMenuItem(ByVal strip As ContextMenuStrip, ByVal item As ToolStripItem)
-        GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(strip, {New ToolStripItemClickedEventArgs(item)})
-    End Sub
-
-    ''' <summary>
     ''' Writes a rule set the way EZPCBQuote.24.vb's EncryptXMLString does: the UTF-8 text,
     ''' Rijndael with key and IV from Rfc2898DeriveBytes of the passphrase and eight zero bytes.
     ''' With an expiry date, an ED element (encrypted the way DecryptED reads it) ends the header.
@@ -56,20 +42,11 @@ Public Class SettingsTests
         If dtmExpiry.HasValue Then
             Dim abytDate As Byte() = Encoding.UTF8.GetBytes(XmlConvert.ToString(dtmExpiry.Value, XmlDateTimeSerializationMode.Local))
             xmlRuleSet.SelectSingleNode("/DFMRuleSet/DFMHeader").AppendChild(xmlRuleSet.CreateElement("ED")).InnerText =
-                Convert.ToBase64String(Encrypt(abytDate, "REPLACE_WITH_EXPIRATION_KEY"))
+                Convert.ToBase64String(Program.Encrypt(abytDate, "REPLACE_WITH_EXPIRATION_KEY"))
         End If
         Directory.CreateDirectory(Path.GetDirectoryName(strFileName))
-        File.WriteAllBytes(strFileName, Encrypt(Encoding.UTF8.GetBytes(xmlRuleSet.OuterXml), "YOUR-ENCRYPTION-PASSPHRASE"))
+        File.WriteAllBytes(strFileName, Program.Encrypt(Encoding.UTF8.GetBytes(xmlRuleSet.OuterXml)))
     End Sub
-
-    Private Shared Function Encrypt(ByVal abytPlain As Byte(), ByVal strKey As String) As Byte()
-        Using rijndael As New RijndaelManaged
-            Dim keyGenerator As New Rfc2898DeriveBytes(strKey, New Byte(7) {})
-            rijndael.Key = keyGenerator.GetBytes(rijndael.LegalKeySizes(0).MinSize \ 8)
-            rijndael.IV = keyGenerator.GetBytes(rijndael.LegalBlockSizes(0).MinSize \ 8)
-            Return rijndael.CreateEncryptor().TransformFinalBlock(abytPlain, 0, abytPlain.Length)
-        End Using
-    End Function
 
     Private Shared Function RuleSetsOffered(ByVal host As HostWindow) As List(Of String)
         Return Program.Find(Of Welcome)(host).Single().cboSelectedDFMRuleSet.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToList()
@@ -284,13 +261,13 @@ Public Class SettingsTests
                        Dim host As HostWindow = Program.Start()
                        Dim q As EZPCBQuote = host.EZPCBQuote
                        Assert.Same(q.ctxmsLogIn, q.tsDFMCheckList.ContextMenuStrip)
-                       ClickContextMenuItem(q.ctxmsLogIn, q.ctsmiLogIn)
+                       UI.ClickContextMenuItem(q.ctxmsLogIn, q.ctsmiLogIn)
                        Assert.Contains("strSmartDFMUserName = Jane Tester", ConfigLines())
                        Assert.False(q.tsmiQuote_UnlockJob.Available)
                        Assert.False(q.tsmiQuote_UnlockJob.Enabled)
                        Assert.False(q.tsmiQuote_RetrieveFromServer.Available)
 
-                       ClickContextMenuItem(q.ctxmsLogIn, q.ctsmiLogOut)
+                       UI.ClickContextMenuItem(q.ctxmsLogIn, q.ctsmiLogOut)
                        Assert.True(q.ctsmiLogIn.Enabled)
                        Assert.False(q.ctsmiLogOut.Enabled)
                        Assert.False(q.tsmiQuote_UnlockJob.Available)

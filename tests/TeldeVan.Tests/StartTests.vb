@@ -45,16 +45,7 @@ Public Class StartTests
             "</DFMRuleSetName><MinimumDLLVersion>" & strMinimumDLLVersion & "</MinimumDLLVersion><IsEZQMFG>True</IsEZQMFG></DFMHeader>" &
             "<DFMRules><Category><CategoryName>Board Outline</CategoryName><Rule><RuleName>Board Dimensions</RuleName>" &
             "<RuleNameChecked>Yes</RuleNameChecked></Rule></Category></DFMRules><DFMParameters /></DFMRuleSet>"
-        Using rijndael As New Security.Cryptography.RijndaelManaged
-            Dim keys As New Security.Cryptography.Rfc2898DeriveBytes("YOUR-ENCRYPTION-PASSPHRASE", New Byte(7) {})
-            rijndael.Key = keys.GetBytes(rijndael.LegalKeySizes(0).MinSize \ 8)
-            rijndael.IV = keys.GetBytes(rijndael.LegalBlockSizes(0).MinSize \ 8)
-            Using fs As New FileStream(strFileName, FileMode.Create),
-                  cs As New Security.Cryptography.CryptoStream(fs, rijndael.CreateEncryptor(), Security.Cryptography.CryptoStreamMode.Write)
-                Dim abytXML As Byte() = Text.Encoding.UTF8.GetBytes(strXML)
-                cs.Write(abytXML, 0, abytXML.Length)
-            End Using
-        End Using
+        File.WriteAllBytes(strFileName, Program.Encrypt(Text.Encoding.UTF8.GetBytes(strXML)))
     End Sub
 
     <Fact>
@@ -164,9 +155,7 @@ Public Class StartTests
                                         End Function
                        Dim host As HostWindow = Program.Start()
                        Dim quote As EZPCBQuote = host.EZPCBQuote
-                       ' Under Mono, PerformClick of a context menu item does not raise the menu's ItemClicked.
-                       GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                           Invoke(quote.ctxmsLogIn, {New ToolStripItemClickedEventArgs(quote.ctsmiLogIn)})
+                       UI.ClickContextMenuItem(quote.ctxmsLogIn, quote.ctsmiLogIn)
                        Program.Find(Of Welcome)(host).Single().btnLaunchBeta.PerformClick()
 
                        Dim welcome As Welcome_Beta = Program.Find(Of Welcome_Beta)(host).Single()

@@ -1,6 +1,3 @@
-Imports System.Xml
-Imports TeldeVan.DFMControls
-
 ''' <summary>
 ''' J13: the vendor pages of a rule set's tree — Select Specs and General PCB Info, Request Quote,
 ''' Review Results, TouchPad's Review Pick And Place.
