@@ -320,6 +320,7 @@ Public Class LOST_Identify_Layers
         Next
 
         ' Next we remove the selected layer from all the other combo boxes
+        blnIgnoreComboBoxChanges = True
         For Each B As Control In pnlBottom.Controls
             If B.GetType.Name = "ComboBox" Then
                 cbo2 = CType(B, ComboBox)
@@ -328,6 +329,7 @@ Public Class LOST_Identify_Layers
                 If cbo2 IsNot cbo Then cbo2.Items.Remove(strAddToCboCBs)
             End If
         Next
+        blnIgnoreComboBoxChanges = False
 
         ' Now we check the overall DFMStatus.  If all checkboxes are checked, we set the status to OK.
         ' If any checkbox is unchecked, we set the status to Question.

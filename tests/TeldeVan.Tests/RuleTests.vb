@@ -469,4 +469,29 @@ Public Class RuleTests
                End Sub)
     End Sub
 
+    ''' <summary>The inner rows are chosen from their combos; the rows Auto Load filled keep their layers.</summary>
+    <Fact>
+    Public Sub InnerLayersChosenFromTheirCombos()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim host As HostWindow = StartQuote(dialogs)
+                       StepTo(host, "Identify Layers")
+                       Dim identify As LOST_Identify_Layers = Rule(Of LOST_Identify_Layers)(host)
+                       identify.btnAutoLoadByLayerType.PerformClick()
+                       Dim combos As List(Of ComboBox) = Program.Find(Of ComboBox)(identify.pnlBottom).ToList()
+                       Dim chosen As List(Of String) = combos.Select(Function(c) c.Text).ToList()
+                       For Each strRow As String In {"2", "3"}
+                           Dim cbo As ComboBox = combos.Single(Function(c) c.Name = "cbo" & strRow)
+                           cbo.SelectedItem = cbo.Items.Cast(Of Object).First(Function(o) o.ToString().Contains(", " & strRow & " ("))
+                           chosen(combos.IndexOf(cbo)) = cbo.Text
+                       Next
+                       Assert.Equal(chosen, combos.Select(Function(c) c.Text).ToList())
+                       Assert.All(Program.Find(Of CheckBox)(identify.pnlBottom), Sub(chk) Assert.True(chk.Checked, chk.Name))
+                       Assert.Equal("OK", identify.DFMStatus)
+                       Assert.True(host.EZPCBQuote.btnNext.Enabled)
+                   End Using
+               End Sub)
+    End Sub
+
 End Class
