@@ -147,6 +147,7 @@ Public Class CMST_Board_Dimensions
     Private Sub GetBoardDimensions()
 
         Dim strBoarOutlineLayerNum As String = ""
+        strErrorMessage = ""
 
         ' Layer names and units are requested before dimensions because the layer lookup reads
         ' cstrLayerNames and DetermineDimensions reads strVMEZUnits, both filled by
@@ -296,7 +297,7 @@ Public Class CMST_Board_Dimensions
             End If
             ' Each assignment raises TextChanged, which sets that row's status icon and possibly
             ' strErrorMessage before CheckResults runs. A text identical to the current one raises
-            ' no event, so that row is not re-evaluated. Maximum and Minimum boxes get the same
+            ' no event, so every row is checked again below. Maximum and Minimum boxes get the same
             ' value because each is checked against a different limit.
             txtXMaximumMyBoard.Text = strMyBoardSizeX & " " & DFMRuleSetUnits_Size
             txtXMinimumMyBoard.Text = strMyBoardSizeX & " " & DFMRuleSetUnits_Size
@@ -304,6 +305,9 @@ Public Class CMST_Board_Dimensions
             txtYMinimumMyBoard.Text = strMyBoardSizeY & " " & DFMRuleSetUnits_Size
             txtXYMaximumMyBoard.Text = strMyBoardArea & " sq " & DFMRuleSetUnits_Size
             txtXYMinimumMyBoard.Text = strMyBoardArea & " sq " & DFMRuleSetUnits_Size
+            For Each txtTB As TextBox In {txtXMaximumMyBoard, txtXMinimumMyBoard, txtYMaximumMyBoard, txtYMinimumMyBoard, txtXYMaximumMyBoard, txtXYMinimumMyBoard}
+                txtTB_TextChanged(txtTB, EventArgs.Empty)
+            Next
         End If
       
     End Sub

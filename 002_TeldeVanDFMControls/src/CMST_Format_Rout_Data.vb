@@ -1133,8 +1133,8 @@ Public Class CMST_Format_Rout_Data
             strNext = cstrErrorMarkerFile(intRecordLoop)
             astrNextParts = strNext.Split(",")
             strErrorNumber = astrNextParts(0).Trim
-            strXpos = astrNextParts(2).Trim
-            strYpos = astrNextParts(3).Trim
+            strXpos = astrNextParts(3).Trim
+            strYpos = astrNextParts(4).Trim
 
             For intLoop = 0 To astrNextParts.GetUpperBound(0)
                 ' Every field of the line, trimmed, is kept in order, each followed by " | ".

@@ -198,9 +198,10 @@ Public Class CMST_Minimum_Edge_Clearance
         End Try
         strStopAfterXErrors_Original = StopAfterXErrors
         ' The stop-after budget is split across board layers with integer division, e.g. 100 over
-        ' 4 layers gives 25 per request. This needs a non-zero layer count. The original value is
-        ' set back once both checks have run.
-        strStopAfterXErrors_New = (CInt(StopAfterXErrors) \ Me.intNumberOfBoardLayers).ToString
+        ' 4 layers gives 25 per request. With no layer count (0, a rule set without PCB
+        ' Specifications) only the outer check runs, and it is split as for 2 layers. The original
+        ' value is set back once both checks have run.
+        strStopAfterXErrors_New = (CInt(StopAfterXErrors) \ If(Me.intNumberOfBoardLayers = 0, 2, Me.intNumberOfBoardLayers)).ToString
         WF_DFMResults("", "StopAfterXErrors, " & strStopAfterXErrors_New & ", True")
         ' The threshold sent to the checker is 99.5% of the requirement, so a clearance equal to
         ' the requirement is not reported. A 0.02 requirement is sent as "0.0199". The format

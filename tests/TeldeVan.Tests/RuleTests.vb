@@ -105,6 +105,45 @@ Public Class RuleTests
 
 #End Region
 
+    ''' <summary>
+    ''' The Europe vendor, run by hand on a board too large for it (30 x 20 in) that the user then
+    ''' changes back to the sample's 4 x 3 in. Its rule set has no PCB Specifications: no layer count.
+    ''' </summary>
+    <Fact>
+    Public Sub EuropeVendorRechecksTheBoardAndChecksEdgeClearance()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       dialogs.Answer = Function(frm, strText) If(strText.Contains("delete the offending elements") OrElse strText.Contains("abandon the DFM checks"),
+                                                                  DialogResult.No, Dialogs.DefaultAnswer(frm))
+                       Dim strReplies As String = Replies()
+                       File.WriteAllText(Path.Combine(strReplies, "GetDimensions.txt"), "1, 0.0000, 0.0000, 30.0000, 20.0000")
+                       Dim host As HostWindow = Program.Start("", strReplies)
+                       Dim welcome As Welcome = Program.Find(Of Welcome)(host).Single()
+                       welcome.optEurope.PerformClick()
+                       welcome.optManual.PerformClick()
+                       host.EZPCBQuote.btnStart.PerformClick()
+
+                       StepTo(host, "Board Dimensions")
+                       Dim dimensions As CMST_Board_Dimensions = Rule(Of CMST_Board_Dimensions)(host)
+                       dimensions.btnReCheck.PerformClick()
+                       Assert.Equal("Error", dimensions.DFMStatus)
+                       host.RepliesDirectory = Program.SampleReplies
+                       dimensions.btnReCheck.PerformClick()
+                       Assert.Equal("OK", dimensions.DFMStatus)
+
+                       ' The warning names the open end's position, as the marker file holds it.
+                       StepTo(host, "Format Rout Data")
+                       Assert.Contains(host.Requests, Function(r) r.Contains("(X = 3.5000, Y = 2.5000)"))
+
+                       ' Only the outer layers are checked.
+                       StepTo(host, "Minimum Edge Clearance")
+                       Assert.Equal(1, Sent(host, "MinimumEdgeClearance, 1, 0.009793, 6, 9"))
+                       Assert.Equal("Error", Rule(Of CMST_Minimum_Edge_Clearance)(host).DFMStatus)
+                   End Using
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub LayerAndOutlineRulesCheckTheBoard()
         UI.Run(Sub()
