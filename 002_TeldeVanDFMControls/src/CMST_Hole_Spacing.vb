@@ -618,6 +618,7 @@ Public Class CMST_Hole_Spacing
                 ' OK.
                 If ErrorQty > 0 Then
                     SetEZPCBQuoteProperty("NextButtonStatus", "Disabled")
+                    DFMStatus = "Error"
                 Else
                     SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
                     DFMStatus = "OK"

@@ -296,6 +296,7 @@ Public Class CMST_Intersecting_Holes
             SetEZPCBQuoteProperty("ErrorCount", ErrorQty.ToString)
             ' Next stays disabled while any intersection is reported.
             SetEZPCBQuoteProperty("NextButtonStatus", "Disabled")
+            DFMStatus = "Error"
 
             CreateErrorMarkerCollection()
             ' Writes every marker, from index 0 to Count - 1.

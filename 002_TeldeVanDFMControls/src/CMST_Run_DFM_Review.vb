@@ -56,6 +56,7 @@ Public Class CMST_Run_DFM_Review
                 If (cstrRunDFMRuleReviewNames.Count <> 0) Then
                     cstrRunDFMRuleReviewNames.Clear()
                 End If
+                cstrErrorAndWarningQty.Clear()
                 ' Starts at 1 to skip the property name. Blank names are dropped, so the node
                 ' count can be less than the number of parts.
                 For intLoop = 1 To astrNextParts.GetUpperBound(0)

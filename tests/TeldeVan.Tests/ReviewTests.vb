@@ -192,7 +192,8 @@ Public Class ReviewTests
     ''' <summary>
     ''' J6: on the sample board, Next from the last rule runs the DFM review of every checked rule;
     ''' its page marks each rule, the form report keeps status and counts, and Review DFM Results
-    ''' shows the outcome and reruns the first rule in error.
+    ''' shows the outcome and its report, and reruns the first rule in error; the review that
+    ''' follows writes its own counts.
     ''' </summary>
     <Fact>
     Public Sub RunDFMReviewChecksEveryRuleAndReviewDFMResultsShowsTheOutcome()
@@ -200,6 +201,7 @@ Public Class ReviewTests
                    Program.Forget()
                    Using dialogs As New Dialogs
                        Dim reviewed As New Dictionary(Of String, Integer)
+                       Dim astrSummary As String() = Nothing
                        ' Elements outside the outline are kept: the stand-in host hands them back on
                        ' every check. The review's own page is read while its message shows.
                        dialogs.Answer = Function(frm, strText)
@@ -208,6 +210,11 @@ Public Class ReviewTests
                                                 For Each tn As TreeNode In Program.Find(Of CMST_Run_DFM_Review)(Application.OpenForms.OfType(Of HostWindow)().Single()).Single().tvDFMRulesToVerify.Nodes
                                                     reviewed(tn.Name) = tn.ImageIndex
                                                 Next
+                                            End If
+                                            If TypeOf frm Is DFMSummary Then
+                                                With DirectCast(frm, DFMSummary).ucDFMResults
+                                                    astrSummary = {.tvDFM.Nodes.Count.ToString, .lblTotalErrorCount.Text, .lblTotalWarningCount.Text}
+                                                End With
                                             End If
                                             Return Dialogs.DefaultAnswer(frm)
                                         End Function
@@ -246,8 +253,18 @@ Public Class ReviewTests
 
                        Dim results As CMST_Review_DFM_Results = Program.Find(Of CMST_Review_DFM_Results)(host).Single()
                        Assert.Equal("The DFM Review Found Errors", results.lblReviewDFMResults_Details.Text)
+                       ' Review DFM Report lists the 24 rules and a blank node, with the counts of the rules
+                       ' in error and in warning.
+                       results.btnReviewDFMReport.PerformClick()
+                       Assert.Equal({"25", "15", "6"}, astrSummary)
+
+                       ' The board is mended in the viewer and reviewed again from the first rule in error.
+                       host.RepliesDirectory = Path.Combine(Application.StartupPath, "data", "rules", "other")
                        results.btnRerunDFMCheck.PerformClick()
                        Assert.Equal(report.SelectSingleNode("/PCBData/DFMRules/Run_DFM_Review/DFM_Rule[Status='Error']/Name").InnerText.Replace("_", " "), quote.lblDFMTitle.Text)
+                       quote.btnNext.PerformClick()
+                       traceWidth = Program.FormReport(host).SelectSingleNode("/PCBData/DFMRules/Run_DFM_Review/DFM_Rule[Name='Minimum_Trace_Width']")
+                       Assert.Equal({"OK", "0", "0"}, {"Status", "ErrorQty", "WarningQty"}.Select(Function(s) traceWidth(s).InnerText))
                    End Using
                End Sub)
     End Sub
