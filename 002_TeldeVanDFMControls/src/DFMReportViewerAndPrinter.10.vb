@@ -25,8 +25,9 @@ Partial Public Class DFMReportViewerAndPrinter
         SetPageMargins()
         SetPrintSize()
 
-        ' Page counting restarts at 1 for every preview or print run.
+        ' Page counting restarts at 1, and the images at the first, for every preview or print run.
         intPageNumberToPrint = 1
+        intImageIndexToPrint = 0
         If blnPreview Then
             PrintPreviewDialog1.Document = PrintDocument1
             ' The preview fills the screen's working area, which leaves the taskbar visible.

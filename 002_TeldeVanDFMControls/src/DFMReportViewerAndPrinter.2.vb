@@ -406,9 +406,14 @@ Partial Public Class DFMReportViewerAndPrinter
         ' nothing when clicked.
         Select Case tsmi.Name
             Case Is = "tsmiFile_Open"
-                ' Open reloads the name already held in m_NameOfFileToLoad; no file dialog is
-                ' shown.
-                Call OpenDFMReportFile(m_NameOfFileToLoad)
+                ' Open reloads the name already held in m_NameOfFileToLoad, or asks for a file when
+                ' none is held; the opened report is then shown afresh, as Load shows it.
+                If OpenDFMReportFile(m_NameOfFileToLoad) = "OK" Then
+                    pnlMain.Controls.Clear()
+                    CreatePanels()
+                    GetPCBData("DFMReportFile")
+                    DrawPanelContents()
+                End If
             Case Is = "tsmiFile_SaveAs"
                 sfd = New SaveFileDialog
                 ' SpecialFolder.Personal is the user's Documents folder.

@@ -326,6 +326,9 @@ Partial Public Class DFMReportViewerAndPrinter
 
         End If
 
+        ' Cleared as the layer lists are, so a report opened again lists only its own drills.
+        If cstrDrillDetails_Plated.Count <> 0 Then cstrDrillDetails_Plated.Clear()
+        If cstrDrillDetails_NonPlated.Count <> 0 Then cstrDrillDetails_NonPlated.Clear()
         Dim PlatedDrillsNode As Xml.XmlNode = GetDFMNodeFromDFMReportFile("PlatedDrills")
 
         If PlatedDrillsNode IsNot Nothing Then

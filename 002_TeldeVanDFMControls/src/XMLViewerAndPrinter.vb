@@ -109,7 +109,11 @@ Public Class XMLViewerAndPrinter
             Case "tsbPrintPreview"
                 Try
                     PrintPreviewDialog1.Document = PrintDocument1
+                    ' Mono's preview leaves its own controller on the document, which a later Print would
+                    ' print into; the document's controller is given back.
+                    Dim pcPrintController As System.Drawing.Printing.PrintController = PrintDocument1.PrintController
                     PrintPreviewDialog1.ShowDialog()
+                    PrintDocument1.PrintController = pcPrintController
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "Printing Operation Failed", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 End Try

@@ -15,11 +15,19 @@ Public Class ReportTests
                    Using dialogs As New Dialogs
                        Dim steps As New Steps(dialogs)
                        Dim strXMLShown As String = ""
-                       steps.Add("XMLViewerAndPrinter", Sub(frm) strXMLShown = DirectCast(frm, TeldeVan.DFMControls.XMLViewerAndPrinter).txtXMLParameters.Text)
+                       steps.Add("XMLViewerAndPrinter",
+                                 Sub(frm)
+                                     Dim xmlViewer = DirectCast(frm, TeldeVan.DFMControls.XMLViewerAndPrinter)
+                                     strXMLShown = xmlViewer.txtXMLParameters.Text
+                                     ' Print after Print Preview still reaches the printer.
+                                     Preview.Of(steps, xmlViewer.PrintDocument1, xmlViewer.tsbPrintPreview)
+                                     Print(steps, xmlViewer.tsbPrint)
+                                 End Sub)
                        Dim viewers As New List(Of TeldeVan.DFMControls.DFMReportViewerAndPrinter)
                        Dim astrShown As String() = Nothing
                        Dim pagesByStyle As New Dictionary(Of String, Integer)
                        Dim bmpPage As Drawing.Bitmap = Nothing
+                       Dim intPagesPrinted As Integer = 0
                        Dim blnBitmapsWritten As Boolean = False
                        Dim strSavedFile As String = Path.Combine(Program.DataDirectory, "Report.ezq")
                        steps.Add("DFMReportViewerAndPrinter",
@@ -31,8 +39,14 @@ Public Class ReportTests
                                      blnBitmapsWritten = viewer.BitmapFileNames.All(AddressOf File.Exists)
                                      For Each strStyle As String In viewer.tscboReportStyle.Items
                                          viewer.tscboReportStyle.SelectedItem = strStyle
-                                         Dim preview As Preview = Preview.Of(steps, viewer)
+                                         Dim preview As Preview = Preview.Of(steps, viewer.PrintDocument1, viewer.tsmiFile_PrintPreview)
                                          pagesByStyle(strStyle) = preview.Pages
+                                         If strStyle = "Enhanced - One Image Per Page" Then
+                                             Dim countPage As Drawing.Printing.PrintPageEventHandler = Sub(sender, e) intPagesPrinted += 1
+                                             AddHandler viewer.PrintDocument1.PrintPage, countPage
+                                             Print(steps, viewer.tsmiFile_Print)
+                                             RemoveHandler viewer.PrintDocument1.PrintPage, countPage
+                                         End If
                                          If bmpPage Is Nothing Then bmpPage = preview.Page
                                      Next
                                      SaveAs(steps, viewer, strSavedFile)
@@ -69,6 +83,8 @@ Public Class ReportTests
                        Assert.Equal(1, pagesByStyle("Default Style"))
                        Assert.Equal(1 + intLayers, pagesByStyle("Enhanced - One Image Per Page"))
                        Assert.Equal(2, pagesByStyle("Enhanced - All Images on One Page"))
+                       ' Printed after its preview, the style prints every image again.
+                       Assert.Equal(1 + intLayers, intPagesPrinted)
                        ' Save As keeps the report as a quote file, as the analyzer's viewer does.
                        Assert.False(dialogs.SeenText("Additional cases"), String.Join(vbLf, dialogs.Seen))
                        Assert.NotEqual(AscW("<"c), File.ReadAllBytes(strSavedFile)(0))
@@ -159,13 +175,14 @@ Public Class ReportTests
                                      Dim viewer = DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter)
                                      astrShown = LabelTexts(viewer)
                                      viewer.tscboReportStyle.SelectedItem = "Default Style"
-                                     preview = Preview.Of(steps, viewer)
-                                     strPrinted = Print(steps, viewer)
+                                     preview = Preview.Of(steps, viewer.PrintDocument1, viewer.tsmiFile_PrintPreview)
+                                     strPrinted = Print(steps, viewer.tsmiFile_Print)
                                      viewer.tsmiFile_PageSetup.PerformClick()
                                      SaveAs(steps, viewer, strSavedFile)
                                  End Sub)
                        ' The report file the analyzer of an earlier run wrote (EZPCBQuoteExcelQuoteParameters).
-                       Dim host As HostWindow = Program.Start(Path.Combine(Application.StartupPath, "data", "reports", "ExcelQuoteParameters.xml"))
+                       Dim strReport As String = Path.Combine(Application.StartupPath, "data", "reports", "ExcelQuoteParameters.xml")
+                       Dim host As HostWindow = Program.Start(strReport)
                        steps.Check()
 
                        Assert.Contains("RalneRio", astrShown)
@@ -177,6 +194,25 @@ Public Class ReportTests
                        Assert.True(blnPageSetupShown)
                        Assert.False(dialogs.SeenText("Additional cases"), String.Join(vbLf, dialogs.Seen))
                        Assert.True(File.Exists(strSavedFile))
+
+                       ' Tools' viewer asks for a report; File → Open shows another in its place.
+                       Dim strOther As String = Path.Combine(Program.DataDirectory, "Other.xml")
+                       File.WriteAllText(strOther, File.ReadAllText(strReport).Replace("RalneRio", "LeitOn GmbH"))
+                       Dim strToOpen As String = strReport
+                       steps.Add("Open", Sub(frm)
+                                             Program.Find(Of ComboBox)(frm).Single(Function(cbo) cbo.GetType() Is GetType(ComboBox) AndAlso cbo.DropDownStyle = ComboBoxStyle.DropDown).Text = strToOpen
+                                             Program.Find(Of Button)(frm).Single(Function(btn) btn.Text = "Open").PerformClick()
+                                         End Sub)
+                       steps.Add("DFMReportViewerAndPrinter",
+                                 Sub(frm)
+                                     strToOpen = strOther
+                                     DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter).tsmiFile_Open.PerformClick()
+                                     astrShown = LabelTexts(frm)
+                                 End Sub)
+                       host.EZPCBQuote.tsmiTools_DFMReportViewer.PerformClick()
+                       steps.Check()
+                       Assert.Contains("LeitOn GmbH", astrShown)
+                       Assert.DoesNotContain("RalneRio", astrShown)
                    End Using
                End Sub)
     End Sub
@@ -264,15 +300,15 @@ Public Class ReportTests
         Return intInk
     End Function
 
-    ''' <summary>Print on the viewer, OK in the print dialog; the PDF the default printer wrote.</summary>
-    Private Shared Function Print(ByVal steps As Steps, ByVal viewer As TeldeVan.DFMControls.DFMReportViewerAndPrinter) As String
+    ''' <summary>Print on a viewer, OK in the print dialog; the PDF the default printer wrote.</summary>
+    Private Shared Function Print(ByVal steps As Steps, ByVal tsiPrint As ToolStripItem) As String
         Dim strPrintDirectory As String = Path.Combine(Environment.GetEnvironmentVariable("TELDEVAN_SERVICES"), "print")
-        Dim dtStart As Date = Date.Now.AddSeconds(-1)
+        Dim astrBefore As String() = Directory.GetFiles(strPrintDirectory, "*.pdf")
         steps.Add("Print", Sub(frm) Program.Find(Of Button)(frm).Single(Function(btn) btn.Text = "OK").PerformClick())
-        viewer.tsmiFile_Print.PerformClick()
+        tsiPrint.PerformClick()
         Dim strPrinted As String = Nothing
         Assert.True(UI.WaitFor(Function()
-                                   strPrinted = Directory.GetFiles(strPrintDirectory, "*.pdf").FirstOrDefault(Function(f) File.GetLastWriteTime(f) >= dtStart)
+                                   strPrinted = Directory.GetFiles(strPrintDirectory, "*.pdf").Except(astrBefore).FirstOrDefault()
                                    Return strPrinted IsNot Nothing
                                End Function), "no PDF in " & strPrintDirectory)
         Return strPrinted
@@ -287,12 +323,12 @@ Public Class ReportTests
         viewer.tsmiFile_SaveAs.PerformClick()
     End Sub
 
-    ''' <summary>Print Preview on a report viewer: the pages it printed and its first page as shown.</summary>
+    ''' <summary>Print Preview on a viewer: the pages it printed and its first page as shown.</summary>
     Private Class Preview
         Public Pages As Integer
         Public Page As Drawing.Bitmap
 
-        Public Shared Function [Of](ByVal steps As Steps, ByVal viewer As TeldeVan.DFMControls.DFMReportViewerAndPrinter) As Preview
+        Public Shared Function [Of](ByVal steps As Steps, ByVal document As Drawing.Printing.PrintDocument, ByVal tsiPreview As ToolStripItem) As Preview
             Dim preview As New Preview
             Dim blnPrinted As Boolean = False
             Dim countPage As Drawing.Printing.PrintPageEventHandler = Sub(sender, e) preview.Pages += 1
@@ -309,13 +345,13 @@ Public Class ReportTests
                           ctlPreview.DrawToBitmap(preview.Page, New Drawing.Rectangle(0, 0, ctlPreview.Width, ctlPreview.Height))
                           Assert.True(blnPrinted, "the preview printed no pages")
                       End Sub)
-            AddHandler viewer.PrintDocument1.PrintPage, countPage
-            AddHandler viewer.PrintDocument1.EndPrint, endPrint
-            AddHandler viewer.PrintDocument1.BeginPrint, beginPrint
-            viewer.tsmiFile_PrintPreview.PerformClick()
-            RemoveHandler viewer.PrintDocument1.PrintPage, countPage
-            RemoveHandler viewer.PrintDocument1.EndPrint, endPrint
-            RemoveHandler viewer.PrintDocument1.BeginPrint, beginPrint
+            AddHandler document.PrintPage, countPage
+            AddHandler document.EndPrint, endPrint
+            AddHandler document.BeginPrint, beginPrint
+            tsiPreview.PerformClick()
+            RemoveHandler document.PrintPage, countPage
+            RemoveHandler document.EndPrint, endPrint
+            RemoveHandler document.BeginPrint, beginPrint
             Return preview
         End Function
     End Class
@@ -348,8 +384,9 @@ Public Class ReportTests
         Private Function Answer(ByVal frm As Form, ByVal strText As String) As DialogResult?
             Dim strName As String = If(m_Steps.ContainsKey(frm.Text), frm.Text, frm.GetType().Name)
             If Dialogs.IsMessageBox(frm) OrElse Not m_Steps.ContainsKey(strName) Then Return Dialogs.DefaultAnswer(frm)
-            ' A dialog's Load has finished once none of its message boxes is open.
+            ' A dialog's Load has finished once none of its message boxes, nor a dialog opened over it, is open.
             If Application.OpenForms.Cast(Of Form)().Any(AddressOf Dialogs.IsMessageBox) Then Return Nothing
+            If Application.OpenForms.Cast(Of Form)().SkipWhile(Function(f) f IsNot frm).Skip(1).Any(Function(f) f.Visible AndAlso f.Modal) Then Return Nothing
             If m_Started.Add(frm) Then frm.BeginInvoke(New MethodInvoker(Sub() Run(frm, m_Steps(strName))))
             Return Nothing
         End Function
