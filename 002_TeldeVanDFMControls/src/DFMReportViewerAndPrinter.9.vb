@@ -1734,9 +1734,9 @@ Partial Public Class DFMReportViewerAndPrinter
                                 intRowCount = intImagesPerSide
                                 intColumnCount = intImagesPerSide
 
-                                ' A nonzero remainder means the count is not a perfect square, and
-                                ' the grid grows by one row or one column.
-                                Dim intTempMod As Integer = intImageCount Mod (intImagesPerSide * intImagesPerSide)
+                                ' Images left over past the square grow the grid by one row or
+                                ' one column.
+                                Dim intTempMod As Integer = intImageCount - (intImagesPerSide * intImagesPerSide)
 
                                 If intTempMod = 0 Then
                                 Else
@@ -1761,6 +1761,13 @@ Partial Public Class DFMReportViewerAndPrinter
 
                                         intColumnCount = intColumnCount + 1
 
+                                    End If
+
+                                    ' Still too few cells: the other side grows as well. Example: 8
+                                    ' images give 2 × 2, then 6 cells, then 3 × 3.
+                                    If intRowCount * intColumnCount < intImageCount Then
+                                        intRowCount = intImagesPerSide + 1
+                                        intColumnCount = intImagesPerSide + 1
                                     End If
 
                                 End If

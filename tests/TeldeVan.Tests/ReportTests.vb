@@ -29,11 +29,17 @@ Public Class ReportTests
                        Dim bmpPage As Drawing.Bitmap = Nothing
                        Dim intPagesPrinted As Integer = 0
                        Dim blnBitmapsWritten As Boolean = False
+                       Dim intImagesDrawn As Integer = 0
                        Dim strSavedFile As String = Path.Combine(Program.DataDirectory, "Report.ezq")
                        steps.Add("DFMReportViewerAndPrinter",
                                  Sub(frm)
                                      Dim viewer = DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter)
                                      viewers.Add(viewer)
+                                     If viewers.Count = 3 Then
+                                         viewer.tscboReportStyle.SelectedItem = "Enhanced - All Images on One Page"
+                                         Preview.Of(steps, viewer.PrintDocument1, viewer.tsmiFile_PrintPreview)
+                                         intImagesDrawn = CInt(viewer.GetType().GetField("intImageIndexToPrint", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(viewer))
+                                     End If
                                      If viewers.Count > 1 Then Return
                                      astrShown = LabelTexts(viewer)
                                      blnBitmapsWritten = viewer.BitmapFileNames.All(AddressOf File.Exists)
@@ -97,6 +103,12 @@ Public Class ReportTests
                        Assert.Equal(2, viewers.Count)
                        Assert.Empty(viewers(1).BitmapFileNames)
                        Assert.DoesNotContain(host.Requests, Function(r) r.StartsWith("CreateBitmapFile") OrElse r.StartsWith("SetFrame,"))
+
+                       ' Top and bottom only: both images on the one page of "All Images on One Page".
+                       page.optIncludeGraphicSketches_TopAndBottomOnly.Checked = True
+                       page.btnDFMReportFile_View.PerformClick()
+                       steps.Check()
+                       Assert.Equal(2, intImagesDrawn)
                    End Using
                End Sub)
     End Sub
