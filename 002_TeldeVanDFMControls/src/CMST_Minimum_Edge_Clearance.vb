@@ -187,7 +187,7 @@ Public Class CMST_Minimum_Edge_Clearance
             ' The requirement text must be a number, a space and a unit, such as "0.02 in"; only
             ' the number is parsed, in the rule-set culture. Without a space, Substring throws, a
             ' message is shown and the requirement keeps its previous value. It is then converted
-            ' to the checker units, which every later comparison uses.
+            ' to the checker units for the checker; the error margin uses the rule-set value.
             strMEC_Requirement_Outer = Me.MinimumEdgeClearance_Outer.Substring(0, Me.MinimumEdgeClearance_Outer.IndexOf(" "c)).Trim
             dblMEC_Requirement_Outer = c2dbl(strMEC_Requirement_Outer, Me.m_DFMRuleSetCulture)
             If Me.strVMEZUnits <> Me.DFMRuleSetUnits_Geometry Then
@@ -743,9 +743,9 @@ Public Class CMST_Minimum_Edge_Clearance
                         Case "TopCopper", "BottomCopper"
                             ' The margin is negative for a violation. A measured 0.015 against a
                             ' 0.02 requirement gives -0.005.
-                            dblErrorMargin = dblActualEdgeClearance - dblMEC_Requirement_Outer
+                            dblErrorMargin = dblActualEdgeClearance - c2dbl(strMEC_Requirement_Outer, Me.m_DFMRuleSetCulture)
                         Case Else
-                            dblErrorMargin = dblActualEdgeClearance - dblMEC_Requirement_Inner
+                            dblErrorMargin = dblActualEdgeClearance - c2dbl(strMEC_Requirement_Inner, Me.m_DFMRuleSetCulture)
                     End Select
                     strErrorMargin = FormatDouble(dblErrorMargin) & " " & DFMRuleSetUnits_Geometry
                 Catch ex As Exception

@@ -140,6 +140,8 @@ Public Class RuleTests
                        StepTo(host, "Minimum Edge Clearance")
                        Assert.Equal(1, Sent(host, "MinimumEdgeClearance, 1, 0.009793, 6, 9"))
                        Assert.Equal("Error", Rule(Of CMST_Minimum_Edge_Clearance)(host).DFMStatus)
+                       ' MEC 0.1524 mm against the 0.25 mm requirement.
+                       Assert.Equal("-0.09760 mm", Rule(Of CMST_Minimum_Edge_Clearance)(host).lblErrorMargin.Text.Replace(","c, "."c))
                    End Using
                End Sub)
     End Sub
