@@ -461,6 +461,10 @@ Public Class CMST_Minimum_Annular_Ring
                         DFMStatus = "OK"
                     End If
 
+                Else
+                    DFMStatus = "OK"
+                    ErrorQty = 0
+                    WarningQty = 0
                 End If
 
             Else

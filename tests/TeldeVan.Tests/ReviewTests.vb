@@ -250,6 +250,8 @@ Public Class ReviewTests
                        Dim report As Xml.XmlDocument = Program.FormReport(host)
                        Dim traceWidth As Xml.XmlNode = report.SelectSingleNode("/PCBData/DFMRules/Run_DFM_Review/DFM_Rule[Name='Minimum_Trace_Width']")
                        Assert.Equal({"Error", "2", "0"}, {"Status", "ErrorQty", "WarningQty"}.Select(Function(s) traceWidth(s).InnerText))
+                       Dim strAnnularRing As String = "/PCBData/DFMRules/Run_DFM_Review/DFM_Rule[Name='Minimum_Annular_Ring']"
+                       Assert.Equal("Error", report.SelectSingleNode(strAnnularRing)("Status").InnerText)
 
                        Dim results As CMST_Review_DFM_Results = Program.Find(Of CMST_Review_DFM_Results)(host).Single()
                        Assert.Equal("The DFM Review Found Errors", results.lblReviewDFMResults_Details.Text)
@@ -265,6 +267,8 @@ Public Class ReviewTests
                        quote.btnNext.PerformClick()
                        traceWidth = Program.FormReport(host).SelectSingleNode("/PCBData/DFMRules/Run_DFM_Review/DFM_Rule[Name='Minimum_Trace_Width']")
                        Assert.Equal({"OK", "0", "0"}, {"Status", "ErrorQty", "WarningQty"}.Select(Function(s) traceWidth(s).InnerText))
+                       ' The second board's only drill region is not a pad: the review lists Minimum Annular Ring OK.
+                       Assert.Equal({"OK", "0", "0"}, {"Status", "ErrorQty", "WarningQty"}.Select(Function(s) Program.FormReport(host).SelectSingleNode(strAnnularRing)(s).InnerText))
                    End Using
                End Sub)
     End Sub
