@@ -440,7 +440,7 @@ Public Class CMST_Minimum_Annular_Ring
 
     Private Sub EvaluateResults()
 
-        ' In review mode only DFMStatus is set. Markers are built but the panel is not updated.
+        ' In review mode only the status and counts are set. Markers are built but the panel is not updated.
         If blnRunningDFMReview Then
             'Responding here to changes that were sent from VMEZDFM through the Browser at DFMoz.dll, or from 
             'ProcessDFMResults System.Windows.Forms.Control.
