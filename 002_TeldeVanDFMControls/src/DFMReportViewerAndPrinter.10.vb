@@ -33,8 +33,10 @@ Partial Public Class DFMReportViewerAndPrinter
             ' The preview fills the screen's working area, which leaves the taskbar visible.
             PrintPreviewDialog1.Size = New Size(My.Computer.Screen.WorkingArea.Width, My.Computer.Screen.WorkingArea.Height)
             ' Mono's preview leaves its own controller on the document, which a later Print would
-            ' print into; the document's controller is given back.
+            ' print into, and keeps the one a Print's dialog leaves, printing to the printer instead
+            ' of the preview: the preview starts from a plain one and the document's is given back.
             Dim pcPrintController As PrintController = PrintDocument1.PrintController
+            PrintDocument1.PrintController = New StandardPrintController
             PrintPreviewDialog1.ShowDialog()
             PrintDocument1.PrintController = pcPrintController
         Else

@@ -110,8 +110,10 @@ Public Class XMLViewerAndPrinter
                 Try
                     PrintPreviewDialog1.Document = PrintDocument1
                     ' Mono's preview leaves its own controller on the document, which a later Print would
-                    ' print into; the document's controller is given back.
+                    ' print into, and keeps the one a Print's dialog leaves, printing to the printer instead
+                    ' of the preview: the preview starts from a plain one and the document's is given back.
                     Dim pcPrintController As System.Drawing.Printing.PrintController = PrintDocument1.PrintController
+                    PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
                     PrintPreviewDialog1.ShowDialog()
                     PrintDocument1.PrintController = pcPrintController
                 Catch ex As Exception

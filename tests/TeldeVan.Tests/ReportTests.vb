@@ -19,9 +19,14 @@ Public Class ReportTests
                                  Sub(frm)
                                      Dim xmlViewer = DirectCast(frm, TeldeVan.DFMControls.XMLViewerAndPrinter)
                                      strXMLShown = xmlViewer.txtXMLParameters.Text
-                                     ' Print after Print Preview still reaches the printer.
+                                     ' Print after Print Preview still reaches the printer; Print Preview after Print
+                                     ' shows its pages and prints nothing.
+                                     Dim astrBefore As String() = PDFs()
                                      Preview.Of(steps, xmlViewer.PrintDocument1, xmlViewer.tsbPrintPreview)
                                      Print(steps, xmlViewer.tsbPrint)
+                                     Assert.True(Ink(Preview.Of(steps, xmlViewer.PrintDocument1, xmlViewer.tsbPrintPreview).Page) > 1000, "the preview after a print is blank")
+                                     Print(steps, xmlViewer.tsbPrint)
+                                     Assert.Equal(2, PDFs().Except(astrBefore).Count())
                                  End Sub)
                        Dim viewers As New List(Of TeldeVan.DFMControls.DFMReportViewerAndPrinter)
                        Dim astrShown As String() = Nothing
@@ -175,14 +180,24 @@ Public Class ReportTests
                                      Dim viewer = DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter)
                                      astrShown = LabelTexts(viewer)
                                      viewer.tscboReportStyle.SelectedItem = "Default Style"
+                                     Dim astrBefore As String() = PDFs()
                                      preview = Preview.Of(steps, viewer.PrintDocument1, viewer.tsmiFile_PrintPreview)
                                      strPrinted = Print(steps, viewer.tsmiFile_Print)
+                                     ' Print Preview after Print shows its pages and prints nothing.
+                                     Assert.True(Ink(Preview.Of(steps, viewer.PrintDocument1, viewer.tsmiFile_PrintPreview).Page) > 1000, "the preview after a print is blank")
+                                     Print(steps, viewer.tsmiFile_Print)
+                                     Assert.Equal(2, PDFs().Except(astrBefore).Count())
                                      viewer.tsmiFile_PageSetup.PerformClick()
                                      SaveAs(steps, viewer, strSavedFile)
                                  End Sub)
                        ' The report file the analyzer of an earlier run wrote (EZPCBQuoteExcelQuoteParameters).
                        Dim strReport As String = Path.Combine(Application.StartupPath, "data", "reports", "ExcelQuoteParameters.xml")
+                       ' An exception in the message loop (an empty preview's painting) would close every form
+                       ' under Mono here, and the test would not return.
+                       Dim onException As Threading.ThreadExceptionEventHandler = Sub(sender, e) Console.WriteLine(e.Exception)
+                       AddHandler Application.ThreadException, onException
                        Dim host As HostWindow = Program.Start(strReport)
+                       RemoveHandler Application.ThreadException, onException
                        steps.Check()
 
                        Assert.Contains("RalneRio", astrShown)
@@ -298,6 +313,11 @@ Public Class ReportTests
             Next
         Next
         Return intInk
+    End Function
+
+    ''' <summary>The PDFs the default printer has written.</summary>
+    Private Shared Function PDFs() As String()
+        Return Directory.GetFiles(Path.Combine(Environment.GetEnvironmentVariable("TELDEVAN_SERVICES"), "print"), "*.pdf")
     End Function
 
     ''' <summary>Print on a viewer, OK in the print dialog; the PDF the default printer wrote.</summary>
