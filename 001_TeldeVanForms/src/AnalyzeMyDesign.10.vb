@@ -33,6 +33,7 @@ Partial Public Class AnalyzeMyDesign
         ' return it unchanged on a pass, so without this reset a fail from the previous rule would
         ' be reported again for this one.
         intStatus = 0
+        intWorstCaseStatus = 0
 
         Select Case strDFMRuleName
 
@@ -160,7 +161,7 @@ Partial Public Class AnalyzeMyDesign
 
                         'Evaluate whether the raw material is too large
                         strXs = GetMyValueFromString(UC.MaximumPCBArea, m_DFMRuleSetCulture)
-                        astrIs(1) = UC.MaximumPCBArea
+                        astrIs(1) = strXs
                         ' astrIs(0) still holds the board area set for the minimum-area test, so
                         ' this compares the board area with the value now in slot 1.
                         adblXs = GetDoublesFromStringArray(astrIs)
@@ -634,7 +635,7 @@ Partial Public Class AnalyzeMyDesign
                         intWorstCaseStatus = 3
                     End If
 
-                    If cstrStatusMessageLines.Count = 0 Then
+                    If strUndersizedNonPlatedDrills.Count = 0 AndAlso strOversizedNonPlatedDrills.Count = 0 Then
                         cstrStatusMessageLines.Add("All drill sizes are")
                         cstrStatusMessageLines.Add("larger than " & strNewDrill_NonPlatedMaxInch)
                         cstrStatusMessageLines.Add("and smaller than " & strNewDrill_NonPlatedMinInch)
