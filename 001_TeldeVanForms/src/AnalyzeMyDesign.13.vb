@@ -233,7 +233,7 @@ Partial Public Class AnalyzeMyDesign
         Dim keySize As Integer = 0
         Dim blockSize As Integer = 0
         Dim xml_String As String = ""
-        Dim xml_FileStream As FileStream
+        Dim xml_FileStream As FileStream = Nothing
         Dim xml_CryptoStream As CryptoStream
 
         Try
@@ -258,6 +258,10 @@ Partial Public Class AnalyzeMyDesign
             xml_FileStream.Close()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+        Finally
+            If xml_FileStream IsNot Nothing Then
+                xml_FileStream.Close()
+            End If
         End Try
 
         xml_String = xml_String.Trim.Trim(Chr(0))
