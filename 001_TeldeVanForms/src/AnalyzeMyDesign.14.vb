@@ -77,6 +77,7 @@ Partial Public Class AnalyzeMyDesign
                 strIrregularMoveDirection = "CounterClockWise"
                 strIrregularMoveDirectionAfterMove = "Left"
         End Select
+        If strRoutSizeToUse = "" Then Exit Sub
         WF_DFMResults("", "ConvertDataToRoutPaths, " & strRoutNumber & ", " & strIrregularMoveDirection & ", " & strIrregularMoveDirectionAfterMove & ", 0, " & strRoutSizeToUse)
 
         ' GetRoutToolSize formatted the size with ciUS, so it is parsed back with ciUS here
@@ -136,6 +137,7 @@ Partial Public Class AnalyzeMyDesign
                 Next
                 If cstrAllowedRoutSizes.Count <> 0 Then
                     Dim astrAllowedRoutSizesOnly(cstrAllowedRoutSizes.Count - 1) As String
+                    Dim adblAllowedRoutSizes(cstrAllowedRoutSizes.Count - 1) As Double
                     Dim intPrevious As Integer = -1
                     For intLoop = 0 To cstrAllowedRoutSizes.Count - 1
                         strNext = cstrAllowedRoutSizes.Item(intLoop)
@@ -144,10 +146,11 @@ Partial Public Class AnalyzeMyDesign
                         astrNextParts = strNext.Split(CChar("|"))
                         astrNextParts = astrNextParts(1).Trim().Split(CChar(" "))
                         astrAllowedRoutSizesOnly(intLoop) = astrNextParts(0).Trim
+                        adblAllowedRoutSizes(intLoop) = UC.c2dbl(astrAllowedRoutSizesOnly(intLoop), m_DFMRuleSetCulture)
                     Next
-                    ' The sizes are sorted as strings, and the first one after sorting is
-                    ' returned as the smallest.
-                    Array.Sort(astrAllowedRoutSizesOnly)
+                    ' The sizes are sorted by their numeric values, and the first one after
+                    ' sorting is returned as the smallest.
+                    Array.Sort(adblAllowedRoutSizes, astrAllowedRoutSizesOnly)
                     strRoutToolSize = astrAllowedRoutSizesOnly(0)
                 Else
                     ' With no matching entry the size stays empty and still goes through the
@@ -168,6 +171,7 @@ Partial Public Class AnalyzeMyDesign
             ' The format keeps one to six decimals and always uses ciUS, so 3 becomes "3.0"
             ' and 0.0625 stays "0.0625".
             Dim dblRoutSize As Double = UC.c2dbl(strRoutToolSize, m_DFMRuleSetCulture)
+            If Double.IsInfinity(dblRoutSize) Then Return ""
             If strVMEZUnits <> DFMRuleSetUnits_Rout Then
                 dblRoutSize = UC.ConvertNumber(dblRoutSize, DFMRuleSetUnits_Rout, strVMEZUnits)
             End If
@@ -336,8 +340,10 @@ Partial Public Class AnalyzeMyDesign
         Dim PropertyValue As String = e.PropertyValue
         Select Case PropertyToSet
             Case "QuoteWebBrowser_Location"
+                m_QuoteBrowser_Location = PropertyValue
                 SetEZPCBQuoteProperty("QuoteWebBrowser_Location", PropertyValue)
             Case "QuoteWebBrowser_Size"
+                m_QuoteBrowser_Size = PropertyValue
                 SetEZPCBQuoteProperty("QuoteWebBrowser_Size", PropertyValue)
             Case "FavoritePCBManufacturerIDs"
                 FavoritePCBManufacturerIDs = PropertyValue
