@@ -370,7 +370,7 @@ Partial Public Class AnalyzeMyDesign
     Private Sub ProcessCheckMyDesignMode()
         ' The automatic run goes through the Start button, so it follows the same steps as a
         ' manual start.
-        Me.btnStart.PerformClick()
+        btnStart_Click(Me.btnStart, EventArgs.Empty)
 
     End Sub
 
