@@ -366,7 +366,7 @@ Partial Class AnalyzeMyDesign
                     strLayerNameToUse = "BottomSilkScreen"
                     strLayerNumberToUse = GetLayerNumberOf(strLayerNameToUse, cstrLayerNames)
                     If Not strLayerNumberToUse = "" Then
-                        strLayersToTest &= ", " & strLayerNumberToUse
+                        strLayersToTest = If(strLayersToTest = "", strLayerNumberToUse, strLayersToTest & ", " & strLayerNumberToUse)
                     End If
 
                     If Not strLayersToTest = "" Then
@@ -401,7 +401,7 @@ Partial Class AnalyzeMyDesign
                     strLayerNameToUse = "BottomSolderMask"
                     strLayerNumberToUse = GetLayerNumberOf(strLayerNameToUse, cstrLayerNames)
                     If Not strLayerNumberToUse = "" Then
-                        strLayersToTest &= ", " & strLayerNumberToUse
+                        strLayersToTest = If(strLayersToTest = "", strLayerNumberToUse, strLayersToTest & ", " & strLayerNumberToUse)
                     End If
 
                     If Not strLayersToTest = "" Then
@@ -567,7 +567,7 @@ Partial Class AnalyzeMyDesign
                     strLayerNameToUse = "BottomSilkScreen"
                     strLayerNumberToUse = GetLayerNumberOf(strLayerNameToUse, cstrLayerNames)
                     If Not strLayerNumberToUse = "" Then
-                        strLayersToTest &= ", " & strLayerNumberToUse
+                        strLayersToTest = If(strLayersToTest = "", strLayerNumberToUse, strLayersToTest & ", " & strLayerNumberToUse)
                     End If
 
                     If Not strLayersToTest = "" Then
@@ -591,11 +591,11 @@ Partial Class AnalyzeMyDesign
                     strLayerNameToUse = "BottomSolderMask"
                     strLayerNumberToUse = GetLayerNumberOf(strLayerNameToUse, cstrLayerNames)
                     If Not strLayerNumberToUse = "" Then
-                        strLayersToTest &= ", " & strLayerNumberToUse
+                        strLayersToTest = If(strLayersToTest = "", strLayerNumberToUse, strLayersToTest & ", " & strLayerNumberToUse)
                     End If
 
                     If Not strLayersToTest = "" Then
-                        Dim strMTW_Silkscreen() = m_MinimumCharacterThickness_Error.Split(" "c)
+                        Dim strMTW_Silkscreen() = m_MinimumWebStraights_Warning.Split(" "c)
                         Dim strMTW_Silkscreen_ValueOnly As String = strMTW_Silkscreen(0).Trim
                         Dim dblMTW_Silkscreen_Geometry As Double = UC.c2dbl(strMTW_Silkscreen_ValueOnly, m_DFMRuleSetCulture)
                         If strVMEZUnits <> m_DFMRuleSetUnits_Geometry Then
