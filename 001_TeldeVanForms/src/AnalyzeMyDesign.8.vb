@@ -1230,7 +1230,7 @@ Partial Public Class AnalyzeMyDesign
                         ' Up to three decimals are shown, none forced. Example: 20 becomes "20"
                         ' and 3.14159 becomes "3.142".
                         strDensity = dblDensity.ToString("###0.###", m_DFMRuleSetCulture)
-                        strDensity = strDensity & " holes / sq " & DFMRuleSetUnits_Drill
+                        strDensity = strDensity & " holes / sq " & DFMRuleSetUnits_Size
                         cstrStatusMessageLines.Add("Hole Density = " & strDensity)
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
@@ -1930,7 +1930,7 @@ Partial Public Class AnalyzeMyDesign
                                         dblTemp = UC.ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                     End If
                                     strHoleSize = dblTemp.ToString("##0.0#####", m_DFMRuleSetCulture)
-                                    xml_HoleDiameter.InnerText = strHoleSize & " " & strUnits
+                                    xml_HoleDiameter.InnerText = strHoleSize & " " & m_DFMRuleSetUnits_Drill
                                     xml_NewDrillVoid.AppendChild(xml_HoleDiameter)
 
                                     Dim xml_XCoordinate As Xml.XmlElement = Doc.CreateElement("XCoordinate")
@@ -1939,7 +1939,7 @@ Partial Public Class AnalyzeMyDesign
                                         dblTemp = UC.ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                     End If
                                     strHoleXCoordinate = dblTemp.ToString("##0.0#####", m_DFMRuleSetCulture)
-                                    xml_XCoordinate.InnerText = strHoleXCoordinate & " " & strUnits
+                                    xml_XCoordinate.InnerText = strHoleXCoordinate & " " & m_DFMRuleSetUnits_Drill
                                     xml_NewDrillVoid.AppendChild(xml_XCoordinate)
 
                                     Dim xml_YCoordinate As Xml.XmlElement = Doc.CreateElement("YCoordinate")
@@ -1948,7 +1948,7 @@ Partial Public Class AnalyzeMyDesign
                                         dblTemp = UC.ConvertNumber(dblTemp, strVMEZUnits, m_DFMRuleSetUnits_Drill)
                                     End If
                                     strHoleYCoordinate = dblTemp.ToString("##0.0#####", m_DFMRuleSetCulture)
-                                    xml_YCoordinate.InnerText = strHoleYCoordinate & " " & strUnits
+                                    xml_YCoordinate.InnerText = strHoleYCoordinate & " " & m_DFMRuleSetUnits_Drill
                                     xml_NewDrillVoid.AppendChild(xml_YCoordinate)
 
                                     If cstrStatusMessageLines.Count <> 0 Then
@@ -2154,7 +2154,7 @@ Partial Public Class AnalyzeMyDesign
                                         xml_DFMValues.AppendChild(xml_NewMinimimDrillClearance)
                                         cstrStatusMessageLines.Add("The ""PlatedDrills""")
                                         cstrStatusMessageLines.Add("""Minimum Annular Ring"" was found")
-                                        strLayerName = GetLayerNameOf(strLayerNumber, cstrLayerNames)
+                                        strLayerName = GetLayerNameOf(xml_NewMinimimDrillClearance.Item("LayerNumber").InnerText, cstrLayerNames)
                                         If strLayerName = "TopCopper" OrElse _
                                            strLayerName = "BottomCopper" Then
                                             cstrStatusMessageLines.Add("on the " & strLayerName & " layer.")
@@ -2199,7 +2199,7 @@ Partial Public Class AnalyzeMyDesign
                                         xml_DFMValues.AppendChild(xml_NewMinimimDrillClearance)
                                         cstrStatusMessageLines.Add("The ""NonPlatedDrills""")
                                         cstrStatusMessageLines.Add("""Minimum Annular Ring"" was found")
-                                        strLayerName = GetLayerNameOf(strLayerNumber, cstrLayerNames)
+                                        strLayerName = GetLayerNameOf(xml_NewMinimimDrillClearance.Item("LayerNumber").InnerText, cstrLayerNames)
                                         If strLayerName = "TopCopper" OrElse _
                                            strLayerName = "BottomCopper" Then
                                             cstrStatusMessageLines.Add("on the " & strLayerName & " layer.")
@@ -2401,7 +2401,7 @@ Partial Public Class AnalyzeMyDesign
                                         xml_DFMValues.AppendChild(xml_NewMinimimDrillClearance)
                                         cstrStatusMessageLines.Add("The ""PlatedDrills""")
                                         cstrStatusMessageLines.Add("""Minimum Drill Clearance"" was found")
-                                        strLayerName = GetLayerNameOf(strLayerNumber, cstrLayerNames)
+                                        strLayerName = GetLayerNameOf(xml_NewMinimimDrillClearance.Item("LayerNumber").InnerText, cstrLayerNames)
                                         If strLayerName = "TopCopper" OrElse _
                                            strLayerName = "BottomCopper" Then
                                             cstrStatusMessageLines.Add("on the " & strLayerName & " layer.")
@@ -2443,7 +2443,7 @@ Partial Public Class AnalyzeMyDesign
                                         xml_DFMValues.AppendChild(xml_NewMinimimDrillClearance)
                                         cstrStatusMessageLines.Add("The ""NonPlatedDrills""")
                                         cstrStatusMessageLines.Add("""Minimum Drill Clearance"" was found")
-                                        strLayerName = GetLayerNameOf(strLayerNumber, cstrLayerNames)
+                                        strLayerName = GetLayerNameOf(xml_NewMinimimDrillClearance.Item("LayerNumber").InnerText, cstrLayerNames)
                                         If strLayerName = "TopCopper" OrElse _
                                            strLayerName = "BottomCopper" Then
                                             cstrStatusMessageLines.Add("on the " & strLayerName & " layer.")
@@ -2540,10 +2540,8 @@ Partial Public Class AnalyzeMyDesign
                         xml_MinimumEdgeClearance.AppendChild(xml_DFMResults)
 
                         Dim xml_DFMValues As Xml.XmlElement = Doc.CreateElement("DFMValues")
-                        ' strNext still holds the last DFMResults item written by the loop above.
-                        ' Only that item is tested for "No path", and it must be at least seven
-                        ' characters long.
-                        If strNext.Substring(0, 7) = "No path" Then
+                        ' Only the last DFMResults item is tested for "No path".
+                        If cstrDFMResults.Count <> 0 AndAlso cstrDFMResults(cstrDFMResults.Count - 1).StartsWith("No path", System.StringComparison.Ordinal) Then
                             Dim xml_Status_Message = Doc.CreateElement("Status_Message")
                             cstrStatusMessageLines.Add("No path was found on the Board Outline layer. This test cannot be performed.")
                             For Each strNext In cstrStatusMessageLines
@@ -2759,7 +2757,11 @@ Partial Public Class AnalyzeMyDesign
                             For Each xml_ChildNode As Xml.XmlNode In objRoutLayerName.ChildNodes
                                 If xml_ChildNode.Name = "DFMValues" Then
                                     If xml_ChildNode.HasChildNodes Then
-                                        For Each xml_Item As Xml.XmlNode In xml_ChildNode.ChildNodes
+                                        Dim objItems As New ObjectModel.Collection(Of Xml.XmlNode)
+                                        For Each xml_Node As Xml.XmlNode In xml_ChildNode.ChildNodes
+                                            objItems.Add(xml_Node)
+                                        Next
+                                        For Each xml_Item As Xml.XmlNode In objItems
                                             If xml_Item.HasChildNodes Then
                                                 For Each xml_SubItem As Xml.XmlNode In xml_Item.ChildNodes
                                                     Select Case xml_SubItem.Name
@@ -3314,9 +3316,9 @@ Partial Public Class AnalyzeMyDesign
 
 
                     Dim xml_TotalNumberOfPaths_AllLayers = Doc.CreateElement("TotalNumberOfPaths_AllLayers")
-                    ' The all-layers count adds both path totals plus 1. Example: 3 Default paths
-                    ' and 2 Smallest paths give 6.
-                    Dim dblTemp1 As Double = intTotalNumberOfPaths_All_Layers + intTotalNumberOfPaths_All_Layers_Smallest + 1
+                    ' The all-layers count adds both path totals. Example: 3 Default paths
+                    ' and 2 Smallest paths give 5.
+                    Dim dblTemp1 As Double = intTotalNumberOfPaths_All_Layers + intTotalNumberOfPaths_All_Layers_Smallest
                     xml_TotalNumberOfPaths_AllLayers.InnerText = dblTemp1.ToString("#######0", m_DFMRuleSetCulture)
                     xml_RoutInfo.AppendChild(xml_TotalNumberOfPaths_AllLayers)
 
