@@ -218,6 +218,7 @@ Public Class ColorPreferences
                 End If
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
+                Exit Sub
             End Try
 
         End If
@@ -227,11 +228,18 @@ Public Class ColorPreferences
         If txtRed.Text.Length <> 0 AndAlso txtGreen.Text.Length <> 0 AndAlso txtBlue.Text.Length <> 0 Then
 
             Dim NewColor As New Color
-            Dim intRed As Integer = CInt(txtRed.Text)
-            Dim intGreen As Integer = CInt(txtGreen.Text)
-            Dim intBlue As Integer = CInt(txtBlue.Text)
-            NewColor = Color.FromArgb(intRed, intGreen, intBlue)
-            lblSelectedColor.BackColor = NewColor
+            Try
+                Dim intRed As Integer = CInt(txtRed.Text)
+                Dim intGreen As Integer = CInt(txtGreen.Text)
+                Dim intBlue As Integer = CInt(txtBlue.Text)
+                ' A box still holding a value above 255 leaves the preview at its previous color.
+                If intRed <= 255 AndAlso intGreen <= 255 AndAlso intBlue <= 255 Then
+                    NewColor = Color.FromArgb(intRed, intGreen, intBlue)
+                    lblSelectedColor.BackColor = NewColor
+                End If
+            Catch ex As InvalidCastException
+            Catch ex As OverflowException
+            End Try
         End If
 
     End Sub
