@@ -27,12 +27,14 @@ Public Class DataTransfer
         'Obtain the stream used to upload files
         Dim fileStream As Stream = request.GetRequestStream()
 
-        'Write the file to be uploaded to the request stream
-        fileStream.Write(fileBytes, 0, fileBytes.Length)
-
-        ' Cleanup
-        fileStream.Close()
-        fileStream.Dispose()
+        Try
+            'Write the file to be uploaded to the request stream
+            fileStream.Write(fileBytes, 0, fileBytes.Length)
+        Finally
+            ' Cleanup
+            fileStream.Close()
+            fileStream.Dispose()
+        End Try
         Return strResults
     End Function
 
