@@ -35,10 +35,11 @@ Partial Public Class EZPCBQuote
                 xDocXMLData.LoadXml(strXMLData)
             Catch ex As XmlException
                 MessageBox.Show(ex.Message)
+                Exit Sub
             End Try
         End If
 
-        If strXMLData <> "" Then
+        If strXMLData <> "" AndAlso xDocXMLData.Item("DFMRuleSet") IsNot Nothing Then
             Dim xNode As XmlNode = Nothing
             ' Only direct children of DFMRuleSet are visited. An XML comment here is a node named
             ' "#comment", so it takes the Case Else alert.
