@@ -47,16 +47,16 @@ Partial Public Class EZPCBQuote
         ' Collect up all the rules in the XMZ file in case the user decides to analyze all the rules at once
         ' Load the XML document
         Try
-            ' A parse failure is only reported. Whether the rules are read afterwards depends on
-            ' strXMLData being non-empty, not on whether parsing succeeded.
+            ' A parse failure is reported and clears strXMLData, so the rules are then not read.
             xmlDocument.LoadXml(strXMLData)
         Catch ex As Xml.XmlException
             MessageBox.Show(ex.Message)
+            strXMLData = ""
         End Try
 
 
         ' When nothing was decrypted, an empty DFMRuleSet is returned.
-        If strXMLData <> "" Then
+        If strXMLData <> "" AndAlso xmlDocument.Item("DFMRuleSet") IsNot Nothing Then
 
 
             ' Get the current rules names in the DFMRuleSet
@@ -234,6 +234,7 @@ Partial Public Class EZPCBQuote
                 xmlDocument.LoadXml(strXMLData)
             Catch ex As Xml.XmlException
                 MessageBox.Show(ex.Message)
+                strXMLData = ""
             End Try
         End If
 
@@ -255,7 +256,7 @@ Partial Public Class EZPCBQuote
         ' Get the current rules names in the DFMRuleSet
         nodeIndex = -1
 
-        If strXMLData <> "" Then
+        If strXMLData <> "" AndAlso xmlDocument.Item("DFMRuleSet") IsNot Nothing Then
             For Each xmlNode In xmlDocument.Item("DFMRuleSet")
                 ' Declare a variable and set it to the Node Name for clarity purposes
                 Dim strNodeName As String = xmlNode.Name
@@ -289,7 +290,7 @@ Partial Public Class EZPCBQuote
                                                         strXMLData = DecryptXMZFile(fdlgOpen.FileName)
                                                         ' The nested call clears and refills the tree from
                                                         ' the chosen file.
-                                                        BuildDFMTreeView(strXMLData, strXMZFileName)
+                                                        Return BuildDFMTreeView(strXMLData, fdlgOpen.FileName)
                                                     Catch ex As Exception
                                                         MessageBox.Show(ex.Message)
                                                     End Try
@@ -449,6 +450,8 @@ Partial Public Class EZPCBQuote
                 Me.strStopAfter = strOriginal_StopAfter
                 Me.strStopAfterXErrors = strOriginal_StopAfterXErrors
         End Select
+        RemoveHandler dlgSetup_Options.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_FromSetupOptions
+        dlgSetup_Options.Dispose()
     End Sub
 
     ' This subroutine sets the folder image based upon whether all the children have passed or not
@@ -474,7 +477,7 @@ Partial Public Class EZPCBQuote
                         Case 0
                             ' Do nothing if the DFM Rule was not executed
                         Case 1
-                            strDFMImageType = "Question"
+                            If strDFMImageType <> "Warning" Then strDFMImageType = "Question"
                         Case 2
                             strDFMImageType = "Warning"
                         Case 3
