@@ -49,11 +49,12 @@ Partial Public Class EZPCBQuote
                 SetLayerColors(m_ColorPreferences)
             Case "SaveVMEZData"
                 Dim objDFMUserControl As New DFMUserControl
+                Dim objPriorDFMUserControl As DFMUserControl = DFMUserControlThatRaisedDoDFM_Event
                 objDFMUserControl.TempDirectory = TempDirectory
                 objDFMUserControl.QuoteDirectory = strMyQuoteFilesDirectory
                 objDFMUserControl.MyBinFilesDirectory = strMyBinFilesDirectory
                 objDFMUserControl.ReportDirectory = strReportDirectory
-                ' This field still points at the temporary control after the handlers are removed.
+                ' This field points at the temporary control until the handlers are removed.
                 DFMUserControlThatRaisedDoDFM_Event = objDFMUserControl
                 AddHandler objDFMUserControl.WF_DFMResults_Event, AddressOf WF_DFMResults_EventRaised
                 ' Both handlers are attached before SAVMEZD is set, so events the temporary
@@ -63,6 +64,8 @@ Partial Public Class EZPCBQuote
                 objDFMUserControl.SAVMEZD = "OK"
                 RemoveHandler objDFMUserControl.WF_DFMResults_Event, AddressOf WF_DFMResults_EventRaised
                 RemoveHandler objDFMUserControl.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised
+                DFMUserControlThatRaisedDoDFM_Event = objPriorDFMUserControl
+                objDFMUserControl.Dispose()
             Case "AssignNewJobNumber"
                 Dim objDFMUserControl As New DFMUserControl
                 objDFMUserControl = CType(sender, DFMUserControl)
@@ -208,6 +211,7 @@ Partial Public Class EZPCBQuote
                     frmDFMSummary.ShowDialog()
                     RemoveHandler frmDFMSummary.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_DFMSummary
                     RemoveHandler frmDFMSummary.WF_DFMResults_Event, AddressOf WF_DFMResults_EventRaised_FromDFMSummary
+                    frmDFMSummary.Dispose()
                 ElseIf strPropertyValue = "SaveBinFile" Then
                 Else
                     MessageBox.Show("Additional cases need to be handled in EZPCBQuote; SetEZPCBQuoteProperty_EventRaised;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
