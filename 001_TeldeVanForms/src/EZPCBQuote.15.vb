@@ -147,6 +147,7 @@ Partial Public Class EZPCBQuote
                         Dim dlgResult As DialogResult = objDFMReviewCompleted.ShowDialog()
 
                         RemoveHandler objDFMReviewCompleted.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_DFMReviewCompleted
+                        objDFMReviewCompleted.Dispose()
 
                         ' Only OK and Cancel change the flag. Any other result keeps the previous
                         ' value, which is still saved below.
