@@ -440,7 +440,7 @@ Partial Public Class EZPCBQuote
         strFileVersion = ""
 
         ' When no "EZPCBQuote Version" line is found, all four file parts stay -1. Each becomes
-        ' "0-1" below, the conversion at the comparison throws, a message is shown and "OK" is
+        ' "0-1" below, the file version compares as older than the running version, and "OK" is
         ' returned.
         For Each strNext In cstrSavedSettings
             If strNext.IndexOf("="c) <> -1 Then
@@ -510,10 +510,13 @@ Partial Public Class EZPCBQuote
 
         Try
             ' The padded digit string is returned, not the dotted form, and only when the file is
-            ' newer than the running program. Equal or older versions return "OK". A conversion
-            ' failure, such as a joined string too long for Integer, shows a message and also
-            ' returns "OK".
-            If CType(strFileVersion, Integer) > CType(strThisVersion, Integer) Then
+            ' newer than the running program. Equal or older versions return "OK". The parts are
+            ' compared as numbers, major first, so parts of any width are ordered correctly.
+            Dim intCompare As Integer = intFileMajor.CompareTo(intThisMajor)
+            If intCompare = 0 Then intCompare = intFileMinor.CompareTo(intThisMinor)
+            If intCompare = 0 Then intCompare = intFileBuild.CompareTo(intThisBuild)
+            If intCompare = 0 Then intCompare = intFileRevision.CompareTo(intThisRevision)
+            If intCompare > 0 Then
                 Return strFileVersion
             End If
         Catch ex As Exception
