@@ -242,7 +242,11 @@ Partial Public Class EZPCBQuote
                     End If
 
                 Case "SelectedGeographicRegion"
-                    SelectedGeographicRegion = "North America, United States, Canada, Mexico| South America| Europe, Eastern Europe, Northern Europe, Southern Europe, Western Europe| Africa| Asia| Australia"
+                    If strDetail <> String.Empty Then
+                        SelectedGeographicRegion = strDetail
+                    Else
+                        SelectedGeographicRegion = "North America, United States, Canada, Mexico| South America| Europe, Eastern Europe, Northern Europe, Southern Europe, Western Europe| Africa| Asia| Australia"
+                    End If
                     UpdateGeographicRegionLabel(SelectedGeographicRegion)
 
                 Case "ColorPreferences"
