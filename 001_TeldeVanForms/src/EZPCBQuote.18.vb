@@ -26,6 +26,7 @@ Partial Public Class EZPCBQuote
 
         Dim swWriteToFile As New StreamWriter(strFileNameToSave)
 
+        Try
         swWriteToFile.WriteLine("TeldeVan EZPCBQuote Configuration File")
         swWriteToFile.WriteLine(Now.ToLongDateString & ", " & Now.ToLongTimeString)
         swWriteToFile.WriteLine("ViewMasterEZ Version = " & Application.ProductVersion)
@@ -150,7 +151,9 @@ Partial Public Class EZPCBQuote
 
         swWriteToFile.WriteLine("End, Application Settings")
 
+        Finally
         swWriteToFile.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -343,7 +346,7 @@ Partial Public Class EZPCBQuote
             Try
                 ' Directory.Move takes away strDFMRulesDirectory itself, not just its contents.
                 ' From here on the rules folder is missing until the server download refills it or
-                ' the offline branch copies the staging folder back.
+                ' the staging folder is copied back.
                 Directory.Move(strDFMRulesDirectory, strTempDFMRuleSetsDirectory)
 
             Catch unauthEx As UnauthorizedAccessException
@@ -404,6 +407,7 @@ Partial Public Class EZPCBQuote
 
                     Return "Retrieved from Local Storage"
                 Case Windows.Forms.DialogResult.No
+                    RestoreDFMRuleSetsFromStaging(strTempDFMRuleSetsDirectory)
                     Return "Error"
             End Select
         End If
@@ -419,6 +423,7 @@ Partial Public Class EZPCBQuote
                 MessageBox.Show(ex.Message)
             End Try
         Else
+            RestoreDFMRuleSetsFromStaging(strTempDFMRuleSetsDirectory)
             Return "Error"
         End If
 
@@ -430,6 +435,16 @@ Partial Public Class EZPCBQuote
         Return "OK"
 
     End Function
+
+    Private Sub RestoreDFMRuleSetsFromStaging(ByVal strTempDFMRuleSetsDirectory As String)
+        If Directory.Exists(strTempDFMRuleSetsDirectory) Then
+            Try
+                My.Computer.FileSystem.CopyDirectory(strTempDFMRuleSetsDirectory, strDFMRulesDirectory, True)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+        End If
+    End Sub
 
     Private Function GetNewJobNumber() As String
         Dim strJobNumber As String = ""
@@ -509,6 +524,12 @@ Partial Public Class EZPCBQuote
 
 
         Catch ex As Exception
+            If sdrGetNewJobNumber IsNot Nothing AndAlso Not sdrGetNewJobNumber.IsClosed Then
+                sdrGetNewJobNumber.Close()
+            End If
+            If cnGetNewJobNumber IsNot Nothing Then
+                cnGetNewJobNumber.Close()
+            End If
             MessageBox.Show(ex.Message)
         End Try
 
