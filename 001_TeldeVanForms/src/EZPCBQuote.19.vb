@@ -37,6 +37,7 @@ Partial Public Class EZPCBQuote
         Catch ex16 As Exception
             MessageBox.Show(ex16.Message)
             strResult = "Error Creating Zip"
+            Return strResult
         End Try
 
         ' Get the object used to communicate with the server.
@@ -329,9 +330,9 @@ Partial Public Class EZPCBQuote
                 Select Case blnBetaMode
                     ' booContinue stays True, so this case matches only when blnBetaMode is True.
                     Case booContinue
-                        If aPCBVendor.IsBeta Then
-                            ' A Beta vendor whose ID is also in the fixed list above is added a
-                            ' second time, and both entries refer to the same object.
+                        If aPCBVendor.IsBeta AndAlso aPCBVendor.ID <> "300" AndAlso aPCBVendor.ID <> "790" AndAlso aPCBVendor.ID <> "820" AndAlso aPCBVendor.ID <> "850" Then
+                            ' A Beta vendor whose ID is also in the fixed list above was already
+                            ' added there and is not added again.
                             m_PCBVendors.Add(aPCBVendor)
                         End If
                 End Select
@@ -912,9 +913,9 @@ Partial Public Class EZPCBQuote
             End If
         End If
 
-        ' Also reached when the name is empty or no vendor is selected. Item(0) needs the vendor
-        ' to have at least one rule set.
-        If blnMatchFound = False Then
+        ' Also reached when the name is empty. Skipped when no vendor is selected or the vendor
+        ' has no rule set for Item(0).
+        If blnMatchFound = False AndAlso m_SelectedPCBVendor IsNot Nothing AndAlso SelectedPCBVendor.RuleSetCollection.Count <> 0 Then
             MessageBox.Show("The DFM Rule Set called """ & m_SelectedDFMRuleSetName & _
                     """ was not found." & vbCrLf & vbCrLf & _
                     "The default DFM Rule Set for " & SelectedPCBVendor.Name & " has been selected.", _
