@@ -366,7 +366,7 @@ Partial Public Class EZPCBQuote
         ' The last two entries of cstrTreeViewRuleNames are never reached by stepping. With Count
         ' = 10, indexes 0 to 7 step forward, and at 8 or 9 the selection jumps to the final node.
         ' The index plus intNextRuleCount must stay below Count, or the Collection indexer throws.
-        If Me.intSelectedDFMRuleIndex < Me.cstrTreeViewRuleNames.Count - 2 Then ' All rules entered have NOT been processed
+        If Me.intSelectedDFMRuleIndex + intNextRuleCount < Me.cstrTreeViewRuleNames.Count - 1 Then ' All rules entered have NOT been processed
             strNodeName = Me.cstrTreeViewRuleNames(Me.intSelectedDFMRuleIndex + intNextRuleCount)
             Dim tNodes() As TreeNode = Nothing
 
@@ -517,7 +517,7 @@ Partial Public Class EZPCBQuote
             MessageBox.Show("No previous tree node selected in tvDFM occurred in ""ShowNextRule"".", "Fatal Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
-        If Me.intSelectedDFMRuleIndex > 1 Then  ' From the 2nd rule to the 2nd to the last rule
+        If Me.intSelectedDFMRuleIndex - intNextRuleCount > 0 Then  ' From the 2nd rule to the 2nd to the last rule
             strNodeName = Me.cstrTreeViewRuleNames(Me.intSelectedDFMRuleIndex - intNextRuleCount)
             Dim tNodes() As TreeNode = Nothing
             Try
@@ -602,7 +602,7 @@ Partial Public Class EZPCBQuote
                         ' labels show at once.
                         Me.Refresh()
 
-                        ShowNextRule(intNextRuleCount + 1)
+                        ShowPreviousRule(intNextRuleCount + 1)
 
                     Else
 
