@@ -366,6 +366,7 @@ Partial Public Class EZPCBQuote
 
         Catch objXMLException As System.Xml.XmlException
             MessageBox.Show(objXMLException.Message)
+            strDFMStatus = "Question"
         End Try
 
         Dim objFirstXMLNode As Xml.XmlNode = DFMControls.XMLReportFile.GetXMLNode(objXMLDocument, "DFMRules, Run_DFM_Review")
