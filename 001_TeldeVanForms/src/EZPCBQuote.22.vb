@@ -41,11 +41,12 @@ Partial Public Class EZPCBQuote
     blnGetMTWResultsFromXMZFile = False 'This ensures that the SetEZPCBQuoteProperty_EventRaised event doesn't get called during manufacturability tests.
     DeleteUnneededFiles()
 
+    Dim stream As FileStream = Nothing
     Try
       Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
       Dim formatter As BinaryFormatter = New BinaryFormatter()
       formatter.Binder = New MasterBinFileSerializationBinder()
-      Dim stream As FileStream = New FileStream(strFileName, FileMode.Open)
+      stream = New FileStream(strFileName, FileMode.Open)
 
       Dim strConverted As String = ""
       Dim ByteArray As Byte()
@@ -80,6 +81,7 @@ Partial Public Class EZPCBQuote
         Case Else
           MessageBox.Show("Additional cases need to be handled in EZPCBQuote; ReadMasterBinFile;", "Alert to programmer!", _
                           MessageBoxButtons.OK, MessageBoxIcon.Stop)
+          Return "Unexpected file version: " & strConverted
       End Select
 
       ' Only version 2 files carry this fifth block of "Key = Value" lines.
@@ -176,6 +178,8 @@ Partial Public Class EZPCBQuote
       blnReadingMasterBinFile = False
       Return ex.Message
     Finally
+      If stream IsNot Nothing Then stream.Close()
+      blnReadingMasterBinFile = False
       Me.Cursor = System.Windows.Forms.Cursors.Default
     End Try
 
@@ -227,6 +231,7 @@ Partial Public Class EZPCBQuote
       EncryptXMLString(XmlDocOfForm.InnerXml, strXMZFormFileName)
     End If
 
+    Dim stream As FileStream = Nothing
     Try
       Me.Cursor = System.Windows.Forms.Cursors.WaitCursor 'Animated hourglass...
       SaveMainFormToXMLFormFile()
@@ -237,6 +242,7 @@ Partial Public Class EZPCBQuote
       DFMUserControlForSavingMEZDFileOnly.ReportDirectory = strReportDirectory
 
       'To avoid reloading the logo (Drawing.bmp) save the DFMUserControl that raised the most recent DoDFM event:
+      Dim PriorDFMUserControl As DFMControls.DFMUserControl = DFMUserControlThatRaisedDoDFM_Event
       DFMUserControlThatRaisedDoDFM_Event = DFMUserControlForSavingMEZDFileOnly
       ' The handlers are attached only around the SAVMEZD assignment, so events raised while it
       ' runs reach this form.
@@ -247,9 +253,11 @@ Partial Public Class EZPCBQuote
 
       RemoveHandler DFMUserControlForSavingMEZDFileOnly.WF_DFMResults_Event, AddressOf WF_DFMResults_EventRaised
       RemoveHandler DFMUserControlForSavingMEZDFileOnly.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised
+      DFMUserControlThatRaisedDoDFM_Event = PriorDFMUserControl
+      DFMUserControlForSavingMEZDFileOnly.Dispose()
       Dim formatter As New BinaryFormatter
       ' File.Create truncates an existing quote file before anything is written.
-      Dim stream As FileStream = IO.File.Create(strFileName)
+      stream = IO.File.Create(strFileName)
 
       ' The version is written as decimal text, for example 2 gives "2". The reader accepts only
       ' "1" and "2".
@@ -317,6 +325,7 @@ Partial Public Class EZPCBQuote
     Catch ex As Exception
       MessageBox.Show(ex.Message)
     Finally
+      If stream IsNot Nothing Then stream.Close()
       Me.Cursor = System.Windows.Forms.Cursors.Default
     End Try
 
@@ -360,6 +369,7 @@ Partial Public Class EZPCBQuote
       XmlDocOfForm.LoadXml(strXMLFormName)
     Catch xmlex As XmlException
       MessageBox.Show(xmlex.Message)
+      Exit Sub
     End Try
 
     Dim n1, n2, n3, n4, n5, n6 As XmlNode
