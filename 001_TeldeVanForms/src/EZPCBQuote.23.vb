@@ -294,19 +294,22 @@ Partial Public Class EZPCBQuote
                                             Select Case xmlNodesub.Name
                                                 Case "Name"
                                                     ' If no sub-item matches, tsmiSearchSubItem is left
-                                                    ' holding the last ToolStripMenuItem scanned, not
-                                                    ' Nothing, and the Enabled value that follows is
-                                                    ' applied to that item.
-                                                    For Each vMenuItemPossibleControl As Object In tsmiSearchItem.DropDownItems
-                                                        ' The exact type-name test skips separators and any
-                                                        ' type derived from ToolStripMenuItem.
-                                                        If vMenuItemPossibleControl.GetType().Name = "ToolStripMenuItem" Then
-                                                            tsmiSearchSubItem = DirectCast(vMenuItemPossibleControl, ToolStripMenuItem)
-                                                            If tsmiSearchSubItem.Name = xmlNodesub.InnerText Then
-                                                                Exit For
+                                                    ' as Nothing, and the Enabled value that follows
+                                                    ' shows a message instead.
+                                                    tsmiSearchSubItem = Nothing
+                                                    If tsmiSearchItem IsNot Nothing Then
+                                                        For Each vMenuItemPossibleControl As Object In tsmiSearchItem.DropDownItems
+                                                            ' The exact type-name test skips separators and any
+                                                            ' type derived from ToolStripMenuItem.
+                                                            If vMenuItemPossibleControl.GetType().Name = "ToolStripMenuItem" Then
+                                                                Dim tsmiCandidate As ToolStripMenuItem = DirectCast(vMenuItemPossibleControl, ToolStripMenuItem)
+                                                                If tsmiCandidate.Name = xmlNodesub.InnerText Then
+                                                                    tsmiSearchSubItem = tsmiCandidate
+                                                                    Exit For
+                                                                End If
                                                             End If
-                                                        End If
-                                                    Next
+                                                        Next
+                                                    End If
                                                 Case "Enabled"
                                                     If tsmiSearchSubItem IsNot Nothing Then
                                                         Select Case xmlNodesub.InnerText
@@ -348,8 +351,8 @@ Partial Public Class EZPCBQuote
 
                             Select Case xmlNodeToolStripsDetails.Name
                                 Case "Name"
-                                    ' blnFound is reset for each button name, but tsiSearchButton
-                                    ' keeps the last button scanned when nothing matches.
+                                    ' blnFound is reset for each button name, and tsiSearchButton
+                                    ' is cleared when nothing matches.
                                     blnFound = False
                                     For Each vControl As Control In pnlBottom.Controls
                                         If vControl.GetType.Name = "ToolStrip" Then
@@ -372,6 +375,9 @@ Partial Public Class EZPCBQuote
                                             Exit For
                                         End If
                                     Next
+                                    If Not blnFound Then
+                                        tsiSearchButton = Nothing
+                                    End If
                                 Case "Enabled"
                                     If tsiSearchButton IsNot Nothing Then
                                         Select Case xmlNodeToolStripsDetails.InnerText
@@ -542,11 +548,13 @@ Partial Public Class EZPCBQuote
                                                     ' Child nodes are searched under the last matched
                                                     ' top-level node, so a ChildNode entry must follow
                                                     ' its parent's ImageIndex entry.
-                                                    For Each vDFMTreeNodeChild As TreeNode In tnSearchTreeNode.Nodes
-                                                        If vDFMTreeNodeChild.Name = strChildName Then
-                                                            vDFMTreeNodeChild.ImageIndex = iChildImageIndex
-                                                        End If
-                                                    Next
+                                                    If tnSearchTreeNode IsNot Nothing Then
+                                                        For Each vDFMTreeNodeChild As TreeNode In tnSearchTreeNode.Nodes
+                                                            If vDFMTreeNodeChild.Name = strChildName Then
+                                                                vDFMTreeNodeChild.ImageIndex = iChildImageIndex
+                                                            End If
+                                                        Next
+                                                    End If
                                             End Select
                                         Next
                                     End If
