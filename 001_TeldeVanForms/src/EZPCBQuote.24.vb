@@ -80,6 +80,10 @@ Partial Class EZPCBQuote
             FileStr.Close()
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)
+        Finally
+            If Not FileStr Is Nothing Then
+                FileStr.Close()
+            End If
         End Try
     End Sub
 
@@ -101,9 +105,10 @@ Partial Class EZPCBQuote
         End Try
 
         Dim m_CryptoStream As CryptoStream
+        Dim abytData As FileStream = Nothing
 
         Try
-            Dim abytData As FileStream = New FileStream(strXMZFileName, FileMode.Open)
+            abytData = New FileStream(strXMZFileName, FileMode.Open)
             Dim abytReadingBuffer As Byte() = New Byte(CInt(abytData.Length)) {}
 
             m_CryptoStream = New CryptoStream(abytData, m_RinjdaelAlgorithm.CreateDecryptor(), CryptoStreamMode.Read)
@@ -115,6 +120,10 @@ Partial Class EZPCBQuote
             abytData.Close()
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message)
+        Finally
+            If Not abytData Is Nothing Then
+                abytData.Close()
+            End If
         End Try
 
         'Chr(0) was being appended to the end of the string because of something unknown to usto address
@@ -371,6 +380,8 @@ Partial Class EZPCBQuote
                         For intLoop = 1 To APartToAdd.GetUpperBound(0)
                             SelectedGeographicRegionRegion.Add(APartToAdd(intLoop).Trim())
                         Next
+                    Else
+                        SelectedGeographicRegionContinent.Add(strRegionPart.Trim())
                     End If
                 Next
             Else
