@@ -87,6 +87,8 @@ Partial Public Class EZPCBQuote
                         For intLoop = 1 To strTempParts.GetUpperBound(0)
                             cstrMyGeographicSubRegions.Add(strTempParts(intLoop).Trim)
                         Next
+                    Else
+                        cstrMyGeographicRegions.Add(strNextPart.Trim)
                     End If
                 Next
             Else
@@ -238,7 +240,7 @@ Partial Public Class EZPCBQuote
 
     ''' <summary>
     ''' This returns "Done" on success. On an exception whose Data has entries, it returns the
-    ''' exception message. On an exception with no Data entries, it returns an empty string.
+    ''' exception message. On an exception with no Data entries, it also returns the exception message.
     ''' </summary>
     Private Function PE(ByVal strMyUserID As String, ByVal astrPostEvent() As String, ByVal blnSendEmail As Boolean) As String
         Dim strError As String = ""
@@ -267,6 +269,8 @@ Partial Public Class EZPCBQuote
                         ' empty string.
                         cstrPostEventCollection.Add(strError)
                         strError = ex.Message
+                    Else
+                        strError = ex.Message
                     End If
                 End Try
 
@@ -286,6 +290,8 @@ Partial Public Class EZPCBQuote
                             cstrPostEventCollection.Add(deNext.Key.ToString & "     " & deNext.Value.ToString & "|")
                         Next
                         cstrPostEventCollection.Add(strError)
+                        strError = ex.Message
+                    Else
                         strError = ex.Message
                     End If
                 End Try
@@ -323,9 +329,12 @@ Partial Public Class EZPCBQuote
 
     Private Sub bwPostEvent_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) _
         Handles bwPostEvent.RunWorkerCompleted
-        ' This reports 100 whatever e.Error or e.Result holds, so any finished run is treated
-        ' as a success by the ProgressChanged handler.
-        bwPostEvent.ReportProgress(100)
+        ' This reports 100 only when the run raised no error and PE returned "Done", or when
+        ' there was nothing to post, so only those runs are treated as a success by the
+        ' ProgressChanged handler.
+        If e.Error Is Nothing AndAlso (e.Result Is Nothing OrElse CStr(e.Result) = "Done") Then
+            bwPostEvent.ReportProgress(100)
+        End If
     End Sub
 
     'This routine take the string containing each layername and corresponding color
