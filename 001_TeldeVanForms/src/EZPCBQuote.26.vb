@@ -63,6 +63,7 @@ Partial Public Class EZPCBQuote
                 Next chdDFMResults
 
                 Dim DFMResultsSection As XmlNode = rootnodeDFM
+                If DFMResultsSection Is Nothing Then Exit Sub
 
                 Dim strDFMName As String = ""
                 Dim intDFMStatus As Integer = -1
@@ -175,9 +176,10 @@ Partial Public Class EZPCBQuote
             MessageBox.Show(expError.Message)
         End Try
 
+        Dim fstreEZPCBQuote As FileStream = Nothing
         Try
             Dim bytOutput() As Byte = encoding.GetBytes(strToSave)
-            Dim fstreEZPCBQuote As FileStream = New FileStream(strOutFileName, FileMode.Create)
+            fstreEZPCBQuote = New FileStream(strOutFileName, FileMode.Create)
             fstreEZPCBQuote.SetLength(0)
             Dim cryptostream As CryptoStream = New CryptoStream(fstreEZPCBQuote, objRijndaelManaged.CreateEncryptor, CryptoStreamMode.Write)
             cryptostream.Write(bytOutput, 0, bytOutput.Length)
@@ -185,6 +187,7 @@ Partial Public Class EZPCBQuote
             fstreEZPCBQuote.Close()
         Catch expError As Exception
             MessageBox.Show(expError.Message)
+            If Not fstreEZPCBQuote Is Nothing Then fstreEZPCBQuote.Close()
         End Try
 
     End Sub
@@ -216,17 +219,24 @@ Partial Public Class EZPCBQuote
                 MessageBox.Show(expError.Message)
             End Try
 
+            Dim fstreEZPCBQuote As FileStream = Nothing
             Try
-                Dim fstreEZPCBQuote As FileStream = New FileStream(strInFileName, FileMode.Open)
+                fstreEZPCBQuote = New FileStream(strInFileName, FileMode.Open)
                 Dim bytOutput(0 To CInt(fstreEZPCBQuote.Length)) As Byte
                 cryptostream = New CryptoStream(fstreEZPCBQuote, objRijndaelManaged.CreateDecryptor, CryptoStreamMode.Read)
-                cryptostream.Read(bytOutput, 0, CInt(fstreEZPCBQuote.Length))
-                strPostEventCollectionContents = encoding.GetString(bytOutput, 0, bytOutput.Length)
+                Dim intTotalRead As Integer = 0
+                Dim intRead As Integer = cryptostream.Read(bytOutput, 0, CInt(fstreEZPCBQuote.Length))
+                While intRead > 0
+                    intTotalRead += intRead
+                    intRead = cryptostream.Read(bytOutput, intTotalRead, bytOutput.Length - intTotalRead)
+                End While
+                strPostEventCollectionContents = encoding.GetString(bytOutput, 0, intTotalRead)
                 If strPostEventCollectionContents.Length > 1000 Then blnFileWasTooBig = True
                 If (Not cryptostream Is Nothing) Then cryptostream.Close()
                 fstreEZPCBQuote.Close()
             Catch expError As Exception
                 MessageBox.Show(expError.Message)
+                If Not fstreEZPCBQuote Is Nothing Then fstreEZPCBQuote.Close()
             End Try
 
             astrNextParts = strPostEventCollectionContents.Split(CType("|", Char()))
@@ -351,7 +361,7 @@ Partial Public Class EZPCBQuote
                 'This will build a URL on the new site and allow browsing to the customer's data without logging into the web site.
                 If m_JobNumber <> "" Then
                     Dim strEncryptedJobNumberString As String = Me.GetEncryptedJobNumberString(Me.JobNumber)
-                    Dim strLoginURL As String = strRootURL & "/quote/login/login.aspx?hdr=no&encargs=" & strEncryptedJobNumberString
+                    Dim strLoginURL As String = strRootURL & "/quote/login/login.aspx?hdr=no&encargs=" & Uri.EscapeDataString(strEncryptedJobNumberString)
                     myLoginWithJobNumberURL = New Uri(strLoginURL)
                     Try
                         Dim wbTest As Process = Process.Start(strLoginURL)
@@ -370,9 +380,9 @@ Partial Public Class EZPCBQuote
                 strWebsiteInExcelURL = "http://shop.quoteportal.example/pl_quote.php"
                 'Add job number as a parameter to the URL for future processing
                 strWebsiteInExcelURL &= "?job="
-                strWebsiteInExcelURL &= m_JobNumber
+                strWebsiteInExcelURL &= Uri.EscapeDataString(m_JobNumber)
                 strWebsiteInExcelURL &= "&PCBSource="
-                strWebsiteInExcelURL &= strPCBSource
+                strWebsiteInExcelURL &= Uri.EscapeDataString(strPCBSource)
                 Try
                     StoreQuoteParametersOnServer(m_JobNumber, strQuoteParameters)
 
@@ -441,9 +451,9 @@ Partial Public Class EZPCBQuote
         End Select
         Dim strm As StreamWriter
         strm = New StreamWriter(strEZQDiagnosticFileName, blnAppend)
-        Dim strmConfig As StreamReader
-        strmConfig = New StreamReader(strSavedSettingsFileName)
+        Dim strmConfig As StreamReader = Nothing
         Try
+            strmConfig = New StreamReader(strSavedSettingsFileName)
             strm.WriteLine("TeldeVan EZQ Diagnostic File")
             strm.WriteLine("")
             strm.WriteLine("**********************Begin Diagnostic Contents**********************")
@@ -563,6 +573,9 @@ Partial Public Class EZPCBQuote
 
 #Region " Private Sub AddWebBrowser() "
     Private Sub AddWebBrowser()
+        For i As Integer = Me.pnlPromotion.Controls.Count - 1 To 0 Step -1
+            Me.pnlPromotion.Controls(i).Dispose()
+        Next
         If Me.pnlPromotion.Controls.Count <> 0 Then Me.pnlPromotion.Controls.Clear()
         wbPromotion = New WebBrowser
         wbPromotion.Parent = Me.pnlPromotion
@@ -574,6 +587,9 @@ Partial Public Class EZPCBQuote
 #Region " Private Sub AddBannerAdPictureBox() "
     Private Sub AddBannerAdPictureBox()
         If Me.pnlPromotion.Controls.Count <> 0 Then
+            For i As Integer = Me.pnlPromotion.Controls.Count - 1 To 0 Step -1
+                Me.pnlPromotion.Controls(i).Dispose()
+            Next
             Me.pnlPromotion.Controls.Clear()
         End If
         Me.pboxPromotion = New PictureBox
