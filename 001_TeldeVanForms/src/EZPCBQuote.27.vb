@@ -120,6 +120,9 @@ Partial Public Class EZPCBQuote
         Dim SecondLevelNode As TreeNode
 
         If pnlPromotion.Controls.Count <> 0 Then
+            For i As Integer = pnlPromotion.Controls.Count - 1 To 0 Step -1
+                pnlPromotion.Controls(i).Dispose()
+            Next
             pnlPromotion.Controls.Clear()
         End If
 
@@ -158,6 +161,7 @@ Partial Public Class EZPCBQuote
     'Display Startup Screen
     Private Sub DisplayVendorsAtStartup()
         Dim ctl As Control
+        Dim child As Control
         Dim vendors As ShowVendorsAtStartUp
 
         ' Set up panel that will display the startup screen
@@ -168,6 +172,13 @@ Partial Public Class EZPCBQuote
                 If ctl.GetType.Name = "Panel" Then
                     If ctl.Name = "pnlDisplayVendorsAtStartup" Then
                         pnlMiddle.Controls.Remove(ctl)
+                        For Each child In ctl.Controls
+                            If TypeOf child Is ShowVendorsAtStartUp Then
+                                vendors = CType(child, ShowVendorsAtStartUp)
+                                RemoveHandler vendors.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_ShowVendorsAtStartUp
+                            End If
+                        Next
+                        ctl.Dispose()
                     End If
                 End If
             Next ' Test each control
@@ -327,6 +338,7 @@ Partial Public Class EZPCBQuote
         AddHandler objSendMyFileToTeldeVan.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_SendMyFileToTeldeVan
         oResult = objSendMyFileToTeldeVan.ShowDialog
         RemoveHandler objSendMyFileToTeldeVan.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_SendMyFileToTeldeVan
+        objSendMyFileToTeldeVan.Dispose()
     End Sub
 
 #Region "Do File..."
@@ -385,6 +397,7 @@ Partial Public Class EZPCBQuote
                 blnAutomaticallyGetAnInstantQuote = False
         End Select
         RemoveHandler objBudgetaryQuoteOnly.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_BudgetaryQuoteOnly
+        objBudgetaryQuoteOnly.Dispose()
         Return oResult
     End Function
 
