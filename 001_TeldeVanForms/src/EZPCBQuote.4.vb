@@ -12,7 +12,7 @@ Partial Public Class EZPCBQuote
     Public Sub Initialize(ByVal strEZQFileName As String)
 
         ' The bottom panel stays disabled while startup runs. It is enabled again only where
-        ' startup finishes or stops on a version mismatch.
+        ' startup finishes, stops on a version mismatch or the user declines a newer config file.
         Me.pnlBottom.Enabled = False
 
         blnInitilizeInProgress = True
@@ -92,6 +92,8 @@ Partial Public Class EZPCBQuote
                         cstrSavedSettings = RetrieveSavedSettingsCollection()
                     Case Windows.Forms.DialogResult.No
                         DoDFM("DFMCancel")
+                        Me.pnlBottom.Enabled = True
+                        Exit Sub
                 End Select
         End Select
 
@@ -281,8 +283,8 @@ Partial Public Class EZPCBQuote
 
                             ' On "OK" the method returns at once. It skips the element counts, the
                             ' default quote naming and the quote log below. For any other result,
-                            ' QuoteFileName still holds the requested file when the code falls
-                            ' through.
+                            ' the quote gets the default name, so a save does not overwrite the
+                            ' file that could not be read.
                             Select Case strResults
                                 Case "OK"
                                     DoDFM("DisplayStatusMessage, False, Quote file successfully loaded")
@@ -296,6 +298,7 @@ Partial Public Class EZPCBQuote
                             ' quote handling.
                             MessageBox.Show(ex.Message)
                         End Try
+                        QuoteFileName = strMyQuoteFilesDirectory & "\New Quote.ezq"
                     Case ".xml"
                         'This case is for opening DFM Result Files.
 
@@ -310,6 +313,7 @@ Partial Public Class EZPCBQuote
                         DFMDFMReportViewerAndPrinter.NameOfFileToLoad = strEZQFileName
                         DFMDFMReportViewerAndPrinter.ShowDialog()
                         RemoveHandler Me.DFMDFMReportViewerAndPrinter.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_DFMReportViewerAndPrinter
+                        DFMDFMReportViewerAndPrinter.Dispose()
 
                     Case Else
                         MessageBox.Show("Additional cases need to be handled in EZPCBQuote; Initialize", "Alert To Programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -474,7 +478,8 @@ Partial Public Class EZPCBQuote
             'Don't save any changes if the quote wasn't successfully opened.
         End If
 
-        ' This and the exit log entry run whatever the user answered, including Cancel.
+        ' This and the exit log entry run only when the control is closing.
+        If Not Close Then Return Close
         RestoreColorInfo(TempDirectory & "\ColorInfoToRestore.txt")
 
         'Save Post Event Collection to file
