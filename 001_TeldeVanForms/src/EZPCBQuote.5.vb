@@ -35,10 +35,11 @@ Partial Public Class EZPCBQuote
                 Select Case objOFD.ShowDialog()
 
                     Case DialogResult.OK
-                        ' QuoteFileName is set before the file is read, so it keeps the chosen
-                        ' name even when the read fails. The Last Used branch below sets it only
-                        ' after a successful read. The next lines read m_QuoteFileName, so they
-                        ' depend on the property setter storing the name there.
+                        ' QuoteFileName is set before the file is read, so the rule page that the
+                        ' read shows gets the chosen name. A failed read puts the current name
+                        ' back. The next lines read m_QuoteFileName, so they depend on the
+                        ' property setter storing the name there.
+                        Dim strCurrentQuoteFileName As String = m_QuoteFileName
                         QuoteFileName = objOFD.FileName
                         Try
                             Dim strResult As String = ""
@@ -50,6 +51,7 @@ Partial Public Class EZPCBQuote
                                 MessageBox.Show("Smart DFM could not open the file called:" & vbCrLf & vbCrLf & _
                                 "" & m_QuoteFileName & "" & vbCrLf & vbCrLf & _
                                 "The format of the file was not recognized.", "Invalid File Format", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                QuoteFileName = strCurrentQuoteFileName
                                 Return
                             Else
                                 If m_EZQOpenMode = "CheckMyDesign" Then
