@@ -139,6 +139,9 @@ Partial Public Class EZPCBQuote
                         ' Rule sets without promotion content empty the panel, so content from an
                         ' earlier selection does not remain.
                         If pnlPromotion.Controls.Count <> 0 Then
+                            For i As Integer = pnlPromotion.Controls.Count - 1 To 0 Step -1
+                                pnlPromotion.Controls(i).Dispose()
+                            Next
                             pnlPromotion.Controls.Clear()
                         End If
                 End Select
@@ -277,6 +280,7 @@ Partial Public Class EZPCBQuote
                 End Select
 
                 RemoveHandler LoginForm.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_LoginForm
+                LoginForm.Dispose()
 
             Case "ctsmiLogOut"
                 ToolStripSeparator11.Visible = False
@@ -412,8 +416,8 @@ Partial Public Class EZPCBQuote
 #Region "Determine if the User wants to save the existing quote"
 
         ' The prompt appears only when the quote is flagged unsaved and Save is enabled. Cancel
-        ' leaves before any data is deleted. A failed save shows its message and still goes on to
-        ' clear the current quote.
+        ' leaves before any data is deleted. A failed save shows its message and also leaves
+        ' before any data is deleted.
         If blnQuoteFileSaved = False Then
             'check menu save state to determine if the current quote has been saved
             If tsmiQuote_Save.Enabled = True Then
@@ -424,8 +428,12 @@ Partial Public Class EZPCBQuote
                     Case Windows.Forms.DialogResult.Yes
                         Try
                             SaveMasterBinaryFile(m_QuoteFileName, lblDFMTitle.Text)
+                            ' SaveMasterBinaryFile shows its own errors and sets the flag only
+                            ' when the file was written.
+                            If Not blnQuoteFileSaved Then Exit Sub
                         Catch ex As Exception
                             MessageBox.Show(ex.Message)
+                            Exit Sub
                         End Try
                     Case Windows.Forms.DialogResult.No
                         'do nothing
@@ -557,6 +565,9 @@ Partial Public Class EZPCBQuote
                 'Check to see if objects in installation directories' DFM Rules directory exist.  If not, create them.
                 'Create the new File path for each file (for each Manufacturer), and create a subdirectory in next if one is not already present.
                 Dim strVendorName As String = GetPCBVendorNameFromXMZFile(strFileName)
+                If strVendorName = "" Then
+                    Exit Sub
+                End If
                 Dim strDefaultDFMRulesVendorDirectory As String = strDFMRulesDirectory & "\" & strVendorName
                 If (Directory.Exists(strDefaultDFMRulesVendorDirectory) = False) Then
                     Try
@@ -725,6 +736,7 @@ Partial Public Class EZPCBQuote
         DFMReportViewerAndPrinter.ShowDialog()
 
         RemoveHandler DFMReportViewerAndPrinter.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_DFMReportViewerAndPrinter
+        DFMReportViewerAndPrinter.Dispose()
 
         'OpenAnalyzeMyDesign is the same for all users, as far as I know.  It does not how the user will deal with the ReportViewer.
         OpenAnalyzeMyDesignFromCheckMyDesign()
