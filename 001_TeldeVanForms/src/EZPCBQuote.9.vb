@@ -254,8 +254,8 @@ Partial Public Class EZPCBQuote
 
   Private Sub DetermineQuotePlayerButtonStatus(ByVal strQuotePlayerStatus As String)
     Select Case strQuotePlayerStatus
-      Case "Initialize", "Stop"
-        ' "Initialize" or "Stop" quoting
+      Case "Initialize", "Stop", "Pause"
+        ' "Initialize", "Stop" or "Pause" quoting
         btnStartOver.Enabled = False
         btnStart.Enabled = True
         btnNext.Enabled = False
