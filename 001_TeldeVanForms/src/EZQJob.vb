@@ -354,6 +354,8 @@ Friend Class EZQJob
         XMLString = doc.InnerXml
       Catch ex As Exception
         MessageBox.Show(ex.Message)
+        m_BuildMyWebUserDataResults = "Error"
+        Return "Error"
       End Try
 
     Catch ex As Exception
@@ -443,14 +445,17 @@ Friend Class EZQJob
     Dim binaryContent As New Collections.ObjectModel.Collection(Of Byte())
 
     Dim fs As System.IO.FileStream = System.IO.File.Create(strEZJFileNameAndPath)
-    Dim formatter As System.Runtime.Serialization.Formatters.Binary.BinaryFormatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-    Dim fileBits As Byte() = System.IO.File.ReadAllBytes(strMasterFileName)
-    binaryContent.Add(fileBits)
-    Dim tempFileBits As Byte() = System.IO.File.ReadAllBytes(strTempFileAndPath)
-    binaryContent.Add(tempFileBits)
+    Try
+      Dim formatter As System.Runtime.Serialization.Formatters.Binary.BinaryFormatter = New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+      Dim fileBits As Byte() = System.IO.File.ReadAllBytes(strMasterFileName)
+      binaryContent.Add(fileBits)
+      Dim tempFileBits As Byte() = System.IO.File.ReadAllBytes(strTempFileAndPath)
+      binaryContent.Add(tempFileBits)
 
-    formatter.Serialize(fs, binaryContent)
-    fs.Close()
+      formatter.Serialize(fs, binaryContent)
+    Finally
+      fs.Close()
+    End Try
 
     Try
       If System.IO.File.Exists(strTempFileAndPath) Then System.IO.File.Delete(strTempFileAndPath)
@@ -1241,7 +1246,7 @@ Friend Class EZQJob
         Next
       End If
     End If
-    Return child
+    Return Nothing
   End Function
 
   Private Function DecryptXMZFile(ByVal strXMZFileName As String) As String
@@ -1266,10 +1271,11 @@ Friend Class EZQJob
       MessageBox.Show(ex.Message)
     End Try
 
+    Dim xKeyStream As FileStream = Nothing
+    Dim xEncryptedStream As CryptoStream = Nothing
     Try
-      Dim xKeyStream As New FileStream(strXMZFileName, FileMode.Open)
+      xKeyStream = New FileStream(strXMZFileName, FileMode.Open)
       Dim AllBytes() As Byte = New Byte(CInt(xKeyStream.Length)) {}
-      Dim xEncryptedStream As CryptoStream
       xEncryptedStream = New CryptoStream(xKeyStream, sessionKey.CreateDecryptor(), CryptoStreamMode.Read)
       xEncryptedStream.Read(AllBytes, 0, CInt(xKeyStream.Length))
       strReturnValue = encoding.GetString(AllBytes, 0, AllBytes.Length)
@@ -1279,6 +1285,13 @@ Friend Class EZQJob
       xKeyStream.Close()
     Catch ex As Exception
       MessageBox.Show(ex.Message)
+    Finally
+      Try
+        If xEncryptedStream IsNot Nothing Then xEncryptedStream.Close()
+      Catch ex As Exception
+      Finally
+        If xKeyStream IsNot Nothing Then xKeyStream.Close()
+      End Try
     End Try
     strReturnValue = strReturnValue.Trim.Trim(Chr(0))
 
@@ -1336,10 +1349,11 @@ Friend Class EZQJob
     'Time to de-serialize the data blob into its component pieces
     '***********************************************************
 
-    Dim fs As New System.IO.FileStream(strTempFileNameAndPath, System.IO.FileMode.Open)
+    Dim fs As System.IO.FileStream = Nothing
     Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
 
     Try
+      fs = New System.IO.FileStream(strTempFileNameAndPath, System.IO.FileMode.Open)
 
       Dim binaryContents As New Collections.ObjectModel.Collection(Of Byte())
       binaryContents = DirectCast(formatter.Deserialize(fs), Collections.ObjectModel.Collection(Of Byte()))
@@ -1349,7 +1363,7 @@ Friend Class EZQJob
       Try
         System.IO.File.WriteAllBytes(strEzqName, ezqbits)
       Catch ex As Exception
-        MessageBox.Show(ex.Message)
+        Throw
       End Try
 
       Dim binbits As Byte() = binaryContents.Item(1)
@@ -1424,6 +1438,7 @@ Friend Class EZQJob
     If strHour.Length < 2 Then strHour = "0" & strHour
     If strMinute.Length < 2 Then strMinute = "0" & strMinute
     If strSecond.Length < 2 Then strSecond = "0" & strSecond
+    strMillisecond = strMillisecond.PadLeft(3, "0"c)
 
     strFormattedDate = ""
     strFormattedDate = strYear & "-" & strMonth & "-" & strDay & "T" & strHour & ":" & strMinute & ":" & strSecond & "." & strMillisecond
