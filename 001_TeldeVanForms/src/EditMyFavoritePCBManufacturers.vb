@@ -531,7 +531,7 @@ BypassRetrieveVendorInfo:
 
         Try
             Dim binFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-            fs = New System.IO.FileStream(strFavoriteVendorFileName, IO.FileMode.Open)
+            fs = New System.IO.FileStream(strFavoriteVendorFileName, IO.FileMode.Open, IO.FileAccess.Read)
 
             'Declare a common byte variable as a buffer
             Dim strData As String = ""
@@ -576,7 +576,9 @@ BypassRetrieveVendorInfo:
                     'LOGO information
                     abytData = cColl(intIndex + 1)
                     Dim ms As New System.IO.MemoryStream(abytData)
-                    MyUnlistedVendor.CompanyLogo = Bitmap.FromStream(ms)
+                    Using imgUnlistedLogo As Image = Bitmap.FromStream(ms)
+                        MyUnlistedVendor.CompanyLogo = New Bitmap(imgUnlistedLogo)
+                    End Using
                     ms.Close()
 
                     cstrctFavoriteVendors_Unlisted.Add(MyUnlistedVendor)
@@ -643,7 +645,9 @@ BypassRetrieveVendorInfo:
                 pboxMyFavoritePCBManufacturer_1.Image = FV1.CompanyLogo
 
                 ms = New System.IO.MemoryStream(abytSegment2Logo)
-                FV2.CompanyLogo = Bitmap.FromStream(ms)
+                Using imgSegment2Logo As Image = Bitmap.FromStream(ms)
+                    FV2.CompanyLogo = New Bitmap(imgSegment2Logo)
+                End Using
                 pboxMyFavoritePCBManufacturer_2.Image = FV2.CompanyLogo
 
                 'Clean up
@@ -679,6 +683,7 @@ BypassRetrieveVendorInfo:
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            strErrorCode = "Error"
 
         Finally
             If fs IsNot Nothing Then fs.Close()
@@ -698,7 +703,9 @@ BypassRetrieveVendorInfo:
         Dim binFormatter As New Runtime.Serialization.Formatters.Binary.BinaryFormatter
 
         'Create/Open a file to save to
-        Dim fs As System.IO.FileStream = System.IO.File.Create(strFavoriteVendorFileName)
+        Dim strTempFileName As String = strFavoriteVendorFileName + ".tmp"
+        Dim fs As System.IO.FileStream = System.IO.File.Create(strTempFileName)
+        Try
 
         'Convert the FavoriteVender structure to a string
         Dim strVendor As String = ""
@@ -807,8 +814,14 @@ BypassRetrieveVendorInfo:
 
         End If
 
-        'CLEAN Up
-        fs.Close()
+        Finally
+            'CLEAN Up
+            fs.Close()
+        End Try
+
+        'Replace the FV file only after it was fully written
+        System.IO.File.Copy(strTempFileName, strFavoriteVendorFileName, True)
+        System.IO.File.Delete(strTempFileName)
 
     End Sub
 
@@ -1452,6 +1465,7 @@ BypassRetrieveVendorInfo:
         Dim intIndex As Int32 = myPBOX.Name.LastIndexOf("_"c)
         If intIndex <> -1 Then strFVID = myPBOX.Name.Substring(intIndex + 1).Trim
 
+        Me.SelectFavoriteVendorFromList("Elite", strFVID)
 
     End Sub
 
@@ -2387,11 +2401,15 @@ BypassRetrieveVendorInfo:
                     vdrNewFavoriteVendor.ContactName = asFields_CustomerInfo(1).Trim
                     vdrNewFavoriteVendor.QuoteEmailAddress = asFields_CustomerInfo(2).Trim
                     vdrNewFavoriteVendor.CompanyLogo = New Bitmap(Me.GetType(), "Unlisted.png")
-                    vdrNewFavoriteVendor.ID = (Me.cstrctFavoriteVendors_Unlisted.Count + 1).ToString
+                    Dim intNewUnlistedID As Int32 = Me.cstrctFavoriteVendors_Unlisted.Count + 1
+                    Do While Me.GetFavoriteVendorFromCollections(intNewUnlistedID.ToString).ID <> "000"
+                        intNewUnlistedID += 1
+                    Loop
+                    vdrNewFavoriteVendor.ID = intNewUnlistedID.ToString
                     vdrNewFavoriteVendor.IsUnlisted = True
 
                     'Add the manufacturer to the unlisted list
-                    If Not Me.cstrctFavoriteVendors_Unlisted.Contains(vdrNewFavoriteVendor) Then
+                    If Not Me.UnlistedVendorNameExists(vdrNewFavoriteVendor.CompanyName) Then
                         'Add this to the unlisted list
                         Me.cstrctFavoriteVendors_Unlisted.Add(vdrNewFavoriteVendor)
 
@@ -2419,6 +2437,14 @@ BypassRetrieveVendorInfo:
         End Select
 
     End Sub
+
+    Private Function UnlistedVendorNameExists(ByVal strCompanyName As String) As Boolean
+        'PURPOSE: Test if an unlisted manufacturer with this name is already in the list
+        For Each vdr As FavoriteVendor In cstrctFavoriteVendors_Unlisted
+            If vdr.CompanyName = strCompanyName Then Return True
+        Next vdr
+        Return False
+    End Function
 
 #End Region 'EVENT RAISE HANDLER
 
