@@ -29,7 +29,7 @@ Class MyEmail
                         Return ReturnResult
                 End Select
 
-                If Not strEmailAddressToCheck.Contains(".") Then
+                If Not strAddressToCheck(1).Contains(".") Then
                     MessageBox.Show("The ""Return Email Address"" does not contain a "".""", "Invalid Email Address", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ReturnResult = "Invalid"
                     Return ReturnResult
