@@ -160,7 +160,7 @@ Public Class MyWebBrowser
                 If m_JobNumber <> "" Then
                     Dim encJobNumberString As String = GetEncryptedJobNumberString(JobNumber)
                     Dim strHead As String = strRootURL & "/quote/login/login.aspx?hdr=no&encargs="
-                    Dim strTail As String = encJobNumberString
+                    Dim strTail As String = Uri.EscapeDataString(encJobNumberString)
                     Dim strServer As String = strHead & strTail
                     myLoginWithJobNumberURL = New Uri(strServer)
                     Try
@@ -179,9 +179,9 @@ Public Class MyWebBrowser
                 Dim strServer As String = ""
                 strServer = "http://shop.example/pl_quote.php"
                 strServer += "?job="
-                strServer += m_JobNumber
+                strServer += Uri.EscapeDataString(m_JobNumber)
                 strServer += "&PCBSource="
-                strServer += m_PCBSource
+                strServer += Uri.EscapeDataString(m_PCBSource)
                 Try
                     Dim strHttpAuth As String = "USERNAME:PASSWORD"
 
