@@ -320,6 +320,7 @@ Partial Public Class PrepareRequestForQuote
                 ' Detaching after the modal dialog closes stops the dialog instance from holding a
                 ' reference to this form.
                 RemoveHandler rqo.SetEZPCBQuoteProperty_Event, AddressOf Me.SetEZPCBQuoteProperty_EventRaised_From_RequestQuoteOptions
+                rqo.Dispose()
 
             Case "btnSendQuoteRequest"
                 ' This is set before validation runs. Any click of this button, even one that
@@ -533,6 +534,7 @@ Partial Public Class PrepareRequestForQuote
                                         End If
                                         web.ShowDialog()
                                         RemoveHandler web.SetEZPCBQuoteProperty_Event, AddressOf Me.SetEZPCBQuoteProperty_EventRaised_From_RalneRioWebBrowser
+                                        web.Dispose()
 
                                 End Select
 
