@@ -290,7 +290,7 @@ Partial Public Class PrepareRequestForQuote
         'expected delivery date
         Dim intNumberOfBusinessDaysFromToday As Int32 = 0
         ' The value must match one of these texts exactly; anything else, including Nothing,
-        ' leaves the offset at 0. The week options are 7, 14, 21 and 28 calendar days, which land
+        ' leaves the offset at 0. The week options are 5, 10, 15 and 20 business days, which land
         ' on the same weekday as today.
         Select Case m_RFQDefaultDelivery_0
             Case "Today"
@@ -306,13 +306,13 @@ Partial Public Class PrepareRequestForQuote
             Case "5 Business Days from Today"
                 intNumberOfBusinessDaysFromToday = 5
             Case "1 Week from Today"
-                intNumberOfBusinessDaysFromToday = 7
+                intNumberOfBusinessDaysFromToday = 5
             Case "2 Weeks from Today"
-                intNumberOfBusinessDaysFromToday = 14
+                intNumberOfBusinessDaysFromToday = 10
             Case "3 Weeks from Today"
-                intNumberOfBusinessDaysFromToday = 21
+                intNumberOfBusinessDaysFromToday = 15
             Case "4 Weeks from Today"
-                intNumberOfBusinessDaysFromToday = 28
+                intNumberOfBusinessDaysFromToday = 20
             Case Else
                 'do nothing
         End Select
@@ -338,13 +338,13 @@ Partial Public Class PrepareRequestForQuote
             Case "5 Business Days from Today"
                 intNumberOfBusinessDaysFromToday = 5
             Case "1 Week from Today"
-                intNumberOfBusinessDaysFromToday = 7
+                intNumberOfBusinessDaysFromToday = 5
             Case "2 Weeks from Today"
-                intNumberOfBusinessDaysFromToday = 14
+                intNumberOfBusinessDaysFromToday = 10
             Case "3 Weeks from Today"
-                intNumberOfBusinessDaysFromToday = 21
+                intNumberOfBusinessDaysFromToday = 15
             Case "4 Weeks from Today"
-                intNumberOfBusinessDaysFromToday = 28
+                intNumberOfBusinessDaysFromToday = 20
             Case Else
                 'do nothing
         End Select
@@ -714,14 +714,20 @@ Partial Public Class PrepareRequestForQuote
     End Sub
 
     Private Function GetDate(ByVal intNumberOfBusinessDaysFromToday As Int32) As Date
-        'This function receives the number of business days from today (0 = today, 1 = tomorrow, 2 = the day after ...)
+        'This function receives the number of business days from today (0 = today, 1 = the next business day, 2 = the one after ...)
         'and returns the expected delivery date
 
         Dim dtToday As Date = Today
-        ' Despite the name, the count is added as calendar days, and only a result that falls on a
-        ' weekend is moved. Thursday + 2 lands on Saturday and becomes Monday. Friday + 3 is
-        ' Monday directly, and no weekend day is skipped in the count.
-        Dim dtDeliveryDate As Date = dtToday.AddDays(CDbl(intNumberOfBusinessDaysFromToday))
+        ' The date moves one day at a time and only weekdays are counted, so weekend days are
+        ' skipped. Thursday + 2 is Monday, and Friday + 3 is Wednesday.
+        Dim dtDeliveryDate As Date = dtToday
+        Dim intDaysCounted As Int32 = 0
+        Do While intDaysCounted < intNumberOfBusinessDaysFromToday
+            dtDeliveryDate = dtDeliveryDate.AddDays(1)
+            If dtDeliveryDate.DayOfWeek <> DayOfWeek.Saturday AndAlso dtDeliveryDate.DayOfWeek <> DayOfWeek.Sunday Then
+                intDaysCounted += 1
+            End If
+        Loop
 
         ' Saturday moves 2 days and Sunday moves 1, so a weekend result always becomes the
         ' following Monday. With 0 on a Sunday, "Today" also means Monday. Holidays are not
