@@ -337,6 +337,7 @@ Partial Public Class PrepareRequestForQuote
 
                 AddHandler MyQuoteProcessMessage.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_QuoteProcessMessage
                 QuoteProcessMessageReturn = MyQuoteProcessMessage.ShowDialog()
+                MyQuoteProcessMessage.Dispose()
                 Select Case QuoteProcessMessageReturn
                     Case Windows.Forms.DialogResult.OK
                         RemoveHandler MyQuoteProcessMessage.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_QuoteProcessMessage
@@ -365,6 +366,7 @@ Partial Public Class PrepareRequestForQuote
             MySaveJobNumberAndPassword.QuoteDirectory = m_QuoteDirectory
 
             SaveJobNumberAndPasswordReturn = MySaveJobNumberAndPassword.ShowDialog()
+            MySaveJobNumberAndPassword.Dispose()
 
             ' The result of this dialog only changes the status text. The method continues either
             ' way.
@@ -593,15 +595,17 @@ Partial Public Class PrepareRequestForQuote
         ' A send failure is recorded in the returned list and not rethrown.
         Try
             'Send using the SMTP server credentials
-            Dim MySmtpClient As New System.Net.Mail.SmtpClient(MyCommSettings.strSmtpHost, MyCommSettings.intSmtpPort)
-            MySmtpClient.Credentials = New Net.NetworkCredential(MyCommSettings.strCredName, MyCommSettings.strCredPW)
-            MySmtpClient.Send(MyMailMessage)
+            Using MySmtpClient As New System.Net.Mail.SmtpClient(MyCommSettings.strSmtpHost, MyCommSettings.intSmtpPort)
+                MySmtpClient.Credentials = New Net.NetworkCredential(MyCommSettings.strCredName, MyCommSettings.strCredPW)
+                MySmtpClient.Send(MyMailMessage)
+            End Using
 
             SendMailErrors.Add(MyFV.QuoteEmailAddress & "; " & "Email succeeded.")
         Catch ex As Exception
             MessageBox.Show(ex.Message)
             SendMailErrors.Add(MyFV.QuoteEmailAddress & "; " & "Email failed.")
         End Try
+        MyMailMessage.Dispose()
 
         If System.IO.File.Exists(FileName) Then
             ' The attachment must be disposed first, or Delete fails because the file is still
