@@ -435,7 +435,7 @@ Public Class RequestQuoteFromFavoritePCBManufacturers
                 FV0.ID = Me.FV0.ID
                 FV0.IsElite = Me.FV0.IsElite
                 FV0.QuoteEmailAddress = Me.FV0.QuoteEmailAddress
-                If FV0.ContactName <> "Not Set" Then
+                If FV0.ContactName IsNot Nothing AndAlso FV0.ContactName <> "Not Set" Then
                     ' Add the Favorite Vendor only if the Contact Name is set ("Not Set" is not a Contact Name)
                     MyFavoriteVendors.Add(FV0)
                 End If
@@ -445,7 +445,7 @@ Public Class RequestQuoteFromFavoritePCBManufacturers
                 FV1.ID = Me.FV1.ID
                 FV1.IsElite = Me.FV1.IsElite
                 FV1.QuoteEmailAddress = Me.FV1.QuoteEmailAddress
-                If FV1.ContactName <> "Not Set" Then
+                If FV1.ContactName IsNot Nothing AndAlso FV1.ContactName <> "Not Set" Then
                     ' Add the Favorite Vendor only if the Contact Name is set ("Not Set" is not a Contact Name)
                     MyFavoriteVendors.Add(FV1)
                 End If
@@ -455,7 +455,7 @@ Public Class RequestQuoteFromFavoritePCBManufacturers
                 FV2.ID = Me.FV2.ID
                 FV2.IsElite = Me.FV2.IsElite
                 FV2.QuoteEmailAddress = Me.FV2.QuoteEmailAddress
-                If FV2.ContactName <> "Not Set" Then
+                If FV2.ContactName IsNot Nothing AndAlso FV2.ContactName <> "Not Set" Then
                     ' Add the Favorite Vendor only if the Contact Name is set ("Not Set" is not a Contact Name)
                     MyFavoriteVendors.Add(FV2)
                 End If
@@ -656,9 +656,8 @@ Public Class RequestQuoteFromFavoritePCBManufacturers
             Dim abytImage0 As Byte()
             Dim abytImage1 As Byte()
             Dim abytImage2 As Byte()
-            ' FileMode.Open without an access argument asks for read and write access. A read-only
-            ' file therefore fails to open, and the Catch below reports it.
-            fs = New FileStream(strFavoriteVendorFileName, FileMode.Open)
+            ' The file is opened for reading only, so a read-only file can still be read.
+            fs = New FileStream(strFavoriteVendorFileName, FileMode.Open, FileAccess.Read)
             strFVs = ""
 
             ' The Favorite Vendors file holds four serialized byte arrays in a fixed order. The
@@ -727,15 +726,18 @@ Public Class RequestQuoteFromFavoritePCBManufacturers
                 pboxMyFavoritePCBManufacturer_1.Image = FV1.CompanyLogo
 
                 ms = New IO.MemoryStream(abytImage2)
-                FV2.CompanyLogo = Image.FromStream(ms)
+                Using imgLogo2 As Image = Image.FromStream(ms)
+                    FV2.CompanyLogo = New Bitmap(imgLogo2)
+                End Using
                 pboxMyFavoritePCBManufacturer_2.Image = FV2.CompanyLogo
                 ms.Close()
             End If
         Catch ex As Exception
             ' Any read, cast or image failure lands here, including flag text CBool cannot convert
             ' and a type refused by ByteArrayOnlyBinder. The message is shown and the function
-            ' still returns "OK". Fields assigned before the failure keep their new values.
+            ' returns "Error". Fields assigned before the failure keep their new values.
             MessageBox.Show(ex.Message)
+            strReturnValue = "Error"
         Finally
             ' Ensure the file is closed.
             If fs IsNot Nothing Then
@@ -1005,12 +1007,14 @@ Public Class RequestQuoteFromFavoritePCBManufacturers
         Dim PropertyValue As String = e.PropertyValue
 
         Select Case PropertyToSet
-            ' These are forwarded under the QuoteWebBrowser_ names without updating
-            ' QuoteBrowser_Location or QuoteBrowser_Size here. A later PrepareRequestForQuote
-            ' opened from this form still gets the values this form was first given.
+            ' These update QuoteBrowser_Location or QuoteBrowser_Size here and are forwarded
+            ' under the QuoteWebBrowser_ names. A later PrepareRequestForQuote opened from this
+            ' form gets the latest values.
             Case "QuoteWebBrowser_Location"
+                Me.QuoteBrowser_Location = PropertyValue
                 SetEZPCBQuoteProperty("QuoteWebBrowser_Location", PropertyValue)
             Case "QuoteWebBrowser_Size"
+                Me.QuoteBrowser_Size = PropertyValue
                 SetEZPCBQuoteProperty("QuoteWebBrowser_Size", PropertyValue)
             Case "RFQDefaultBoardQty_0"
                 Me.RFQDefaultBoardQty_0 = PropertyValue
