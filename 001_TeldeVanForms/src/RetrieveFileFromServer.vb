@@ -13,6 +13,8 @@ Public Class RetrieveFileFromServer
             Else
                 Me.btnOK.Enabled = False
             End If
+        Else
+            Me.btnOK.Enabled = False
         End If
     End Sub
 
