@@ -186,8 +186,9 @@ Public Class SaveJobNumberAndPassword
 
             ' Encoding.UTF8 matches the UTF-8 named in the declaration and also writes a
             ' byte-order mark.
-            Dim txtwriter As New XmlTextWriter(Job, System.Text.Encoding.UTF8)
+            Dim txtwriter As XmlTextWriter = Nothing
             Try
+                txtwriter = New XmlTextWriter(Job, System.Text.Encoding.UTF8)
                 xmldoc.WriteTo(txtwriter)
                 txtwriter.Close()
             Catch ex As Exception
