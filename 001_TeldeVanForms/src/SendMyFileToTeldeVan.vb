@@ -40,8 +40,10 @@ Public Class SendMyFileToTeldeVan
                     Case "OK"
                     Case "Source File Not Found"
                         MessageBox.Show("Could not find:" & vbCrLf & vbCrLf & "  " & m_strEZPCBQuoteFileName, "File Not Found", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Exit Sub
                     Case "Error Creating Zip"
                         MessageBox.Show("Could not create the following file:" & vbCrLf & vbCrLf & "  " & strMyZipFileName, "Error Creating Zip File", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Exit Sub
                     Case Else
                         MessageBox.Show("Additional cases need to be handled in EZPCBQuote; SetEZPCBQuoteProperty_EventRaised", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Select
@@ -167,9 +169,10 @@ Public Class SendMyFileToTeldeVan
         ' SMTP is not attempted when the zip could not be attached.
         If r_strEmailResult <> strATTACHMENT_ERROR_MESSAGE Then
             Try
-                Dim client As New SmtpClient(objMyCommSettings.strSmtpHost, objMyCommSettings.intSmtpPort)
-                client.Credentials = New System.Net.NetworkCredential(objMyCommSettings.strCredName, objMyCommSettings.strCredPW)
-                client.Send(message)
+                Using client As New SmtpClient(objMyCommSettings.strSmtpHost, objMyCommSettings.intSmtpPort)
+                    client.Credentials = New System.Net.NetworkCredential(objMyCommSettings.strCredName, objMyCommSettings.strCredPW)
+                    client.Send(message)
+                End Using
                 r_strEmailResult = "Email Succeeded"
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
@@ -189,6 +192,7 @@ Public Class SendMyFileToTeldeVan
                 MessageBox.Show(ex.Message)
             End Try
         End If
+        message.Dispose()
         Me.Cursor = Cursors.Default
         Return r_strEmailResult
     End Function
