@@ -113,8 +113,9 @@ Public Class Summary_DFM_Results
             'Load the XML string into the XMLDocument
             xmlDocument.LoadXml(m_XMLString)
 
-            ' The lookup path is always the EZPCBQuote one, whatever DataSource is.
-            Dim xmlNode_Parent As Xml.XmlNode = XMLReportFile.GetXMLNode(xmlDocument, "DFMRules, Run_DFM_Review")
+            ' The lookup path follows DataSource: the analyzer keeps each rule's counts in a
+            ' DFM_Rule child of AnalyzeMyDesign.
+            Dim xmlNode_Parent As Xml.XmlNode = XMLReportFile.GetXMLNode(xmlDocument, If(DataSource = "AnalyzeMyDesign", "AnalyzeMyDesign", "DFMRules, Run_DFM_Review"))
 
             ' A result equal to DocumentElement is treated as "not found".
             If xmlNode_Parent IsNot xmlDocument.DocumentElement Then
@@ -129,7 +130,7 @@ Public Class Summary_DFM_Results
                                     Case "Name"
                                         ' Node names are matched after underscores become spaces,
                                         ' so Min_Trace_Width matches "Min Trace Width". Names from
-                                        ' the AnalyzeMyDesign branch keep their underscores.
+                                        ' the AnalyzeMyDesign branch already have spaces.
                                         If xml_ChildNode.InnerText.Replace("_"c, " "c) = lblDFMRuleName.Text Then
                                             'Retrieve the Error/Warning Counts
                                             For Each XMLNode_Temp As Xml.XmlNode In xmlNode_DFMRule.ChildNodes
@@ -275,8 +276,9 @@ Public Class Summary_DFM_Results
                                 'Display each Child Node of this RuleSet
                                 If xmlNode_RuleSet.HasChildNodes = True Then
                                     ' strName, strStatus and the Qty strings are class fields that
-                                    ' are never reset. A rule missing one of these elements
-                                    ' inherits the previous rule's value.
+                                    ' are reset for each rule. A rule missing one of these elements
+                                    ' keeps the default value.
+                                    strName = "" : strStatus = "" : strErrorQty = "0" : strWarningQty = "0"
                                     For Each xml_ChildNode In xmlNode_RuleSet
                                         Select Case xml_ChildNode.Name
                                             Case "Name"
