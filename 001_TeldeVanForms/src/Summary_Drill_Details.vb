@@ -125,7 +125,12 @@ Public Class Summary_Drill_Details
         ' Old rows must go first, because new rows are placed at the same positions and would
         ' otherwise stack on top of them.
         If pnlDrillDetails_Right_Body.Controls.Count <> 0 Then
+            Dim ctlOld(pnlDrillDetails_Right_Body.Controls.Count - 1) As Control
+            pnlDrillDetails_Right_Body.Controls.CopyTo(ctlOld, 0)
             pnlDrillDetails_Right_Body.Controls.Clear()
+            For Each ctl As Control In ctlOld
+                ctl.Dispose()
+            Next
         End If
         ' Counters are reset on every call so Original and Final figures never add up across
         ' switches. A group with no TotalHoleCount element therefore adds 0 to the total below.
@@ -373,7 +378,6 @@ Public Class Summary_Drill_Details
                                                                                     strPlatingType = XML_LevelFourChildNode.InnerText
                                                                             End Select
                                                                         Next
-                                                                    End If
                                                                     ' Only a LayerType of "PlatedDrills" or
                                                                     ' "NonPlatedDrills" is counted. Any other value
                                                                     ' still gets a row but adds to neither tool count.
@@ -453,6 +457,7 @@ Public Class Summary_Drill_Details
                                                                     End If
                                                                     lblPlating.Parent = pnlDrillDetails_Right_Body
                                                                     lblPlating.Parent = pnlDrillDetails_Right_Body
+                                                                    End If
                                                                 Next
                                                                 ' The "#######" format turns zero into an empty
                                                                 ' string, so zero is written out as "0" separately.
@@ -688,7 +693,11 @@ Public Class Summary_Drill_Details
                                                 End If
                                                 ' The total here is the sum of the record hole
                                                 ' counts, not a value taken from the report.
-                                                lblTotalHoleCount.Text = (intTotalHoleCountPlated + intTotalHoleCountNonPlated).ToString("########", ciCU)
+                                                If intTotalHoleCountPlated + intTotalHoleCountNonPlated = 0 Then
+                                                    lblTotalHoleCount.Text = "0"
+                                                Else
+                                                    lblTotalHoleCount.Text = (intTotalHoleCountPlated + intTotalHoleCountNonPlated).ToString("########", ciCU)
+                                                End If
                                             End If
                                     End Select
                                 Next
@@ -826,7 +835,7 @@ Public Class Summary_Drill_Details
                 Next
             End If
         End If
-        Return xn
+        Return Nothing
     End Function
 
 #End Region
