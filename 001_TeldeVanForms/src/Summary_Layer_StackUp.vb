@@ -103,13 +103,16 @@ Public Class Summary_Layer_StackUp
         Me.pnlLayerStackUp_Body.SuspendLayout()
 
         'Remove the previous rows from the panel and clear its .Controls collection
+        For intControl As Integer = Me.pnlLayerStackUp_Body.Controls.Count - 1 To 0 Step -1
+            Me.pnlLayerStackUp_Body.Controls(intControl).Dispose()
+        Next
         If Me.pnlLayerStackUp_Body.Controls.Count <> 0 Then Me.pnlLayerStackUp_Body.Controls.Clear()
 
         Dim cstrLayerStackUpInformation As New Collection(Of String)
         cstrLayerStackUpInformation = GetLayerStackUpInformation()
 
         ' GetLayerStackUpInformation writes "Error" into the first item to signal failure.
-        If cstrLayerStackUpInformation.Item(0) <> "Error" Then
+        If cstrLayerStackUpInformation.Count = 0 OrElse cstrLayerStackUpInformation.Item(0) <> "Error" Then
             For Me.intRowNumber = 0 To cstrLayerStackUpInformation.Count - 1
                 Me.strNext = cstrLayerStackUpInformation.Item(intRowNumber)
                 Me.astrNextParts = Me.strNext.Split("|"c)
@@ -125,6 +128,7 @@ Public Class Summary_Layer_StackUp
                 Else
                     MessageBox.Show("The Layer StackUp Information is corrupt.  Please contact TeldeVan Technical Support", "Corrupt StackUp Info", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ' Rows already added stay on the panel.
+                    Me.pnlLayerStackUp_Body.ResumeLayout()
                     Exit Sub
                 End If
 
@@ -251,6 +255,7 @@ Public Class Summary_Layer_StackUp
             Next
         Else
             MessageBox.Show("An error occured while trying to retrieve the Layer StackUp Information.  Please contact TeldeVan Technical Support", "Corrupt StackUp Info", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.pnlLayerStackUp_Body.ResumeLayout()
             Exit Sub
         End If
 
@@ -346,6 +351,7 @@ Public Class Summary_Layer_StackUp
 
         ' Third pass: type, polarity and scratch are appended in the order their elements appear
         ' in the XML, so that child order decides the columns.
+        If nodeFound IsNot Nothing AndAlso nodeFound IsNot doc.DocumentElement Then
         For Each nodeNext As XmlNode In nodeFound.ChildNodes
             If nodeNext.HasChildNodes Then
                 For Each nodeChild In nodeNext.ChildNodes
@@ -386,6 +392,7 @@ Public Class Summary_Layer_StackUp
 
             End If
         Next
+        End If
 
         Return cstrXMLInfo
     End Function
