@@ -87,6 +87,8 @@ Public Class UnlockJob
     Private Sub btnUnlock_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnlock.Click
 
         Me.Cursor = Cursors.WaitCursor
+        MyJobNumber = txtJobNumber.Text
+        MyPassword = txtPassword.Text
 
         Dim theDialog As OpenFileDialog = New OpenFileDialog()
         theDialog.InitialDirectory = m_QuoteDirectory
@@ -135,11 +137,16 @@ Public Class UnlockJob
             If ReturnResult <> "OK" Then
                 MessageBox.Show("Could not unlock the .ezj file" & Environment.NewLine & Environment.NewLine & _
                                 "Please contact TeldeVan Technical Support", "File could not be unlocked.", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.Cursor = Cursors.Default
+                Exit Sub
             Else
                 MessageBox.Show("The following files have been saved:" & Environment.NewLine & Environment.NewLine & _
                                 "   " & MyJobNumber & ".bin" & Environment.NewLine & _
                                 "   " & MyJobNumber & ".ezq", "Files Successfully Unlocked", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
+        Else
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End If
         Me.Cursor = Cursors.Default
         DialogResult = DialogResult.OK
@@ -201,6 +208,8 @@ Public Class UnlockJob
                                    "or try again with a different job number.", "Job Number Not Found", _
                                    MessageBoxButtons.OK, MessageBoxIcon.Error)
 
+                reader.Close()
+                cnReadDatabase.Close()
                 RetrieveDataFromServer = "Job Number Not Found"
                 Exit Function
             End If
@@ -211,6 +220,8 @@ Public Class UnlockJob
                     If MyPassword <> strPassword Then
                         MessageBox.Show("You have supplied an incorrect password." & Environment.NewLine & Environment.NewLine & _
                         "Please try again", "Incorrect Password", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        reader.Close()
+                        cnReadDatabase.Close()
                         RetrieveDataFromServer = "Incorrect Password"
                         Exit Function
                     End If
