@@ -223,10 +223,8 @@ Public Class Welcome_Beta
 
             ' Whether we update the combobox or not...
 
-            If Not DontRespondToComboBoxSelectedIndexChanged Then
-                If cboSelectedDFMRuleSet.Items.Contains(m_SelectedDFMRuleSetName) = True Then
-                    cboSelectedDFMRuleSet.SelectedItem = m_SelectedDFMRuleSetName
-                End If
+            If cboSelectedDFMRuleSet.Items.Contains(m_SelectedDFMRuleSetName) = True Then
+                cboSelectedDFMRuleSet.SelectedItem = m_SelectedDFMRuleSetName
             End If
 
 
