@@ -64,15 +64,19 @@ Public Class ACCM_General_PCB_Info
                 ' Both mask lists hold the same items, so picking a mask on either side selects
                 ' the same entry on the other. The flag stops that change from re-entering this
                 ' handler and bouncing back.
+                m_SolderMaskBottom = c.SelectedItem.ToString()
                 blnDontRespond = True
 
                 cboSolderMaskTop.SelectedItem = c.SelectedItem
+                m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString()
 
                 blnDontRespond = False
             Case "cboSolderMaskTop"
+                m_SolderMaskTop = c.SelectedItem.ToString()
                 blnDontRespond = True
 
                 cboSolderMaskBottom.SelectedItem = c.SelectedItem
+                m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString()
 
                 blnDontRespond = False
 
@@ -181,7 +185,10 @@ Public Class ACCM_General_PCB_Info
                         Case "CopperWeight_Inner"
                             If xmlNode.InnerText <> "" Then Me.cboSelectCopperWeight_InnerLayers.SelectedItem = xmlNode.InnerText
                         Case "NumberOfBoardLayers"
-                            If xmlNode.InnerText <> "" Then Me.lblNumberOfBoardLayers.Text = xmlNode.InnerText
+                            If xmlNode.InnerText <> "" Then
+                                Me.lblNumberOfBoardLayers.Text = xmlNode.InnerText
+                                m_NumberOfBoardLayers = xmlNode.InnerText
+                            End If
                         Case "SurfaceFinish"
                             If xmlNode.InnerText <> "" Then Me.cboSelectSurfaceFinish.SelectedItem = xmlNode.InnerText
                         Case "SilkScreenColorTop"
@@ -189,13 +196,22 @@ Public Class ACCM_General_PCB_Info
                         Case "SilkScreenColorBottom"
                             If xmlNode.InnerText <> "" Then Me.cboSilkScreenColorBottom.SelectedItem = xmlNode.InnerText
                         Case "SolderMaskTop"
-                            ' The handler is attached and active while saved answers are restored,
-                            ' so each restored mask also mirrors to the other side.
-                            ' SolderMaskBottom is read after SolderMaskTop, so the saved bottom
-                            ' value ends up on both sides.
-                            If xmlNode.InnerText <> "" Then Me.cboSolderMaskTop.SelectedItem = xmlNode.InnerText
+                            ' The handler is muted while each saved mask is restored, so a
+                            ' restored mask does not mirror to the other side, and the backing
+                            ' field is set here instead.
+                            If xmlNode.InnerText <> "" Then
+                                blnDontRespond = True
+                                Me.cboSolderMaskTop.SelectedItem = xmlNode.InnerText
+                                m_SolderMaskTop = Me.cboSolderMaskTop.SelectedItem.ToString()
+                                blnDontRespond = False
+                            End If
                         Case "SolderMaskBottom"
-                            If xmlNode.InnerText <> "" Then Me.cboSolderMaskBottom.SelectedItem = xmlNode.InnerText
+                            If xmlNode.InnerText <> "" Then
+                                blnDontRespond = True
+                                Me.cboSolderMaskBottom.SelectedItem = xmlNode.InnerText
+                                m_SolderMaskBottom = Me.cboSolderMaskBottom.SelectedItem.ToString()
+                                blnDontRespond = False
+                            End If
                         ' An unknown element shows an alert, and the loop goes on with the
                         ' remaining elements.
                         Case Else
@@ -276,6 +292,7 @@ Public Class ACCM_General_PCB_Info
         Dim intLocation As Integer = strNumberOfBoardLayers.IndexOf("L"c)
         If intLocation <> -1 Then
             lblNumberOfBoardLayers.Text = strNumberOfBoardLayers.Substring(0, intLocation)
+            m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
             Try
                 ' If the prefix is not a number, the message is shown and intNumberOfBoardLayers
                 ' keeps whatever value it already held.
@@ -289,6 +306,7 @@ Public Class ACCM_General_PCB_Info
 
             ' Returns before the thickness, copper and mask lists are rebuilt and before the
             ' backing fields are copied.
+            blnDontRespond = False
             Exit Sub
         End If
 
@@ -500,6 +518,7 @@ Public Class ACCM_General_PCB_Info
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString()
         m_CopperWeight_OuterLayers = cboSelectCopperWeight_OuterLayers.SelectedItem.ToString()
         m_CopperWeight_InnerLayers = cboSelectCopperWeight_InnerLayers.SelectedItem.ToString()
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString()
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString()
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString()
 
@@ -529,6 +548,7 @@ Public Class ACCM_General_PCB_Info
         Dim xmlDoc As XmlDocument = New XmlDocument()
         xmlDoc = GetXMLDocument(Me.XMZFormName)
         Dim ndoGeneralPCBinfoNode As XmlNode = XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, General_PCB_Info")
+        If ndoGeneralPCBinfoNode Is xmlDoc.DocumentElement Then Exit Sub
 
         ' Removes every existing child so the section is rebuilt with no duplicates. The count is
         ' taken first and FirstChild is removed each time because ChildNodes shrinks as nodes go.
