@@ -77,8 +77,10 @@ Public Class ACCM_Select_Specs
                 opt1LayerCopperOnBottomWithoutMask.Checked = False
                 opt2LayerWithoutMask.Checked = False
 
-                ' set advanced layer count cbo to N/A
+                ' set advanced layer count cbo to N/A without running its handler, which would check the 4-layer option
+                RemoveHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
                 cboAdvancedLayerCount.SelectedItem = "N/A"
+                AddHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
         End Select
 
     End Sub
@@ -291,8 +293,13 @@ Public Class ACCM_Select_Specs
                                 Case "10LayerWithMask"
                                     opt10LayerWithMask.Checked = True
                                 Case Else
-                                    ' Prevents code from completing
-                                    MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    If strSelectedSpec.EndsWith(" Layer") Then
+                                        ' Saved from the advanced layer count combo, e.g. "12 Layer"
+                                        cboAdvancedLayerCount.SelectedItem = strSelectedSpec.Substring(0, strSelectedSpec.Length - " Layer".Length)
+                                    Else
+                                        ' Prevents code from completing
+                                        MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    End If
 
                             End Select
                         Case "ContainsPlatedThroughHoles"
