@@ -227,6 +227,7 @@ Public Class AMEU_General_PCB_Info
                             'Please mod GetSelectedSpec upon dev of new standard.
                             If Not n.InnerText = "" Then
                                 cboSelectBoardThickness.SelectedItem = n.InnerText
+                                m_BoardThickness = n.InnerText
                             End If
 
                         Case "CopperWeight"
@@ -236,6 +237,7 @@ Public Class AMEU_General_PCB_Info
                         Case "NumberOfBoardLayers"
                             If Not n.InnerText = "" Then
                                 lblNumberOfBoardLayers.Text = n.InnerText
+                                m_NumberOfBoardLayers = n.InnerText
                             End If
                         Case "SurfaceFinish"
                             If Not n.InnerText = "" Then
@@ -292,6 +294,7 @@ Public Class AMEU_General_PCB_Info
         ' All defaults below are set with the handler off, so the m_ fields are assigned directly
         ' at the end.
         blnDontRespond = True
+        Try
         ' The list is rebuilt with "None" at index 0 and the process entries after it. The
         ' designer items make each list non-empty on the first call, so "None" is always added.
         If Not cboSilkScreenColorTop.Items.Count = 0 Then
@@ -497,16 +500,19 @@ Public Class AMEU_General_PCB_Info
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
-        ' Every combo must have a selection by this point. SelectedItem is Nothing otherwise, and
-        ' ToString fails.
-        m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString
+        ' A combo without a selection has SelectedItem Nothing, which gives an empty string here.
+        m_SilkScreenColorTop = Convert.ToString(cboSilkScreenColorTop.SelectedItem)
         m_SilkScreenColorBottom = "None"
 
-        m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
-        m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
-        m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
-        m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
-        blnDontRespond = False
+        m_BoardThickness = Convert.ToString(cboSelectBoardThickness.SelectedItem)
+        m_CopperWeight = Convert.ToString(cboSelectCopperWeight.SelectedItem)
+        m_SolderMaskTop = Convert.ToString(cboSolderMaskTop.SelectedItem)
+        m_SolderMaskBottom = Convert.ToString(cboSolderMaskBottom.SelectedItem)
+        m_SurfaceFinish = Convert.ToString(cboSelectSurfaceFinish.SelectedItem)
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
+        Finally
+            blnDontRespond = False
+        End Try
     End Sub
     Public Overrides Sub StartDFMStep(ByVal strAutoOrManual As String, ByVal strStopAfter As String, ByVal strDFMTitle As String)
         'Standard for all DFM Controls
@@ -533,6 +539,7 @@ Public Class AMEU_General_PCB_Info
 
         Dim objReportNode As System.Xml.XmlNode
         objReportNode = XMLReportFile.GetXMLNode(objDoc, "DFMRules, General_PCB_Info")
+        If objReportNode Is objDoc.DocumentElement Then Exit Sub
         ' Remove all children, always taking the first, so that only the eight elements below
         ' remain.
         If objReportNode.HasChildNodes = True Then
