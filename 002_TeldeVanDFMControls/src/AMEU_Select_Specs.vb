@@ -22,6 +22,7 @@ Public Class AMEU_Select_Specs
         AddHandler opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
 
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -401,7 +402,9 @@ Public Class AMEU_Select_Specs
         Dim xmlNode As Xml.XmlNode = XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, Select_Specs")
         ' An empty section gets all five elements, built from the controls. A section that already
         ' has children only has those children updated; a missing element is not added.
-        If xmlNode.HasChildNodes = False Then
+        If xmlNode Is xmlDoc.DocumentElement Then
+            ' The Select_Specs section is not present in the report, so nothing is written to it.
+        ElseIf xmlNode.HasChildNodes = False Then
             ' Obtain the Element/Node
 
             ' Expected Values in report/xmlFile
