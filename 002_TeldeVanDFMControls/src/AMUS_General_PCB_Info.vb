@@ -282,6 +282,7 @@ Public Class AMUS_General_PCB_Info
                             ' Only the label changes here. intNumberOfBoardLayers still comes from
                             ' the spec name, so the thickness rules ignore this value.
                             If xmlControl.InnerText <> "" Then lblNumberOfBoardLayers.Text = xmlControl.InnerText
+                            m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
 
                         Case "SurfaceFinish"
 
@@ -576,6 +577,8 @@ Public Class AMUS_General_PCB_Info
         m_SilkScreenColorBottom = "None"
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
 
@@ -621,6 +624,7 @@ Public Class AMUS_General_PCB_Info
         xmlDoc = GetXMLDocument(XMZFormName)
 
         Dim xmlParentNode As XmlNode = XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, General_PCB_Info")
+        If xmlParentNode Is xmlDoc.DocumentElement Then Exit Sub
 
         If xmlParentNode.HasChildNodes = True Then
             Dim intCount As Integer = xmlParentNode.ChildNodes.Count
