@@ -11,6 +11,7 @@ Public Class AMUS_Select_Specs
         AddHandler Me.opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler Me.opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -50,8 +51,10 @@ Public Class AMUS_Select_Specs
         opt1LayerCopperOnTopWithoutMask.Checked = False
         opt1LayerCopperOnBottomWithoutMask.Checked = False
         opt2LayerWithoutMask.Checked = False
-        ' If the combo box was not already on "N/A", this raises cboComboBox_SelectedIndexChanged.
+        ' The combo box handler is detached while "N/A" is set, so it does not replace this choice.
+        RemoveHandler Me.cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
         cboAdvancedLayerCount.SelectedItem = "N/A"
+        AddHandler Me.cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
     End Sub
 
     Private Sub chkCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal ea As System.EventArgs)
@@ -217,7 +220,11 @@ Public Class AMUS_Select_Specs
                                 Case "10LayerWithMask"
                                     Me.opt10LayerWithMask.Checked = True
                                 Case Else
-                                    MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    If strNodeValue.EndsWith(" Layer") Then
+                                        Me.cboAdvancedLayerCount.SelectedItem = strNodeValue.Substring(0, strNodeValue.Length - " Layer".Length)
+                                    Else
+                                        MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    End If
                             End Select
                         Case "ContainsPlatedThroughHoles"
                             strNodeValue = childNode.InnerText
