@@ -60,6 +60,7 @@ Public Class CMST_Align_Copper_Layers
     ''' </summary>
     Private cstrMarginResults As New Collection(Of String)
     Private cstrDimensions As New Collection(Of String)
+    Private lstDrawnLabels As New Collection(Of Label)
 
     ''' <summary>
     ''' Called only once, behind blnMeLoadedAlready. A second call would make every button click run
@@ -402,6 +403,11 @@ Public Class CMST_Align_Copper_Layers
 
         pnlCopperLayers.SuspendLayout()
 
+        For Each lblOld As Label In lstDrawnLabels
+            lblOld.Dispose()
+        Next
+        lstDrawnLabels.Clear()
+
         '
         ' Add labels (e.g., Top Copper, 2, ...)  Use this to select 
         ' which layer to edit or view.
@@ -452,6 +458,8 @@ Public Class CMST_Align_Copper_Layers
                 .Parent = Me.pnlCopperLayers
 
             End With
+            lstDrawnLabels.Add(lblA)
+            lstDrawnLabels.Add(lblStatus)
         Next
 
         pnlCopperLayers.ResumeLayout()
@@ -638,6 +646,8 @@ Public Class CMST_Align_Copper_Layers
 
                                     If "lbl" & strLayerNameWithError = lblLabel.Name Then
                                         Exit For
+                                    Else
+                                        lblLabel = Nothing
                                     End If
                                 End If
 
