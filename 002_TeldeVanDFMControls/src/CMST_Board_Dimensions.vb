@@ -167,7 +167,8 @@ Public Class CMST_Board_Dimensions
     Private Function GetNumericValue(ByVal strText As String, ByVal cinfo As Globalization.CultureInfo) As Double
         Dim dblNumericValue As Double = 0
         Dim intSpacePosition As Integer = strText.IndexOf(" "c)
-        ' With no space, IndexOf returns -1 and Substring throws here, outside the Try.
+        ' With no space, the whole text is taken as the number.
+        If intSpacePosition = -1 Then intSpacePosition = strText.Length
         Dim strText_Number As String = strText.Substring(0, intSpacePosition)
         Try
             ' The culture is matched by name. A culture matching neither case returns 0, and a
@@ -223,12 +224,16 @@ Public Class CMST_Board_Dimensions
                 If cstrDimensions.Count <> 0 Then cstrDimensions.Clear()
                 cstrDimensions = ReadDFMResultsFile(strReturnedFromVMEZQ)
                 Call DetermineDimensions()
-                Call CheckResults()
+                If cstrDimensions.Count = 1 Then
+                    Call CheckResults()
+                Else
+                    DFMStatus = "Error"
+                End If
         End Select
 
     End Sub
     Private Sub DetermineDimensions()
-        ' Any count other than one displays nothing new, yet CheckResults still runs afterwards.
+        ' Any count other than one displays nothing new, and the step is then left in Error.
         If cstrDimensions.Count <> 1 Then
             MessageBox.Show(cstrDimensions.Count.ToString & " line(s) found in response to " & Chr(34) & "GetDimensions" & Chr(34) & "." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Only one line expected.", "Unexpected Line Count", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         Else
