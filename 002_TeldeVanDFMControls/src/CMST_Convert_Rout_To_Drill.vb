@@ -47,8 +47,8 @@ Public Class CMST_Convert_Rout_To_Drill
                 Dim strNonPlatedLayerNumber As String = ""
                 Dim ButtonResponse As DialogResult = DialogResult.None
 
-                ' PerformCheck sets this to the last branch it ran. When both rout layers are
-                ' present it ends as "NonPlated", so only the non-plated branch below runs.
+                ' PerformCheck sets this to the last branch it ran, except that found plated
+                ' elements keep it at "Plated" so they are handled before the non-plated ones.
                 Select Case strPlatedOrNonPlated
                     Case "Plated"
                         If cboDoThisWithElements_PlatedRouts.SelectedItem IsNot Nothing Then
@@ -88,7 +88,8 @@ Public Class CMST_Convert_Rout_To_Drill
                             Select Case cboDoThisWithElements_NonPlatedRouts.SelectedItem.ToString
                                 Case "Xfer to NTH Drill Layer"
                                 Case "Delete from Design"
-                                    MessageBox.Show("Are you sure you want to permanently delete the selected elements from your design?", "Please Confirm Deletion", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                                    ButtonResponse = MessageBox.Show("Are you sure you want to permanently delete the selected elements from your design?", "Please Confirm Deletion", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                                    If ButtonResponse <> DialogResult.Yes Then Exit Sub
                                 Case Else
                                     ButtonResponse = MessageBox.Show("Additional cases need to be handled in CMST_Convert_Rout_To_Drill; btnButton_Click;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End Select
@@ -213,9 +214,7 @@ Public Class CMST_Convert_Rout_To_Drill
             '...Get the largest drill on the plated drill layer
             dblMaxDrillSize = GetLargestDrillSize("PlatedDrill")
             '...Set Layer To Plated Rout Layer
-            If dblMaxDrillSize <> 0.0 Then
-                strRoutLayerNumber = GetLayerNumberOf("PlatedInternalRouts", cstrLayerNames)
-            End If
+            strRoutLayerNumber = GetLayerNumberOf("PlatedInternalRouts", cstrLayerNames)
 
             ' The largest drill is in the rule set's drill units and is converted to the design
             ' units used by the widths, e.g. 1.6 mm becomes about 62.99 mils. If conversion fails,
@@ -272,8 +271,9 @@ Public Class CMST_Convert_Rout_To_Drill
         End If
 
         If blnContainsNonPlatedInternalRouts Then
-            ' When both layers are present, this overwrites the plated value set above.
-            strPlatedOrNonPlated = "NonPlated"
+            ' When both layers are present, this overwrites the plated value set above unless
+            ' plated elements were found.
+            If lblStatus_PlatedRouts.ImageIndex = 0 Then strPlatedOrNonPlated = "NonPlated"
             '...Get the largest drill on the NonPlated drill layer
             dblMaxDrillSize = GetLargestDrillSize("NonPlatedDrill")
             '...Set Layer To NonPlated Rout Layer
@@ -318,7 +318,7 @@ Public Class CMST_Convert_Rout_To_Drill
         End If
 
         ' DFMStatus becomes "OK" only when neither status label shows the error image. Otherwise
-        ' it keeps its earlier value. Auto mode advances unless this step is the StopAfter step.
+        ' it becomes "Error". Auto mode advances unless this step is the StopAfter step.
         If lblStatus_PlatedRouts.ImageIndex = 0 Then
             If lblStatus_NonPlatedRouts.ImageIndex = 0 Then
                 DFMStatus = "OK"
@@ -331,7 +331,11 @@ Public Class CMST_Convert_Rout_To_Drill
                         SetEZPCBQuoteProperty("Advance", "True")
                     End If
                 End If
+            Else
+                DFMStatus = "Error"
             End If
+        Else
+            DFMStatus = "Error"
         End If
         WF_DFMResults("Yes", "")
     End Sub
@@ -345,7 +349,9 @@ Public Class CMST_Convert_Rout_To_Drill
             cboDoThisWithElements_PlatedRouts.Enabled = True
             txtElementsFound_PlatedRouts.Text = "TBD"
         Else
-            cboDoThisWithElements_PlatedRouts.Items.Add("N/A")
+            If cboDoThisWithElements_PlatedRouts.Items.IndexOf("N/A") = -1 Then
+                cboDoThisWithElements_PlatedRouts.Items.Add("N/A")
+            End If
             cboDoThisWithElements_PlatedRouts.SelectedItem = "N/A"
             cboDoThisWithElements_PlatedRouts.Enabled = False
             txtElementsFound_PlatedRouts.Text = "None"
@@ -359,7 +365,9 @@ Public Class CMST_Convert_Rout_To_Drill
             cboDoThisWithElements_NonPlatedRouts.Enabled = True
             txtElementsFound_NonPlatedRouts.Text = "TBD"
         Else
-            cboDoThisWithElements_NonPlatedRouts.Items.Add("N/A")
+            If cboDoThisWithElements_NonPlatedRouts.Items.IndexOf("N/A") = -1 Then
+                cboDoThisWithElements_NonPlatedRouts.Items.Add("N/A")
+            End If
             cboDoThisWithElements_NonPlatedRouts.SelectedItem = "N/A"
             cboDoThisWithElements_NonPlatedRouts.Enabled = False
             txtElementsFound_NonPlatedRouts.Text = "None"
@@ -501,7 +509,7 @@ Public Class CMST_Convert_Rout_To_Drill
 
         '...This code adds/removes nodes to the FormReport File
         If Not xmlDFMControlList Is xmlDocument.DocumentElement Then
-            If Not xmlDFMControlList.HasChildNodes Then
+            If xmlDFMControlList.HasChildNodes Then
                 xmlDFMControlList.RemoveAll()
             End If
 
