@@ -448,6 +448,8 @@ CheckResults:
 
                 If cstrDrillVoids.Count <> 0 Then
                     DFMStatus = "Error"
+                    ErrorQty = cstrDrillVoids.Count
+                    WarningQty = 0
                 Else
                     DFMStatus = "OK"
                 End If
@@ -575,6 +577,7 @@ CheckResults:
 
                             ' This shows the first void at once, because intErrorNumber moves from
                             ' 0 to 1.
+                            intErrorNumber = 0
                             ShowNextError()
                     End Select
 
