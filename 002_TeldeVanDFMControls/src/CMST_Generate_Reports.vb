@@ -603,6 +603,7 @@ Public Class CMST_Generate_Reports
         AddHandler DFMReportViewerAndPrinter.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_DFMReportViewerAndPrinter
         DFMReportViewerAndPrinter.ShowDialog()
         RemoveHandler DFMReportViewerAndPrinter.SetEZPCBQuoteProperty_Event, AddressOf SetEZPCBQuoteProperty_EventRaised_From_DFMReportViewerAndPrinter
+        DFMReportViewerAndPrinter.Dispose()
 
         WF_DFMResults("Yes", "")
     End Sub
@@ -820,7 +821,9 @@ Public Class CMST_Generate_Reports
         If System.IO.File.Exists(strBitmapFileName) = True Then
             Try
                 Dim fs As New System.IO.FileStream(strBitmapFileName, System.IO.FileMode.Open)
-                imgTopCopperAndBoardOutline = System.Drawing.Image.FromStream(fs)
+                Using imgFromFile As System.Drawing.Image = System.Drawing.Image.FromStream(fs)
+                    imgTopCopperAndBoardOutline = New System.Drawing.Bitmap(imgFromFile)
+                End Using
                 fs.Close()
                 System.IO.File.Delete(strBitmapFileName)
             Catch ex As Exception
