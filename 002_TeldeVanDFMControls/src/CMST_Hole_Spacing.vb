@@ -174,8 +174,8 @@ Public Class CMST_Hole_Spacing
         Next
 
         Call AssignDFMParamters()
-        ' If parsing fails, the message is shown and the check goes on with whatever values were
-        ' assigned before the failure.
+        ' If parsing or conversion fails, the message is shown and the check stops without
+        ' judging any hole pairs.
         Try
             'convert all numbers to double values
             dblHoleRangeLow_MinimumSize = c2dbl(strHoleRangeLow_MinimumSize, m_DFMRuleSetCulture)
@@ -201,6 +201,8 @@ Public Class CMST_Hole_Spacing
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Call WF_DFMResults("Yes", "")
+            Exit Sub
         End Try
 
         Dim dblLargestMinimumHoleSpacingValue As Double = 0.0
@@ -462,7 +464,6 @@ Public Class CMST_Hole_Spacing
                 ' Overlapping pairs are always errors, whatever the limits, and ErrorQty is not
                 ' incremented for them here. EvaluateResults recounts from the list sizes.
                 cstrHoleSpacingErrors.Add(strErrorMarkerDetails & strErrorDescription)
-                strErrorMargin = FormatString(dblErrorMargin) & " " & DFMRuleSetUnits_Geometry
 
                 strLabelDetail = strHD1 & "| " & strXCoordinate1 & "| " & strYCoordinate1 & "| " & strHD2 & "| " & strXCoordinate2 & "| " & strYCoordinate2 & "| "
                 strLabelDetail &= strHS & "| " & strErrorMargin & "| " & strDrillLayerName
@@ -497,16 +498,17 @@ Public Class CMST_Hole_Spacing
     ''' intErrorNumber is one-based.
     ''' </summary>
     Private Sub ShowNextError()
-        ' The boxes are reset from the counts on every call, so a choice the user made is replaced
-        ' here. Each change raises chkCB_CheckStateChanged.
+        ' A box whose count is zero is always unchecked. A box with entries is checked only on the
+        ' first call after a check, so a later choice the user made is kept. Each change raises
+        ' chkCB_CheckStateChanged.
         If ErrorQty = 0 Then
             chkErrors.CheckState = CheckState.Unchecked
-        Else
+        ElseIf intErrorNumber = 0 Then
             chkErrors.CheckState = CheckState.Checked
         End If
         If WarningQty = 0 Then
             chkWarnings.CheckState = CheckState.Unchecked
-        Else
+        ElseIf intErrorNumber = 0 Then
             chkWarnings.CheckState = CheckState.Checked
         End If
         Dim strNextError As String = ""
