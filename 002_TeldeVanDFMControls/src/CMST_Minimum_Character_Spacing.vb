@@ -259,7 +259,7 @@ Public Class CMST_Minimum_Character_Spacing
         If Not strSilkScreenColorBottom = "None" Then
             strLayerNumber = GetLayerNumberOf("BottomSilkScreen", cstrLayerNames)
             'This variable will define what layers we want to test.
-            strLayersToTest = strLayersToTest & ", " & strLayerNumber
+            strLayersToTest = If(strLayersToTest = "", strLayerNumber, strLayersToTest & ", " & strLayerNumber)
         Else
             'None tested
         End If
@@ -269,8 +269,7 @@ Public Class CMST_Minimum_Character_Spacing
     End Function
     ''' <summary>
     ''' Steps to the next finding and wraps around. With 3 warnings, successive calls show 1, 2, 3,
-    ''' 1. Requires at least one entry in cstrWarnings and cstrLabelDetails; EvaluateResults only
-    ''' calls it in that case.
+    ''' 1. With no entry in cstrLabelDetails it does nothing.
     ''' </summary>
     Private Sub ShowNextError()
         Dim strLabelDetails As String = ""
@@ -278,7 +277,8 @@ Public Class CMST_Minimum_Character_Spacing
         'Called if you click the Next button and there were more markers to show or on the first call to the next sub (ReCheck).
         'Get the error details, one-by-one for the next error.
         intStartIndex = 1
-        intEndIndex = cstrWarnings.Count
+        intEndIndex = cstrLabelDetails.Count
+        If intEndIndex = 0 Then Exit Sub
         If intErrorNumber < intEndIndex Then
             intErrorNumber += 1
         Else
@@ -308,7 +308,11 @@ Public Class CMST_Minimum_Character_Spacing
         lblY2.Text = strY2
         lblMCS.Text = strMCS
         lblErrorMargin.Text = strErrorMargin
-        lblRemainingErrors.Text = intErrorNumber & " of " & WarningQty.ToString & " Warnings"
+        If intErrorNumber <= ErrorQty Then
+            lblRemainingErrors.Text = intErrorNumber & " of " & ErrorQty.ToString & " Errors"
+        Else
+            lblRemainingErrors.Text = (intErrorNumber - ErrorQty) & " of " & WarningQty.ToString & " Warnings"
+        End If
 
         'Draw the marker for the given error count.
         ShowError(cstrErrorMarkers, intErrorNumber)
@@ -544,13 +548,13 @@ Public Class CMST_Minimum_Character_Spacing
                 Case "No"
                     'The user might use the SolderMaskVerification form to edit silkscreen attributes, so we have to cover the don't stop on
                     'silkscreen layers selection for MCT.
-                    If cstrWarnings.Count <> 0 Then
+                    If cstrLabelDetails.Count <> 0 Then
                         'Pass the markers to the calling form Marker listbox.             
                         CreateErrorMarkerCollection()
                         ' The file is written from the full merged list, so indices run from 0 to
                         ' cstrErrorMarkers.Count - 1.
                         CreateErrorMarkerFile(cstrErrorMarkers, 0, cstrErrorMarkers.Count - 1, m_strMarkerFileName)
-                        SetEZPCBQuoteProperty("ErrorCount", "0")
+                        SetEZPCBQuoteProperty("ErrorCount", ErrorQty.ToString)
                         SetEZPCBQuoteProperty("WarningCount", WarningQty.ToString)
                     End If
 
@@ -578,7 +582,7 @@ Public Class CMST_Minimum_Character_Spacing
         End If
 
         'if in Manual mode .
-        If cstrWarnings.Count <> 0 Then
+        If cstrLabelDetails.Count <> 0 Then
 
             'Pass the markers to the calling form Marker listbox and display the first marker.
             CreateErrorMarkerCollection()
@@ -637,7 +641,7 @@ Public Class CMST_Minimum_Character_Spacing
         End If
 
         'Update the final error and warning counts.
-        SetEZPCBQuoteProperty("ErrorCount", "0")
+        SetEZPCBQuoteProperty("ErrorCount", cstrErrors.Count.ToString)
         SetEZPCBQuoteProperty("WarningCount", cstrWarnings.Count.ToString)
     End Sub
     ''' <summary>
