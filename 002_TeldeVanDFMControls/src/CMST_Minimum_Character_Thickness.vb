@@ -140,7 +140,7 @@ Public Class CMST_Minimum_Character_Thickness
                 strMargin = dblMargin.ToString("##0.000###", ciUS)
                 WF_DFMResults("", "MinimumTraceWidth, " & strMargin & ", " & strMCT_Requirement_Warning_VMEZ & ", " & lstrLayerNumbersToTest)
             Else
-                strMCT_Requirement_Error_VMEZ = dblMCT_Requirement_Error.ToString("##0.000###", ciUS)
+                strMCT_Requirement_Error_VMEZ = dblMCT_Requirement_Error_VMEZ.ToString("##0.000###", ciUS)
                 WF_DFMResults("", "MinimumTraceWidth, " & strMCT_Requirement_Error_VMEZ & ", " & strMCT_Requirement_Warning_VMEZ & ", " & lstrLayerNumbersToTest)
             End If
         Else
@@ -177,7 +177,7 @@ Public Class CMST_Minimum_Character_Thickness
         End If
         If strSilkScreenColorBottom <> "None" Then
             strLayerNumber = GetLayerNumberOf("BottomSilkScreen", cstrLayerNames)
-            DetermineLayersToTest &= ", " & strLayerNumber
+            DetermineLayersToTest &= If(DetermineLayersToTest = "", "", ", ") & strLayerNumber
         End If
         ' Both colors set to "None" overrides anything built above.
         If strSilkScreenColorTop = "None" And strSilkScreenColorBottom = "None" Then
@@ -187,11 +187,12 @@ Public Class CMST_Minimum_Character_Thickness
 
     Private Sub ShowNextError()
         Dim strLabelDetails As String = ""
-        ' The counter runs from 1 to the warning count and wraps back to 1. Example: with three
-        ' warnings, the click after the third shows the first again. cstrLabelDetails must hold at
-        ' least one entry, or the lookup below throws.
+        ' The counter runs from 1 to the finding count and wraps back to 1. Example: with three
+        ' findings, the click after the third shows the first again. With no findings the click
+        ' does nothing.
         intStartIndex = 1
-        intEndIndex = cstrWarnings.Count
+        intEndIndex = cstrLabelDetails.Count
+        If intEndIndex = 0 Then Return
         If intErrorNumber < intEndIndex Then
             intErrorNumber += 1
         Else
@@ -216,7 +217,11 @@ Public Class CMST_Minimum_Character_Thickness
         lblY2.Text = strY2
         lblMCT.Text = strMCT
         lblErrorMargin.Text = strErrorMargin
-        lblRemainingErrors.Text = intErrorNumber & " of " & WarningQty.ToString & " Warnings"
+        If intErrorNumber <= ErrorQty Then
+            lblRemainingErrors.Text = intErrorNumber & " of " & ErrorQty.ToString & " Errors"
+        Else
+            lblRemainingErrors.Text = (intErrorNumber - ErrorQty) & " of " & WarningQty.ToString & " Warnings"
+        End If
         ShowError(cstrErrorMarkers, intErrorNumber)
     End Sub
 
@@ -404,10 +409,10 @@ Public Class CMST_Minimum_Character_Thickness
                         ' In auto mode without a stop, the marker file is written and then deleted
                         ' below once the status is known. The method returns before any label on
                         ' this control is updated.
-                        If cstrWarnings.Count <> 0 Then
+                        If cstrErrors.Count + cstrWarnings.Count <> 0 Then
                             CreateErrorMarkerCollection()
                             CreateErrorMarkerFile(cstrErrorMarkers, 0, cstrErrorMarkers.Count - 1, m_strMarkerFileName)
-                            SetEZPCBQuoteProperty("ErrorCount", "0")
+                            SetEZPCBQuoteProperty("ErrorCount", ErrorQty.ToString)
                             SetEZPCBQuoteProperty("WarningCount", WarningQty.ToString)
                         End If
                         DFMStatus = DetermineDFMStatus()
@@ -427,7 +432,7 @@ Public Class CMST_Minimum_Character_Thickness
             End If
         End If
 
-        If cstrWarnings.Count <> 0 Then
+        If cstrErrors.Count + cstrWarnings.Count <> 0 Then
             CreateErrorMarkerCollection()
             CreateErrorMarkerFile(cstrErrorMarkers, 0, cstrErrorMarkers.Count - 1, m_strMarkerFileName)
             WF_DFMResults("No", "ShowErrors, True, " & m_strMarkerFileName)
@@ -464,7 +469,7 @@ Public Class CMST_Minimum_Character_Thickness
         Else
             If StopOnSilkScreenWarnings = "No" Then SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
         End If
-        SetEZPCBQuoteProperty("ErrorCount", "0")
+        SetEZPCBQuoteProperty("ErrorCount", cstrErrors.Count.ToString)
         SetEZPCBQuoteProperty("WarningCount", cstrWarnings.Count.ToString)
     End Sub
 

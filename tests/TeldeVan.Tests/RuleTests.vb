@@ -354,10 +354,11 @@ Public Class RuleTests
                        Dim host As HostWindow = StartQuote(dialogs)
                        Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
 
-                       ' Silkscreen findings are warnings; Next stays open (StopOnSilkScreenWarnings = No).
+                       ' One finding is under the error limit, two under the warning limit; the page shows
+                       ' Warning and Next stays open (StopOnSilkScreenWarnings = No).
                        StepTo(host, "Minimum Character Thickness")
                        Assert.Equal(1, Sent(host, "MinimumTraceWidth, 0.005, 0.006, 4"))
-                       Assert.Equal("0 Errors", q.lblErrors.Text)
+                       Assert.Equal("1 Errors", q.lblErrors.Text)
                        Assert.Equal("2 Warnings", q.lblWarnings.Text)
                        Assert.Equal("Warning", Rule(Of CMST_Minimum_Character_Thickness)(host).DFMStatus)
                        Assert.True(q.btnNext.Enabled)
