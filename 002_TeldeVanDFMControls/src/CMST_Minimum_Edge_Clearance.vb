@@ -61,6 +61,7 @@ Public Class CMST_Minimum_Edge_Clearance
         AddHandler btnInsertEdgeClearances.Click, AddressOf btnButton_Click
         AddHandler btnReCheck.Click, AddressOf btnButton_Click
         AddHandler btnShowNext.Click, AddressOf btnButton_Click
+        tmTM.SynchronizingObject = Me
         AddHandler tmTM.Elapsed, AddressOf tmTM_Elapsed
     End Sub
     Private Sub btnButton_Click(ByVal sender As Object, ByVal ea As System.EventArgs)
@@ -320,6 +321,9 @@ Public Class CMST_Minimum_Edge_Clearance
         intSpaceBetweenBoxes = 24
         intStatusBoxWidth = 20
         pnlErrorSummary.SuspendLayout()
+        Do While pnlErrorSummary.Controls.Count <> 0
+            pnlErrorSummary.Controls(0).Dispose()
+        Loop
         For Me.intLoop = 0 To cstrErrorSummary.Count - 1
             Dim lblTemp As New Label
             ' Names drop the spaces of the text, e.g. "Top Copper" gives "lblTopCopper" and
@@ -425,13 +429,14 @@ Public Class CMST_Minimum_Edge_Clearance
         Dim strSourceLayerType As String = GetLayerTypeOf(strSourceLayer, cstrLayerNames)
         Dim strSourceLayerPolarity As String = GetLayerPolarityOf(strSourceLayer, cstrLayerNames)
         Dim strSourceLayerScratch As String = GetLayerScratchOf(strSourceLayer, cstrLayerNames)
-        Select Case strSourceLayerName
+        Dim strDestinationLayerName As String = GetLayerNameOf(strDestinationLayer, cstrLayerNames)
+        Select Case strDestinationLayerName
             Case "TopCopper"
                 strNewLayerName = "1"
             Case "BottomCopper"
                 strNewLayerName = Me.intNumberOfBoardLayers.ToString()
             Case Else
-                strNewLayerName = strSourceLayerName
+                strNewLayerName = strDestinationLayerName
         End Select
         If IO.File.Exists(strTempFileName) Then
             Try
@@ -441,7 +446,7 @@ Public Class CMST_Minimum_Edge_Clearance
             End Try
         End If
         WF_DFMResults("", "SaveBinFile, " & strTempFileName & ", All, " & "True, " & strSourceLayer)
-        WF_DFMResults("", "LoadBinFile, " & strTempFileName & ", " & strNewLayerName & ", " & strDestinationLayer & ", " & strSourceLayerName & ", " & strSourceLayerType)
+        WF_DFMResults("", "LoadBinFile, " & strTempFileName & ", " & strNewLayerName & ", " & strDestinationLayer & ", " & strDestinationLayerName & ", " & strSourceLayerType)
         Select Case strSourceLayerPolarity
             Case "Positive"
                 WF_DFMResults("", "SetLayerNegative, Off, " & strDestinationLayer)
@@ -473,8 +478,9 @@ Public Class CMST_Minimum_Edge_Clearance
         Dim astrErrorDetails() As String
         intStartIndex = 1
         intEndIndex = cstrErrors.Count
-        ' Steps through entries 1 to cstrErrors.Count and wraps back to the first. At least one
-        ' entry must exist in cstrLabelDetails.
+        ' Steps through entries 1 to cstrErrors.Count and wraps back to the first. With no
+        ' entry the click does nothing.
+        If intEndIndex = 0 Then Exit Sub
         If intErrorNumber < intEndIndex Then
             intErrorNumber += 1
         Else
@@ -586,12 +592,12 @@ Public Class CMST_Minimum_Edge_Clearance
         Dim strSelectedBoardOutlineFileName As String = "BoardOutlineGeometryFile.txt"
         WF_DFMResults("", "ExportGeometryFile, " & strSelectedBoardOutlineFileName & ", " & strLayerNumberOfOriginalBoardOutline)
         strLayerPolarity = GetLayerPolarityOf(strLayerNumber, cstrLayerNames)
-        ' Both polarities get scratch elements. The outline geometry is exported to a text file,
-        ' read back from TempDirectory and deleted after use.
+        ' Positive layers get scratch elements, negative layers paint. The outline geometry is
+        ' exported to a text file, read back from TempDirectory and deleted after use.
         If Me.strLayerPolarity = "Positive" Then
             InsertElements(Me.TempDirectory & "\" & strSelectedBoardOutlineFileName, strLayerNumber, strVMEZUnits, dblEdgeClearance, "Scratch")
         Else
-            InsertElements(Me.TempDirectory & "\" & strSelectedBoardOutlineFileName, strLayerNumber, strVMEZUnits, dblEdgeClearance, "Scratch")
+            InsertElements(Me.TempDirectory & "\" & strSelectedBoardOutlineFileName, strLayerNumber, strVMEZUnits, dblEdgeClearance, "Paint")
         End If
         If System.IO.File.Exists(Me.TempDirectory & "\" & strSelectedBoardOutlineFileName) Then
             Try
