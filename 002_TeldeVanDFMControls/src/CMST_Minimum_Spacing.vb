@@ -445,7 +445,7 @@ Public Class CMST_Minimum_Spacing
 
                 strLayerName = "BottomCopper"
                 strLayerNumber = GetLayerNumberOf(strLayerName, cstrLayerNames)
-                strLayerToInclude = strLayerToInclude & ", " & strLayerNumber
+                strLayerToInclude = strLayerNumber
 
             Case "2LayerWithoutMask", _
                  "2LayerWithMask"
@@ -674,7 +674,7 @@ Public Class CMST_Minimum_Spacing
 
                 strLayerName = "BottomCopper"
                 strLayerNumber = GetLayerNumberOf(strLayerName, cstrLayerNames)
-                strLayerToInclude = strLayerToInclude & ", " & strLayerNumber
+                strLayerToInclude = strLayerNumber
 
             Case "2LayerWithoutMask", _
                  "2LayerWithMask"
@@ -766,6 +766,9 @@ Public Class CMST_Minimum_Spacing
         Dim lblSL As Label
 
         pnlErrorSummary.SuspendLayout()
+        Do While pnlErrorSummary.Controls.Count <> 0
+            pnlErrorSummary.Controls(0).Dispose()
+        Loop
         For intLoop = 0 To cstrNeededLayers.Count - 1
             lblL = New Label
             ' Removing the space turns "Top Copper" into "TopCopper", the same text that
@@ -890,8 +893,8 @@ Public Class CMST_Minimum_Spacing
         End Try
 
         ' Check to see if the MS parameters for the selected copper weight are entered
-        If dblMS_Requirement_MediumCost = 0.0D Then optMediumCostErrors.Enabled = False
-        If dblMS_Requirement_LowestCost = 0.0D Then optLowestCostErrors.Enabled = False
+        optMediumCostErrors.Enabled = (dblMS_Requirement_MediumCost <> 0.0D)
+        optLowestCostErrors.Enabled = (dblMS_Requirement_LowestCost <> 0.0D)
 
         ' The label lists only the tiers that have a requirement. With no Lowest but a Medium
         ' value it shows two lines; with neither it shows the single Highest rule.
@@ -1026,7 +1029,7 @@ Public Class CMST_Minimum_Spacing
                     SetEZPCBQuoteProperty("WarningCount", (WarningQty_MediumCost + WarningQty_HighestCost).ToString)
 
                 Case "HighestCost"
-                    intNumber2 = ErrorQty_HighestCost
+                    intNumber2 = WarningQty_HighestCost
                     intNumber1 = intErrorNumber
                     SetEZPCBQuoteProperty("WarningCount", (WarningQty_HighestCost).ToString)
 
@@ -1036,7 +1039,7 @@ Public Class CMST_Minimum_Spacing
             End Select
             ' Warnings sit after every error in the shared numbering, so ErrorQty is subtracted to
             ' count them from 1. With 5 errors, item 6 is shown as warning 1.
-            lblRemainingErrors.Text = intErrorNumber - ErrorQty & " of " & WarningQty.ToString & " Warnings"
+            lblRemainingErrors.Text = intErrorNumber - ErrorQty & " of " & intNumber2.ToString & " Warnings"
 
         End If
 
