@@ -71,6 +71,7 @@ Public Class CMST_Minimum_Trace_Width
     Private intStartIndex As Integer = 0
     Private intEndIndex As Integer = 0
     Private cstrMinimumTraceWidthByLayer As New Collection(Of String)
+    Private cctlLayerLabels As New Collection(Of Control)
 
     Private Sub AddEventHandlers()
         AddHandler btnReCheck.Click, AddressOf btnButton_Click
@@ -249,6 +250,8 @@ Public Class CMST_Minimum_Trace_Width
 
         'Now, look at the selected copper weight
         strSelectedCopperWeight = GetCopperWeight()
+        strSelectedCopperWeight_Outer = ""
+        strSelectedCopperWeight_Inner = ""
 
         ' A "|" means outer and inner layers have different copper weights, and so different
         ' minimums. Each side must be three space-separated words: Outer or Inner, then two words
@@ -507,7 +510,7 @@ Public Class CMST_Minimum_Trace_Width
 
                 strLayerName = "BottomCopper"
                 strLayerNumber = GetLayerNumberOf(strLayerName, cstrLayerNames)
-                strLayersToCheck = strLayersToCheck & ", " & strLayerNumber
+                strLayersToCheck = strLayerNumber
 
             Case "2LayerWithoutMask", "2LayerWithMask"
 
@@ -738,7 +741,7 @@ Public Class CMST_Minimum_Trace_Width
 
                 strLayerName = "BottomCopper"
                 strLayerNumber = GetLayerNumberOf(strLayerName, cstrLayerNames)
-                strLayersToCheck = strLayersToCheck & ", " & strLayerNumber
+                strLayersToCheck = strLayerNumber
 
             Case "2LayerWithoutMask", "2LayerWithMask"
 
@@ -832,6 +835,11 @@ Public Class CMST_Minimum_Trace_Width
         Dim verticalSpaceBetweenLabels As Integer = 24 '24 affects the vertical spacing
         pnlErrorSummary.SuspendLayout()
 
+        For Each ctrlOld As Control In cctlLayerLabels
+            ctrlOld.Dispose()
+        Next
+        cctlLayerLabels.Clear()
+
         For intLoop = 0 To cstrLayersDrawn.Count - 1
 
             Dim lblToBeAdded As New Label()
@@ -854,6 +862,7 @@ Public Class CMST_Minimum_Trace_Width
             ' starts at 5 + 110 + 3 = 118.
             lblToBeAdded.Top = intTop + (intLoop * verticalSpaceBetweenLabels)
             lblToBeAdded.Parent = pnlErrorSummary
+            cctlLayerLabels.Add(lblToBeAdded)
 
             Dim lblStatusToBeAdded As New Label()
             lblStatusToBeAdded.Name = "lblStatus" & cstrLayersDrawn.Item(intLoop).Replace(" ", "")
@@ -874,6 +883,7 @@ Public Class CMST_Minimum_Trace_Width
 
             lblStatusToBeAdded.Top = intTop + (intLoop * verticalSpaceBetweenLabels)
             lblStatusToBeAdded.Parent = pnlErrorSummary
+            cctlLayerLabels.Add(lblStatusToBeAdded)
 
         Next
 
@@ -992,10 +1002,14 @@ Public Class CMST_Minimum_Trace_Width
         ' A zero minimum means the tier has no rule for this weight, so its option is disabled.
         If dblMTW_Requirement_MediumCost = 0 Then
             optMediumCostErrors.Enabled = False
+        Else
+            optMediumCostErrors.Enabled = True
         End If
 
         If dblMTW_Requirement_LowestCost = 0 Then
             optLowestCostErrors.Enabled = False
+        Else
+            optLowestCostErrors.Enabled = True
         End If
 
         'Display MTW Requirements of this Spec for Selected Board Cost
@@ -1155,7 +1169,7 @@ Public Class CMST_Minimum_Trace_Width
 
                 ' Warnings sit after the ErrorQty errors, so subtracting ErrorQty gives the
                 ' position among warnings. With 4 errors, position 6 shows as warning 2.
-                lblRemainingErrors.Text = (intErrorNumber - ErrorQty).ToString & " of " & WarningQty.ToString & " Warnings"
+                lblRemainingErrors.Text = (intErrorNumber - ErrorQty).ToString & " of " & iTotalErrorQty.ToString & " Warnings"
 
             End If
 
@@ -1788,12 +1802,12 @@ Public Class CMST_Minimum_Trace_Width
                             ' Overwrites the shared field. After the loop it holds the value from
                             ' the last counted error's layer group, which UpdateFormReport writes
                             ' as the HighestCost requirement.
-                            strMTW_Requirement_HighestCost = strMTW_Requirement_HighestCost_Outer
+                            strMTW_Requirement_HighestCost = FormatDouble(dblMTW_Requirement_HighestCost_Outer)
 
                         Case Else
 
                             dblMTWErrorMargin = dblSegmentLength - dblMTW_Requirement_HighestCost_Inner
-                            strMTW_Requirement_HighestCost = strMTW_Requirement_HighestCost_Inner
+                            strMTW_Requirement_HighestCost = FormatDouble(dblMTW_Requirement_HighestCost_Inner)
 
                     End Select
 
@@ -2448,7 +2462,7 @@ Public Class CMST_Minimum_Trace_Width
                 If WarningQty_HighestCost <> 0 Then
                     strDFMStatus = "Warning"
                     For Each strNext In cstrWarnings_HighestCost
-                        astrNextParts = strNext.Split(",")
+                        astrNextParts = strNext.Split("|")
                         strLayerName = GetLayerNameOf(astrNextParts(1).Trim, cstrLayerNames)
                         For Each ctrlControl As Control In pnlErrorSummary.Controls
                             If ctrlControl.GetType.Name = "Label" Then
@@ -2476,7 +2490,7 @@ Public Class CMST_Minimum_Trace_Width
                 If WarningQty_HighestCost + WarningQty_MediumCost <> 0 Then
                     strDFMStatus = "Warning"
                     For Each strNext In cstrWarnings_HighestCost
-                        astrNextParts = strNext.Split(",")
+                        astrNextParts = strNext.Split("|")
 
                         strLayerName = GetLayerNameOf(astrNextParts(1).Trim, cstrLayerNames)
                         For Each ctrlControl As Control In pnlErrorSummary.Controls
@@ -2496,7 +2510,7 @@ Public Class CMST_Minimum_Trace_Width
                         Next
                     Next
                     For Each strNext In cstrWarnings_MediumCost
-                        astrNextParts = strNext.Split(",")
+                        astrNextParts = strNext.Split("|")
 
                         strLayerName = GetLayerNameOf(astrNextParts(1).Trim, cstrLayerNames)
                         For Each ctrlControl As Control In pnlErrorSummary.Controls
@@ -2525,7 +2539,7 @@ Public Class CMST_Minimum_Trace_Width
                 If WarningQty <> 0 Then
                     strDFMStatus = "Warning"
                     For Each strNext In cstrWarnings_HighestCost
-                        astrNextParts = strNext.Split(",")
+                        astrNextParts = strNext.Split("|")
 
                         strLayerName = GetLayerNameOf(astrNextParts(1).Trim, cstrLayerNames)
                         For Each ctrlControl As Control In pnlErrorSummary.Controls
@@ -2545,7 +2559,7 @@ Public Class CMST_Minimum_Trace_Width
                         Next
                     Next
                     For Each strNext In cstrWarnings_MediumCost
-                        astrNextParts = strNext.Split(",")
+                        astrNextParts = strNext.Split("|")
 
                         strLayerName = GetLayerNameOf(astrNextParts(1).Trim, cstrLayerNames)
                         For Each ctrlControl As Control In pnlErrorSummary.Controls
@@ -2565,7 +2579,7 @@ Public Class CMST_Minimum_Trace_Width
                         Next
                     Next
                     For Each strNext In cstrWarnings_LowestCost
-                        astrNextParts = strNext.Split(",")
+                        astrNextParts = strNext.Split("|")
                         strLayerName = GetLayerNameOf(astrNextParts(1).Trim, cstrLayerNames)
                         For Each ctrlControl As Control In pnlErrorSummary.Controls
                             If ctrlControl.GetType.Name = "Label" Then
