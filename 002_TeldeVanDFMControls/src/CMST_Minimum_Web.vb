@@ -287,7 +287,8 @@ Public Class CMST_Minimum_Web
         intStartIndex = 1
         intEndIndex = cstrWarnings.Count
         ' intErrorNumber is 1-based and wraps back to 1 after the last warning; 0 means nothing
-        ' has been shown yet. At least one warning must exist, since index 0 is read below.
+        ' has been shown yet. With no warnings the click does nothing.
+        If intEndIndex = 0 Then Return
         If (intErrorNumber < intEndIndex) Then
             intErrorNumber += 1
         Else
@@ -424,6 +425,8 @@ Public Class CMST_Minimum_Web
                                         cstrErrorMarkers.Count - 1, m_strMarkerFileName)
                                     SetEZPCBQuoteProperty("ErrorCount", "0")
                                     SetEZPCBQuoteProperty("WarningCount", WarningQty.ToString())
+                                Else
+                                    cstrLabelDetails.Clear()
                                 End If
 
                                 DFMStatus = DetermineDFMStatus()
