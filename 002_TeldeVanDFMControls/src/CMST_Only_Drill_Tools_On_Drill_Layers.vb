@@ -70,6 +70,7 @@ Public Class CMST_Only_Drill_Tools_On_Drill_Layers
         AddHandler btnCorrectErrors.Click, AddressOf Me.btnButton_Click
         AddHandler btnReCheck.Click, AddressOf Me.btnButton_Click
         AddHandler tmTM.Elapsed, AddressOf tmTM_Elapsed 'for flashing the Correct Errors button when a design check has errors
+        tmTM.SynchronizingObject = Me   'raise Elapsed on the UI thread
 
     End Sub
     Private Sub btnButton_Click(ByVal sender As System.Object, ByVal ea As System.EventArgs)
@@ -155,6 +156,8 @@ Public Class CMST_Only_Drill_Tools_On_Drill_Layers
                     End Select
             End Select
         Next
+        If cstrPlatedDrillResults.Count <> 0 Then cstrPlatedDrillResults.Clear()
+        If cstrNonPlatedDrillResults.Count <> 0 Then cstrNonPlatedDrillResults.Clear()
         ' Perform checks on all drill-tools-on-drill-layers that contain plated through holes
         If blnContainsPlatedThroughHoles Then
             strDrillLayerNumber = GetLayerNumberOf("PlatedDrills", cstrLayerNames)
