@@ -151,8 +151,10 @@ Public Class CMST_Only_Preset_Sizes
 
         Select Case lblLabel.Name
             Case "lblPlatedDrills"
+                strLayerType = "PlatedDrills"
                 PerformCheckForLayerType("PlatedDrills")
             Case "lblNonPlatedDrills"
+                strLayerType = "NonPlatedDrills"
                 PerformCheckForLayerType("NonPlatedDrills")
             Case "lblPlatedRouts"
                 PerformCheckForLayerType("PlatedInternalRouts")
@@ -836,7 +838,7 @@ Public Class CMST_Only_Preset_Sizes
 
     Private Sub lblSelectedFinishedAvailableSize_Click(ByVal sender As Object, ByVal ea As System.EventArgs)
         lblSelectedFinishedAvailableSize = CType(sender, Label)
-        SetAllowedDrillSizeLabelColors(lblSetSmaller, lblSetLarger, lblSelectedFinishedAvailableSize, lblSetClosest)
+        SetAllowedDrillSizeLabelColors(lblSetLarger, lblSetSmaller, lblSelectedFinishedAvailableSize, lblSetClosest)
     End Sub
 
     Private Sub UpdateOKOrErrorImageIndex(ByVal cstrAllowedSizesForLayerType As ObjectModel.Collection(Of String))
@@ -1286,7 +1288,7 @@ Public Class CMST_Only_Preset_Sizes
 
         If cstrAllowedSizes.Count = 2 Then Return cstrToReturn
 
-        For intLoop = 1 To cstrAllowedSizes.Count - 2
+        For intLoop = 1 To cstrAllowedSizes.Count - 1
             strToCheck = cstrAllowedSizes.Item(intLoop)
             astrNextParts = strToCheck.Split(New Char() {" "c})
             strToCheck = astrNextParts(0).Trim
