@@ -106,6 +106,7 @@ Public Class CMST_Review_DFM_Results
                         SetEZPCBQuoteProperty("SaveDecryptedBinFile", sfd.FileName)
                 End Select
             Case "btnGetAQuote"
+                AutomaticallyGetAnInstantQuote = True
                 GetANewQuote()
             Case "btnStartNewJob"
                 SetEZPCBQuoteProperty("StartNewJob", "CMST_Review_DFM_Results")
