@@ -160,11 +160,15 @@ Public Class CMST_Run_DFM_Review
                    MessageBoxButtons.OK, _
                    MessageBoxIcon.Error)
         End Select
-        ' One entry is appended per call, even for an unknown status. UpdateFormReport reads entry
-        ' N for tree node N, so this only lines up when each node gets exactly one status call, in
-        ' node order. Its fields are split on commas later, so the quantities must not contain
-        ' commas.
-        cstrErrorAndWarningQty.Add(intDFMRuleIndex & ", " & strError_Qty & ", " & strWarning_Qty)
+        ' Entry N holds the quantities for tree node N, even for an unknown status; a later call
+        ' for the same node replaces its entry. Its fields are split on commas later, so the
+        ' quantities must not contain commas.
+        If intDFMRuleIndex >= 0 Then
+            While cstrErrorAndWarningQty.Count <= intDFMRuleIndex
+                cstrErrorAndWarningQty.Add(cstrErrorAndWarningQty.Count & ", , ")
+            End While
+            cstrErrorAndWarningQty(intDFMRuleIndex) = intDFMRuleIndex & ", " & strError_Qty & ", " & strWarning_Qty
+        End If
     End Sub
     Public Overrides Sub UpdateFormReport(ByVal strFileName As String)
         Dim strStatus As String = ""
@@ -201,10 +205,15 @@ Public Class CMST_Run_DFM_Review
                 xdmXmlDoc.CreateElement("Status")
             StatusNode.InnerText = strStatus
             'cstrErrorAndWarningQty
-            strNext = cstrErrorAndWarningQty.Item(intCounter)
-            astrNextParts = strNext.Split(",")
-            strErrorQty = astrNextParts(1).Trim()
-            strWarningQty = astrNextParts(2).Trim()
+            If intCounter < cstrErrorAndWarningQty.Count Then
+                strNext = cstrErrorAndWarningQty.Item(intCounter)
+                astrNextParts = strNext.Split(",")
+                strErrorQty = astrNextParts(1).Trim()
+                strWarningQty = astrNextParts(2).Trim()
+            Else
+                strErrorQty = ""
+                strWarningQty = ""
+            End If
             Dim ErrorQty_Node As XmlNode = xdmXmlDoc.CreateElement("ErrorQty")
             ErrorQty_Node.InnerText = strErrorQty
             Dim WarningQty_Node As XmlNode = xdmXmlDoc.CreateElement("WarningQty")
