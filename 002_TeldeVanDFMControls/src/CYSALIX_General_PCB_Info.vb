@@ -305,6 +305,7 @@ Public Class CYSALIX_General_PCB_Info
                         Case "BoardThickness"
                             If xNode.InnerText <> "" Then
                                 cboSelectBoardThickness.SelectedItem = xNode.InnerText
+                                m_BoardThickness = xNode.InnerText
                             End If
                         Case "CopperWeight"
                             If xNode.InnerText <> "" Then
@@ -313,6 +314,7 @@ Public Class CYSALIX_General_PCB_Info
                         Case "NumberOfBoardLayers"
                             If xNode.InnerText <> "" Then
                                 lblNumberOfBoardLayers.Text = xNode.InnerText
+                                m_NumberOfBoardLayers = xNode.InnerText
                             End If
                         Case "SurfaceFinish"
                             If xNode.InnerText <> "" Then
@@ -622,12 +624,14 @@ Public Class CYSALIX_General_PCB_Info
         End Select
 
         'Set initial class values
-        m_SilkScreenColorTop = Me.cboSilkScreenColorTop.SelectedItem.ToString
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
+        m_SilkScreenColorTop = Convert.ToString(Me.cboSilkScreenColorTop.SelectedItem)
         m_SilkScreenColorBottom = "None"
-        m_BoardThickness = Me.cboSelectBoardThickness.SelectedItem.ToString
-        m_CopperWeight = Me.cboSelectCopperWeight.SelectedItem.ToString
-        m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
-        m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
+        m_BoardThickness = Convert.ToString(Me.cboSelectBoardThickness.SelectedItem)
+        m_CopperWeight = Convert.ToString(Me.cboSelectCopperWeight.SelectedItem)
+        m_SurfaceFinish = Convert.ToString(Me.cboSelectSurfaceFinish.SelectedItem)
+        m_SolderMaskTop = Convert.ToString(cboSolderMaskTop.SelectedItem)
+        m_SolderMaskBottom = Convert.ToString(cboSolderMaskBottom.SelectedItem)
 
         ' Responses are turned back on only after all lists and selections are final.
         blnDontRespond = False
@@ -673,6 +677,7 @@ Public Class CYSALIX_General_PCB_Info
         Dim xNode_to_traverse As XmlNode
 
         xNode_to_traverse = XMLReportFile.GetXMLNode(xDoc, "DFMRules, General_PCB_Info")
+        If xNode_to_traverse Is xDoc.DocumentElement Then Exit Sub
         If xNode_to_traverse.HasChildNodes Then
             ' The count is read once before the loop, because ChildNodes shrinks as children are
             ' removed.
