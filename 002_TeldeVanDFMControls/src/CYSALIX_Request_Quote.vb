@@ -511,6 +511,7 @@ Public Class CYSALIX_Request_Quote
         Dim strResult As String = BuildMyWebUserData()
         If strResult = "OK" Then
             RetrieveMyWebJobData()
+            If MyWebJobData Is Nothing Then Exit Sub
             SaveMasterBinFile()
             TransferFileToWebServer()
 
@@ -640,6 +641,7 @@ Public Class CYSALIX_Request_Quote
             For Each pair As DictionaryEntry In ex.Data
                 MessageBox.Show(pair.Key.ToString & "   " & pair.Value.ToString)
             Next
+            MyWebJobData = Nothing
             Exit Sub
         Finally
             Me.Cursor = Cursors.Default
@@ -732,6 +734,7 @@ Public Class CYSALIX_Request_Quote
                     Dim WebFileTransfer As New WebFile.WebFileTransfer(frmParent, True)
                     WebFileTransfer.UploadFile(strBinFileName, "")
                     strMsg = "Job details successfully submitted to TeldeVan." & ControlChars.CrLf & ControlChars.CrLf & "You can retrieve and unlock the job files using ""DirectToFloor""."
+                    MessageBox.Show(strMsg, "Job Details OK", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
                 Exit Sub
             End If
