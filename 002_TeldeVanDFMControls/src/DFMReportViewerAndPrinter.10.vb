@@ -87,8 +87,8 @@ Partial Public Class DFMReportViewerAndPrinter
             If PrintDocument1.DefaultPageSettings.Landscape = True Then
                 intPageHeight = .Width
                 intPageWidth = .Height
-                intPrintWidth = .Height - intTMargin - intBMargin
-                intPrintHeight = .Width - intLMargin - intRMargin
+                intPrintWidth = .Height - intLMargin - intRMargin
+                intPrintHeight = .Width - intTMargin - intBMargin
             Else
                 intPageHeight = .Height
                 intPageWidth = .Width
