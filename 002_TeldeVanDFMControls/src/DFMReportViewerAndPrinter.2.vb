@@ -437,16 +437,17 @@ Partial Public Class DFMReportViewerAndPrinter
                             End If
 
                             ' The XML goes out as UTF-8 and replaces any file of that name.
-                            Dim xtrWriter As New XmlTextWriter(strNameOfDFMReportFileToSave, Encoding.UTF8)
-                            Doc.WriteTo(xtrWriter)
-                            xtrWriter.Close()
+                            Using xtrWriter As New XmlTextWriter(strNameOfDFMReportFileToSave, Encoding.UTF8)
+                                Doc.WriteTo(xtrWriter)
+                                xtrWriter.Close()
+                            End Using
+
+                            ' This call sits inside the Try, so it runs only when building and writing
+                            ' the file succeeded.
+                            SetEZPCBQuoteProperty("SaveDFMReportFile", strNameOfDFMReportFileToSave)
                         Catch ex As Exception
                             MessageBox.Show(ex.Message)
                         End Try
-
-                        ' This call sits outside the Try, so it runs even when building or writing
-                        ' the file threw and the error was only shown in a message box.
-                        SetEZPCBQuoteProperty("SaveDFMReportFile", strNameOfDFMReportFileToSave)
                 End Select
             Case Is = "tsmiFile_Print"
 
