@@ -176,8 +176,8 @@ Partial Public Class DFMReportViewerAndPrinter
                     lblSelectedSpecValue.Parent = pnlRun
 
                     Dim lblBoardThicknessLabel As New Label
-                    lblBoardThicknessLabel.Left = intContentsLeft
-                    lblBoardThicknessLabel.Top = lblSelectedSpecValue.Top + intVerticalDistance
+                    lblBoardThicknessLabel.Left = lblSelectedSpecLabel.Left + lblSelectedSpecLabel.Width + 2
+                    lblBoardThicknessLabel.Top = lblSelectedSpecLabel.Top
                     lblBoardThicknessLabel.Width = 120
                     lblBoardThicknessLabel.Height = intLabelHeight
                     lblBoardThicknessLabel.Text = "Board Thickness"
