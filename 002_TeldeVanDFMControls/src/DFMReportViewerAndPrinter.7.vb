@@ -50,6 +50,7 @@ Partial Public Class DFMReportViewerAndPrinter
       Doc.LoadXml(m_XMLString)
     Catch ex As Exception
       MessageBox.Show(ex.Message)
+      Exit Sub
     End Try
 
 
@@ -242,7 +243,7 @@ Partial Public Class DFMReportViewerAndPrinter
         ' instead of adding to them.
         Dim MinimumTraceWidthNode As Xml.XmlNode = GetDFMNodeFromDFMReportFile("MinimumTraceWidth")
 
-        If MinimumTraceWidthNode.HasChildNodes Then
+        If MinimumTraceWidthNode IsNot Nothing AndAlso MinimumTraceWidthNode.HasChildNodes Then
 
           For Each XMLNode As Xml.XmlNode In MinimumTraceWidthNode.ChildNodes
 
@@ -289,7 +290,7 @@ Partial Public Class DFMReportViewerAndPrinter
 
         Dim MinimumSpacingNode As Xml.XmlNode = GetDFMNodeFromDFMReportFile("MinimumSpacing")
 
-        If MinimumSpacingNode.HasChildNodes Then
+        If MinimumSpacingNode IsNot Nothing AndAlso MinimumSpacingNode.HasChildNodes Then
 
           For Each XMLNode As Xml.XmlNode In MinimumSpacingNode.ChildNodes
 
@@ -661,9 +662,11 @@ Partial Public Class DFMReportViewerAndPrinter
               ' with the same name.
               Dim xmlTextWriter As New Xml.XmlTextWriter(strTargetFile, Encoding.UTF8)
 
-              xmlDocument.WriteTo(xmlTextWriter)
-
-              xmlTextWriter.Close()
+              Try
+                xmlDocument.WriteTo(xmlTextWriter)
+              Finally
+                xmlTextWriter.Close()
+              End Try
 
             Catch ex As Exception
 
@@ -679,14 +682,19 @@ Partial Public Class DFMReportViewerAndPrinter
 
             ' XmlSerializer for Byte() reads the base64 text written above and returns the raw
             ' image bytes.
-            byteArray = DirectCast(objects.Deserialize(objFileStream), Byte())
-            objFileStream.Close()
+            Try
+              byteArray = DirectCast(objects.Deserialize(objFileStream), Byte())
+            Finally
+              objFileStream.Close()
+            End Try
 
             Dim mem As New System.IO.MemoryStream(byteArray)
 
             ' The image format is taken from the bytes themselves, so any format Bitmap can read
             ' will load.
-            imgImage = New Bitmap(mem)
+            Using bmpSource As New Bitmap(mem)
+              imgImage = New Bitmap(bmpSource)
+            End Using
 
             mem.Close()
 
@@ -917,6 +925,7 @@ Partial Public Class DFMReportViewerAndPrinter
 
                   ' Every tool under PlatedDrills is labelled Plated.
                   strToolType = "Plated"
+                  strTempName = "PlatedDrills"
                   If XMLNode.HasChildNodes Then
 
                     For Each ChildNode As Xml.XmlNode In XMLNode.ChildNodes
@@ -938,15 +947,15 @@ Partial Public Class DFMReportViewerAndPrinter
                                       strHoleCount = HighChildNode.InnerText
                                   End Select
 
-                                  If strTempName = "PlatedDrills" Then
-                                    iPlatedDrillsToolCount += 1
-                                    cstrDrillDetails_Plated.Add(strToolCodeNumber & " | " & strToolDiameter & " | " & strHoleCount & " | " & strToolType)
-                                  ElseIf strTempName = "NonPlatedDrills" Then
-                                    iNonPlatedDrillsToolCount += 1
-                                    cstrDrillDetails_NonPlated.Add(strToolCodeNumber & " | " & strToolDiameter & " | " & strHoleCount & " | " & strToolType)
-                                  End If
-
                                 Next
+
+                                If strTempName = "PlatedDrills" Then
+                                  iPlatedDrillsToolCount += 1
+                                  cstrDrillDetails_Plated.Add(strToolCodeNumber & " | " & strToolDiameter & " | " & strHoleCount & " | " & strToolType)
+                                ElseIf strTempName = "NonPlatedDrills" Then
+                                  iNonPlatedDrillsToolCount += 1
+                                  cstrDrillDetails_NonPlated.Add(strToolCodeNumber & " | " & strToolDiameter & " | " & strHoleCount & " | " & strToolType)
+                                End If
 
                                 strTotalNumberOfTools_Plated = iPlatedDrillsToolCount.ToString
                                 strTotalNumberOfTools_NonPlated = iNonPlatedDrillsToolCount.ToString
