@@ -287,7 +287,8 @@ Partial Public Class DFMReportViewerAndPrinter
             End If
             ' The percentage is read with ciUS whatever the user's culture, so "2.5" is read with
             ' a point as the decimal separator.
-            dblAllowedError = 0.01 * dblReferenceValue * c2dbl(strAllowedErrorPercentage, ciUS)
+            dblAllowedError = 0.01 * Math.Abs(dblReferenceValue) * c2dbl(strAllowedErrorPercentage, ciUS)
+            If Double.IsInfinity(dblAllowedError) Then Return False
 
             If (Math.Abs(dblReferenceValue - dblValueToCompare) <= dblAllowedError) Then Return True
 
