@@ -1092,8 +1092,9 @@ Public Class DFMUserControl
     End Sub
     Friend Function CreateErrorMarkerFile(ByVal cstrErrorMarkers As Collection(Of String), ByVal intStartIndex As Integer, ByVal intEndIndex As Integer, _
                                           ByVal strMarkerFileName As String) As String
+        Dim srErrors As System.IO.StreamWriter = Nothing
         Try
-            Dim srErrors As New System.IO.StreamWriter(TempDirectory & "\" & strMarkerFileName)
+            srErrors = New System.IO.StreamWriter(TempDirectory & "\" & strMarkerFileName)
             srErrors.WriteLine(cstrErrorMarkers.Count & " Error Markers" & " created on " & Now.ToShortDateString & ", " & Now.ToShortTimeString)
             For intLoop = intStartIndex To intEndIndex
                 strNext = cstrErrorMarkers(intLoop)
@@ -1110,6 +1111,7 @@ Public Class DFMUserControl
             srErrors.Close()
             Return "OK"
         Catch err As Exception
+            If srErrors IsNot Nothing Then srErrors.Close()
             MessageBox.Show(err.Message, "Error Occurred While Writing Error Markers", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return "Error"
         End Try
@@ -1407,6 +1409,7 @@ Public Class DFMUserControl
             intBinFileLength = bytInputArray.GetUpperBound(0) + 1
         Catch ex As Exception
             MessageBox.Show("SSBF" & vbCrLf & vbCrLf & ex.Message)
+            Exit Sub
         End Try
 
         ' //////////////////////////////////////////////////////////////////////////////////////
@@ -1474,12 +1477,12 @@ Public Class DFMUserControl
                     intEndIndex = intA - 1
                 Case 1
                     intStartIndex = intA
-                    intEndIndex = intB - 1
+                    intEndIndex = intA + intB - 1
                 Case 2
-                    intStartIndex = intB
-                    intEndIndex = intB + intC - 1
+                    intStartIndex = intA + intB
+                    intEndIndex = intA + intB + intC - 1
                 Case 3
-                    intStartIndex = intB + intC
+                    intStartIndex = intA + intB + intC
                     intEndIndex = intBinFileLength - intD - 1
                 Case 4
                     intStartIndex = intBinFileLength - intD
@@ -1561,6 +1564,8 @@ Public Class DFMUserControl
                             intIndex_A = bytArray_A.GetUpperBound(0)
                         Catch ex As Exception
                             MessageBox.Show(ex.Message)
+                            File.Delete(strOutputFileName)
+                            Exit Sub
                         End Try
 
                     Case "C"
@@ -1579,6 +1584,8 @@ Public Class DFMUserControl
                             intIndex_E = bytArray_E.GetUpperBound(0)
                         Catch ex As Exception
                             MessageBox.Show(ex.Message)
+                            File.Delete(strOutputFileName)
+                            Exit Sub
                         End Try
 
                     Case "G"
@@ -1597,6 +1604,8 @@ Public Class DFMUserControl
                             intIndex_I = bytArray_I.GetUpperBound(0)
                         Catch ex As Exception
                             MessageBox.Show(ex.Message)
+                            File.Delete(strOutputFileName)
+                            Exit Sub
                         End Try
 
                 End Select
@@ -2157,16 +2166,19 @@ Public Class DFMUserControl
             Dim strLayerNumber As String = astrNextParts(0).Trim
             Dim strLayerName As String = GetLayerNameOf(strLayerNumber, cstrLayerNames)
             Dim strFileName As String = TempDirectory & "\" & strLayerName & ".bin"
-            blnBinFileSaveFailed = False
             ' Send the DFMRule twice if it fails the first time.
             Dim intCount As Integer = 1
             While intCount <> 5
+                blnBinFileSaveFailed = False
                 WF_DFMResults("", "SaveBinFile, " & strFileName & ", All, True, " & strLayerNumber)
                 If blnBinFileSaveFailed = True Then
                     intCount += 1
                     System.Threading.Thread.Sleep(10)
+                    blnBinFileSaveFailed = False
                     WF_DFMResults("", "SaveBinFile, " & strFileName & ", All, True, " & strLayerNumber) ' Second try.
-                    If intCount = 5 Then
+                    If blnBinFileSaveFailed = False Then
+                        intCount = 5
+                    ElseIf intCount = 5 Then
                         MessageBox.Show("Smart DFM tried to save the following file:" & vbCrLf & vbCrLf & _
                                         "  " & strFileName & vbCrLf & vbCrLf & "The file could not be saved.", "Smart DFM Write Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
@@ -2789,13 +2801,16 @@ Public Class DFMUserControl
 
         Dim colSavedValues As New Collection(Of Byte())
         Dim fsNew As FileStream = System.IO.File.Create(strEncodedMasterFileName)
-        Dim bfNew As New BinaryFormatter()
-        Dim bytTestArray() As Byte = IO.File.ReadAllBytes(strMasterFileName)
-        colSavedValues.Add(bytTestArray)
-        Dim bytPWArray() As Byte = IO.File.ReadAllBytes(strPasswordFileName)
-        colSavedValues.Add(bytPWArray)
-        bfNew.Serialize(fsNew, colSavedValues)
-        fsNew.Close()
+        Try
+            Dim bfNew As New BinaryFormatter()
+            Dim bytTestArray() As Byte = IO.File.ReadAllBytes(strMasterFileName)
+            colSavedValues.Add(bytTestArray)
+            Dim bytPWArray() As Byte = IO.File.ReadAllBytes(strPasswordFileName)
+            colSavedValues.Add(bytPWArray)
+            bfNew.Serialize(fsNew, colSavedValues)
+        Finally
+            fsNew.Close()
+        End Try
 
         Try
             If File.Exists(strPasswordFileName) Then
@@ -2952,8 +2967,8 @@ Public Class DFMUserControl
                     For Each strNext In cstrFinalOutput
                         sw.WriteLine(strNext)
                     Next
-                    sw.Close()
                 End If
+                sw.Close()
                 ' Send instructions to VMEZQuestor.
                 WF_DFMResults("", "InsertElements, " & System.IO.Path.GetFileName(strOutputFileName))
                 If System.IO.File.Exists(strOutputFileName) Then
@@ -2985,6 +3000,8 @@ Public Class DFMUserControl
                 If strNext.IndexOf("-"c) <> -1 Then
                     ' Found a condensed selection  such as 5-9
                     Dim astrParts() As String = strNext.Split("-"c)
+                    intStartingLayer = CInt(astrParts(0).Trim)
+                    intLastLayer = CInt(astrParts(1).Trim)
                     For intLoop = intStartingLayer To intLastLayer
                         cstrLayerNumbers_Old_Original.Add(intLoop.ToString)
                     Next
