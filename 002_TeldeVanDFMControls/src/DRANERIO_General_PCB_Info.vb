@@ -80,6 +80,15 @@ Public Class DRANERIO_General_PCB_Info
                         Else
                             cboSelectBoardThickness.Enabled = False
                         End If
+                    Case Else 'other weights use the full thickness list of the rule set
+                        For intLoop = 0 To BoardThicknesses.GetUpperBound(0)
+                            cboSelectBoardThickness.Items.Add(BoardThicknesses(intLoop))
+                        Next
+                        If cboSelectBoardThickness.Items.IndexOf(strSelectedBoardThickness) <> -1 Then
+                            cboSelectBoardThickness.SelectedItem = strSelectedBoardThickness
+                        ElseIf cboSelectBoardThickness.Items.Count <> 0 Then
+                            cboSelectBoardThickness.SelectedIndex = 0
+                        End If
                 End Select
             Case "cboSelectSurfaceFinish"
                 m_SurfaceFinish = cbo.SelectedItem.ToString
@@ -409,6 +418,8 @@ Public Class DRANERIO_General_PCB_Info
         ' at least one item.
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
 
@@ -435,6 +446,7 @@ Public Class DRANERIO_General_PCB_Info
         Dim myQuoteXMLDocument As New XmlDocument
         myQuoteXMLDocument = GetXMLDocument(XMZFormName)
         Dim xmlParentNode As XmlNode = XMLReportFile.GetXMLNode(myQuoteXMLDocument, "DFMRules, General_PCB_Info")
+        If xmlParentNode Is myQuoteXMLDocument.DocumentElement Then Exit Sub
         If xmlParentNode.HasChildNodes() Then
             ' The count is fixed when the loop starts, and FirstChild is removed each pass, so the
             ' parent ends up empty. The nodes appended below then appear in exactly this order.
