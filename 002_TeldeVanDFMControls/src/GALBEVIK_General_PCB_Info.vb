@@ -264,6 +264,7 @@ Public Class GALBEVIK_General_PCB_Info
                     Select Case xmlChildNode.Name
                         Case "BoardThickness"
                             If Not xmlChildNode.InnerText = "" Then
+                                m_BoardThickness = xmlChildNode.InnerText
                                 cboSelectBoardThickness.SelectedItem = xmlChildNode.InnerText
                             End If
 
@@ -275,6 +276,7 @@ Public Class GALBEVIK_General_PCB_Info
                         Case "NumberOfBoardLayers"
                             If Not xmlChildNode.InnerText = "" Then
                                 lblNumberOfBoardLayers.Text = xmlChildNode.InnerText
+                                m_NumberOfBoardLayers = xmlChildNode.InnerText
 
                             End If
 
@@ -604,13 +606,15 @@ Public Class GALBEVIK_General_PCB_Info
         End Select
 
         ' The field values must be copied here because the handlers ignored the selections made
-        ' above. Each combo box must have a selection by this point, or ToString fails on Nothing.
-        m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString
+        ' above. A combo box without a selection gives an empty string.
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
+        m_SurfaceFinish = Convert.ToString(cboSelectSurfaceFinish.SelectedItem)
+        m_SilkScreenColorTop = Convert.ToString(cboSilkScreenColorTop.SelectedItem)
         m_SilkScreenColorBottom = "None"
-        m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
-        m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
-        m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
-        m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
+        m_BoardThickness = Convert.ToString(cboSelectBoardThickness.SelectedItem)
+        m_CopperWeight = Convert.ToString(cboSelectCopperWeight.SelectedItem)
+        m_SolderMaskTop = Convert.ToString(cboSolderMaskTop.SelectedItem)
+        m_SolderMaskBottom = Convert.ToString(cboSolderMaskBottom.SelectedItem)
 
         blnDontRespond = False
     End Sub
@@ -642,6 +646,7 @@ Public Class GALBEVIK_General_PCB_Info
 
         Dim xmlRules As XmlNode = XMLReportFile.GetXMLNode(xmlForm, "DFMRules, General_PCB_Info")
 
+        If xmlRules Is xmlForm.DocumentElement Then Exit Sub
         If xmlRules.HasChildNodes Then
             ' The end value is evaluated once, and each pass removes the current first child, so
             ' all of the original children are removed.
