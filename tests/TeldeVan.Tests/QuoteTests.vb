@@ -207,7 +207,7 @@ Public Class QuoteTests
                    Program.Forget()
                    Dim dtStart As Date = Date.Now
                    Dim strJobName As String = "Board " & Guid.NewGuid().ToString("N").Substring(0, 8)
-                   Dim strJobNumber As String = "", strPassword As String = ""
+                   Dim strJobNumber As String = "", strPassword As String = "", strEliteClicked As String = ""
                    Using dialogs As New Dialogs
                        Dim actions As New Dictionary(Of Type, Action(Of Form))
                        actions(GetType(BudgetaryQuoteOnly)) = Sub(frm) DirectCast(frm, BudgetaryQuoteOnly).btnQuoteOnly.PerformClick()
@@ -223,6 +223,8 @@ Public Class QuoteTests
                            Sub(frm)
                                Dim edit As EditMyFavoritePCBManufacturers = DirectCast(frm, EditMyFavoritePCBManufacturers)
                                Click(edit.pboxMyFavoritePCBManufacturer_1)
+                               Click(Named(Of PictureBox)(edit, "pboxHeader_Elite_300"))
+                               strEliteClicked = edit.txtReplaceFavoriteWithThis.Text
                                Click(Named(Of Label)(edit, "lblHeader_Classic_910"))
                                edit.btnReplaceFavoriteFromList.PerformClick()
                                edit.btnAddNewFavorite.PerformClick()
@@ -290,6 +292,8 @@ Public Class QuoteTests
                        ' No relay dropped a setting on its way to the host.
                        Assert.False(dialogs.SeenText("SetEZPCBQuoteProperty_EventRaised_From_AnalyzeMyDesign"))
                        Assert.True(dialogs.SeenText("Job details successfully submitted"))
+                       ' An Elite vendor's logo in the list selects it, as its name does.
+                       Assert.Equal("LeitOn GmbH", strEliteClicked)
                    End Using
 
                    Dim strFavourites As String
