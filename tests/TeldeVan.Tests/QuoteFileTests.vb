@@ -103,6 +103,8 @@ Public Class QuoteFileTests
                        host.EZPCBQuote.tsmiQuote_Open.PerformClick()
                        Assert.True(dialogs.SeenText("The format of the file was not recognized."))
                        Assert.Equal(SavableRule, host.EZPCBQuote.tvDFM.SelectedNode.Name)
+                       ' The refused file is not left open: it can be replaced at once.
+                       File.WriteAllText(strBad, "")
                    End Using
                End Sub)
     End Sub
