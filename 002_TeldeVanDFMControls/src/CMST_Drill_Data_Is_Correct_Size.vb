@@ -638,7 +638,7 @@ Public Class CMST_Drill_Data_Is_Correct_Size
         'Get the node "Drill_Data_Is_Correct_Size"
         Dim nodeControls As XmlNode = XMLReportFile.GetXMLNode(xmlReportDOM, "DFMForms, Drill_Data_Is_Correct_Size")
         If nodeControls IsNot xmlReportDOM.DocumentElement Then
-            If nodeControls.HasChildNodes = False Then
+            If nodeControls.HasChildNodes Then
                 'Sanity check
                 nodeControls.RemoveAll()
             End If
