@@ -703,7 +703,7 @@ Public Class CMST_Rout_Data_Is_Correct_Size
         If xmlCourseNode Is xmlDoc.DocumentElement Then Exit Sub
 
         'The xmlCourseNode already exists.  Because we are going to update it, remove current content
-        If Not xmlCourseNode.HasChildNodes Then xmlCourseNode.RemoveAll()
+        If xmlCourseNode.HasChildNodes Then xmlCourseNode.RemoveAll()
 
         ' A skipped control still saves the document so the form report stays in step.
         If blnControlShouldBeSkipped = True Then
