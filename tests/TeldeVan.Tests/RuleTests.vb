@@ -128,6 +128,10 @@ Public Class RuleTests
                        Dim dimensions As CMST_Board_Dimensions = Rule(Of CMST_Board_Dimensions)(host)
                        dimensions.btnReCheck.PerformClick()
                        Assert.Equal("Error", dimensions.DFMStatus)
+                       ' A reply without the outline's line measures nothing; the step does not pass.
+                       File.WriteAllText(Path.Combine(strReplies, "GetDimensions.txt"), "")
+                       dimensions.btnReCheck.PerformClick()
+                       Assert.Equal("Error", dimensions.DFMStatus)
                        host.RepliesDirectory = Program.SampleReplies
                        dimensions.btnReCheck.PerformClick()
                        Assert.Equal("OK", dimensions.DFMStatus)
