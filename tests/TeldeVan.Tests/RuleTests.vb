@@ -366,6 +366,16 @@ Public Class RuleTests
                        Assert.Equal("2 Warnings", q.lblWarnings.Text)
                        Assert.Equal("Warning", Rule(Of CMST_Minimum_Character_Thickness)(host).DFMStatus)
                        Assert.True(q.btnNext.Enabled)
+                       ' A re-check that finds nothing; Show Next then has nothing to show.
+                       Dim strNothingFound As String = Replies()
+                       File.WriteAllText(Path.Combine(strNothingFound, "MinimumTraceWidth.txt"), "")
+                       host.RepliesDirectory = strNothingFound
+                       Dim thickness As CMST_Minimum_Character_Thickness = Rule(Of CMST_Minimum_Character_Thickness)(host)
+                       thickness.btnReCheck.PerformClick()
+                       thickness.btnShowNext.PerformClick()
+                       Assert.Equal("OK", thickness.DFMStatus)
+                       host.RepliesDirectory = Program.SampleReplies
+                       thickness.btnReCheck.PerformClick()
 
                        NextRule(host)
                        Assert.Equal("Minimum Character Spacing", RuleShown(host))
