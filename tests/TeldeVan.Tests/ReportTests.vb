@@ -150,7 +150,13 @@ Public Class ReportTests
                                      viewer = DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter)
                                      astrShown = LabelTexts(viewer)
                                  End Sub)
-                       steps.Add("DFMSummary", Sub(frm) summary = ShowTabs(frm))
+                       steps.Add("DFMSummary",
+                                 Sub(frm)
+                                     summary = ShowTabs(frm)
+                                     Assert.Equal("AnalyzeMyDesign", summary.DataSource)
+                                     Assert.Contains("Board Dimensions", Program.Find(Of TreeView)(summary.ucDFMResults).Single().Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+                                     Assert.Contains("1.0 oz", LabelTexts(summary.ucGeneralPCBInfo))
+                                 End Sub)
                        Dim host As HostWindow = Program.Start()
                        Program.Find(Of Welcome)(host).Single().optAnalyzeMyDesign.Checked = True
                        RunRules(host)
@@ -167,9 +173,7 @@ Public Class ReportTests
                        SelectRule(host, "Review DFM Results")
                        Program.Find(Of TeldeVan.DFMControls.CMST_Review_DFM_Results)(host).Single().btnReviewDFMReport.PerformClick()
                        steps.Check()
-                       Assert.Equal("AnalyzeMyDesign", summary.DataSource)
-                       Assert.Contains("Board Dimensions", Program.Find(Of TreeView)(summary.ucDFMResults).Single().Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
-                       Assert.Contains("1.0 oz", LabelTexts(summary.ucGeneralPCBInfo))
+                       Assert.NotNull(summary)
                    End Using
                End Sub)
     End Sub
@@ -252,20 +256,24 @@ Public Class ReportTests
                    Using dialogs As New Dialogs
                        Dim steps As New Steps(dialogs)
                        Dim summary As DFMSummary = Nothing
-                       steps.Add("DFMSummary", Sub(frm) summary = ShowTabs(frm))
+                       ' The summary is read while it is shown: it is disposed once it closes.
+                       steps.Add("DFMSummary",
+                                 Sub(frm)
+                                     summary = ShowTabs(frm)
+                                     Assert.Equal("EZPCBQuote", summary.DataSource)
+                                     Assert.Equal({"DFM Results", "General PCB Info", "Layer StackUp", "Drill Details"}, summary.tcSummary.TabPages.Cast(Of TabPage).Select(Function(tpPage) tpPage.Text))
+                                     Dim astrGeneral As String() = LabelTexts(summary.ucGeneralPCBInfo)
+                                     Assert.Contains("0.062 in", astrGeneral)
+                                     Assert.Contains("4.000 in", astrGeneral)
+                                     Assert.Contains("1.0 oz", astrGeneral)
+                                     Assert.Contains("L6, TopCopper (CPU) PP", LabelTexts(summary.ucLayerStackUp))
+                                     Assert.Contains("12.0 sq in", LabelTexts(summary.ucDrillDetails))
+                                 End Sub)
                        Dim host As HostWindow = StartAndRunRules()
                        SelectRule(host, "Review DFM Results")
                        Program.Find(Of TeldeVan.DFMControls.CMST_Review_DFM_Results)(host).Single().btnReviewDFMReport.PerformClick()
                        steps.Check()
-
-                       Assert.Equal("EZPCBQuote", summary.DataSource)
-                       Assert.Equal({"DFM Results", "General PCB Info", "Layer StackUp", "Drill Details"}, summary.tcSummary.TabPages.Cast(Of TabPage).Select(Function(tpPage) tpPage.Text))
-                       Dim astrGeneral As String() = LabelTexts(summary.ucGeneralPCBInfo)
-                       Assert.Contains("0.062 in", astrGeneral)
-                       Assert.Contains("4.000 in", astrGeneral)
-                       Assert.Contains("1.0 oz", astrGeneral)
-                       Assert.Contains("L6, TopCopper (CPU) PP", LabelTexts(summary.ucLayerStackUp))
-                       Assert.Contains("12.0 sq in", LabelTexts(summary.ucDrillDetails))
+                       Assert.NotNull(summary)
                    End Using
                End Sub)
     End Sub
