@@ -187,10 +187,8 @@ Public Class Welcome
         Set(ByVal value As String)
             m_SelectedDFMRuleSetName = value
             'Check the associated combo box
-            If DontRespondToComboBoxSelectedIndexChanged = False Then
-                If cboSelectedDFMRuleSet.Items.Contains(m_SelectedDFMRuleSetName) Then
-                    cboSelectedDFMRuleSet.SelectedItem = m_SelectedDFMRuleSetName
-                End If
+            If cboSelectedDFMRuleSet.Items.Contains(m_SelectedDFMRuleSetName) Then
+                cboSelectedDFMRuleSet.SelectedItem = m_SelectedDFMRuleSetName
             End If
         End Set
     End Property
