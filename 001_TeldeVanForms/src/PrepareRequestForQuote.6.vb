@@ -257,16 +257,18 @@ Partial Public Class PrepareRequestForQuote
         End Select
     End Sub
     ''' <summary>
-    ''' Window location and size are relayed as strings, without parsing or storing.
+    ''' Window location and size are kept for the next browser and relayed as strings, without parsing.
     ''' </summary>
     Private Sub SetEZPCBQuoteProperty_EventRaised_From_RalneRioWebBrowser(ByVal sender As Object, ByVal e As RalneRioWebBrowser.SetEZPCBQuoteProperty_EventArgs)
         Dim PropertyToSet As String = e.PropertyToSet
         Dim PropertyValue As String = e.PropertyValue
         Select Case PropertyToSet
             Case "QuoteWebBrowser_Location"
+                m_QuoteBrowser_Location = PropertyValue
                 SetEZPCBQuoteProperty("QuoteWebBrowser_Location", PropertyValue)
 
             Case "QuoteWebBrowser_Size"
+                m_QuoteBrowser_Size = PropertyValue
                 SetEZPCBQuoteProperty("QuoteWebBrowser_Size", PropertyValue)
 
             Case Else
