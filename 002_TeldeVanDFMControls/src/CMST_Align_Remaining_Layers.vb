@@ -1241,7 +1241,7 @@ Public Class CMST_Align_Remaining_Layers
             ' The element width is twice the clearance: 0.010 gives 0.020.
             InsertElements(TempDirectory & "\" & strFilename, strLayerNumber, strVMEZUnits, 2 * dblEC, "Scratch")
         Else
-            InsertElements(TempDirectory & "\" & strFilename, strLayerNumber, strVMEZUnits, 2 * dblEC, "Scratch")
+            InsertElements(TempDirectory & "\" & strFilename, strLayerNumber, strVMEZUnits, 2 * dblEC, "Paint")
         End If
 
         WF_DFMResults("Yes", "")
