@@ -103,6 +103,8 @@ Public Class QuoteFileTests
                        host.EZPCBQuote.tsmiQuote_Open.PerformClick()
                        Assert.True(dialogs.SeenText("The format of the file was not recognized."))
                        Assert.Equal(SavableRule, host.EZPCBQuote.tvDFM.SelectedNode.Name)
+                       ' The quote keeps its name, so a save does not go to the refused file.
+                       Assert.Equal("SetWindowTitle, New Quote.ezq - Smart DFM", host.Requests.Last(Function(r) r.StartsWith("SetWindowTitle")))
                        ' The refused file is not left open: it can be replaced at once.
                        File.WriteAllText(strBad, "")
                    End Using

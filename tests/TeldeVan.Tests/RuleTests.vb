@@ -217,6 +217,12 @@ Public Class RuleTests
                        Assert.Equal(0, Node(host, "Board Dimensions").ImageIndex)
                        Assert.Equal(3, Node(host, "Align Copper Layers").ImageIndex)
                        Assert.Equal(3, Node(host, "Align Remaining Layers").ImageIndex)
+
+                       ' Without internal routs both Rout Data rules are skipped; Back steps over them.
+                       StepTo(host, "Format Rout Data")
+                       q.btnBack.PerformClick()
+                       UI.Pump(20)
+                       Assert.Equal("Only Preset Sizes", RuleShown(host))
                    End Using
                End Sub)
     End Sub
