@@ -26,6 +26,7 @@ Public Class MMCM_Select_Specs
         AddHandler opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -74,9 +75,11 @@ Public Class MMCM_Select_Specs
                 opt1LayerCopperOnTopWithoutMask.Checked = False
                 opt1LayerCopperOnBottomWithoutMask.Checked = False
                 opt2LayerWithoutMask.Checked = False
-                ' Setting the combo raises SelectedIndexChanged only when its index actually
-                ' changes. The "N/A" branch of that handler then checks opt4LayerWithMask.
+                ' The combo handler is detached while "N/A" is set, so its "N/A" branch does not
+                ' check opt4LayerWithMask over this choice.
+                RemoveHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
                 cboAdvancedLayerCount.SelectedItem = "N/A"
+                AddHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
         End Select
 
     End Sub
@@ -244,7 +247,12 @@ Public Class MMCM_Select_Specs
                                 opt10LayerWithMask.Checked = True
 
                             Case Else
-                                MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                If strValue.EndsWith(" Layer") Then
+                                    ' Saved from the advanced layer count combo, e.g. "12 Layer"
+                                    cboAdvancedLayerCount.SelectedItem = strValue.Substring(0, strValue.Length - " Layer".Length)
+                                Else
+                                    MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                End If
                         End Select
 
                     Case "ContainsPlatedThroughHoles"
