@@ -26,6 +26,7 @@ Public Class PCCM_Select_Specs
         AddHandler opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -63,9 +64,11 @@ Public Class PCCM_Select_Specs
                     opt1LayerCopperOnTopWithoutMask.Checked = False
                     opt1LayerCopperOnBottomWithoutMask.Checked = False
                     opt2LayerWithoutMask.Checked = False
-                    ' Setting the combo to "N/A" raises SelectedIndexChanged only when the index
-                    ' actually changes. That handler then checks opt4LayerWithMask.
+                    ' The combo handler is detached while "N/A" is set, so it does not check
+                    ' opt4LayerWithMask over this choice.
+                    RemoveHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
                     cboAdvancedLayerCount.SelectedItem = "N/A"
+                    AddHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
             End Select
         End If
     End Sub
@@ -232,9 +235,14 @@ Public Class PCCM_Select_Specs
                                 Case "10LayerWithMask"
                                     opt10LayerWithMask.Checked = True
                                 Case Else
-                                    ' Any spec text not listed here only shows this message and
-                                    ' leaves the current selection unchanged.
-                                    MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    If strCurVal.EndsWith(" Layer") Then
+                                        ' Saved from the advanced layer count combo, e.g. "12 Layer"
+                                        cboAdvancedLayerCount.SelectedItem = strCurVal.Substring(0, strCurVal.Length - " Layer".Length)
+                                    Else
+                                        ' Any other spec text only shows this message and leaves
+                                        ' the current selection unchanged.
+                                        MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    End If
                             End Select
                         Case "ContainsPlatedThroughHoles"
                             Select Case xn1.InnerText
