@@ -30,6 +30,7 @@ Public Class PLCM_Select_Specs
         AddHandler opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -70,7 +71,11 @@ Public Class PLCM_Select_Specs
                 opt1LayerCopperOnTopWithoutMask.Checked = False
                 opt1LayerCopperOnBottomWithoutMask.Checked = False
                 opt2LayerWithoutMask.Checked = False
+                ' The combo handler is detached so that its "N/A" case does not check
+                ' opt4LayerWithMask over this choice.
+                RemoveHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
                 cboAdvancedLayerCount.SelectedItem = "N/A"
+                AddHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
 
         End Select
     End Sub
@@ -232,7 +237,12 @@ Public Class PLCM_Select_Specs
                                 Case "10LayerWithMask"
                                     Me.opt10LayerWithMask.Checked = True
                                 Case Else
-                                    MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    If strTemp.EndsWith(" Layer") Then
+                                        ' Saved from the advanced layer count combo, e.g. "12 Layer"
+                                        Me.cboAdvancedLayerCount.SelectedItem = strTemp.Substring(0, strTemp.Length - " Layer".Length)
+                                    Else
+                                        MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    End If
                             End Select
 
                         Case "ContainsPlatedThroughHoles"
