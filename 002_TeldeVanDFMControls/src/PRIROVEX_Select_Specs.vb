@@ -18,6 +18,7 @@ Public Class PRIROVEX_Select_Specs
         AddHandler opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -60,8 +61,11 @@ Public Class PRIROVEX_Select_Specs
                 Me.opt1LayerCopperOnBottomWithoutMask.Checked = False
                 Me.opt2LayerWithoutMask.Checked = False
                 ' Picking a standard with-mask or without-mask option clears any advanced layer
-                ' count, so DetermineSelectedSpec does not fall through to the combo.
+                ' count, so DetermineSelectedSpec does not fall through to the combo. The combo
+                ' handler is detached so that its "N/A" case does not check opt4LayerWithMask.
+                RemoveHandler Me.cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
                 Me.cboAdvancedLayerCount.SelectedItem = "N/A"
+                AddHandler Me.cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
         End Select
     End Sub
 
@@ -219,9 +223,14 @@ Public Class PRIROVEX_Select_Specs
                             Case "10LayerWithMask"
                                 Me.opt10LayerWithMask.Checked = True
                             Case Else
-                                MessageBox.Show("Additional cases need to be handled in " & _
-                                "PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", _
-                                        MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                If strSpec.EndsWith(" Layer") Then
+                                    ' Saved from the advanced layer count combo, e.g. "12 Layer"
+                                    Me.cboAdvancedLayerCount.SelectedItem = strSpec.Substring(0, strSpec.Length - " Layer".Length)
+                                Else
+                                    MessageBox.Show("Additional cases need to be handled in " & _
+                                    "PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", _
+                                            MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                End If
                         End Select
                     Case "ContainsPlatedThroughHoles"
                         Select Case ndeChild.InnerText
