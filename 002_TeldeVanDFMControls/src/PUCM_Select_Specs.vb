@@ -15,6 +15,7 @@ Public Class PUCM_Select_Specs
         AddHandler opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -52,9 +53,11 @@ Public Class PUCM_Select_Specs
                 Case Else : opt1LayerCopperOnTopWithoutMask.Checked = False
                             opt1LayerCopperOnBottomWithoutMask.Checked = False
                             opt2LayerWithoutMask.Checked = False
-                            ' When this changes the combo's index,
-                            ' cboComboBox_SelectedIndexChanged runs and checks opt4LayerWithMask.
+                            ' The combo handler is detached so that its "N/A" case does not
+                            ' check opt4LayerWithMask over this choice.
+                            RemoveHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
                             cboAdvancedLayerCount.SelectedItem = "N/A"
+                            AddHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
 
             End Select
 
@@ -229,6 +232,7 @@ Public Class PUCM_Select_Specs
 
                             ' The cases are the radio button names without their "opt" prefix,
                             ' which is the form DetermineSelectedSpec gives for a checked option.
+                            ' A count from the advanced combo, e.g. "12 Layer", is selected there.
                             ' Any other text shows the message and keeps the current selection.
                             Select Case strSelectedSpec
 
@@ -252,7 +256,11 @@ Public Class PUCM_Select_Specs
                                     opt8LayerWithMask.Checked = True
                                 Case "10LayerWithMask"
                                     opt10LayerWithMask.Checked = True
-                                Case Else : MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                Case Else : If strSelectedSpec.EndsWith(" Layer") Then
+                                                cboAdvancedLayerCount.SelectedItem = strSelectedSpec.Substring(0, strSelectedSpec.Length - " Layer".Length)
+                                            Else
+                                                MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                            End If
                             End Select
 
                         Case "ContainsPlatedThroughHoles"
