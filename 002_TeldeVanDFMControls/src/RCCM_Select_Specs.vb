@@ -247,8 +247,8 @@ Public Class RCCM_Select_Specs
 
         AddHandler Me.opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
-        ' opt1LayerCopperOnBottomWithMask is not in this list.
         AddHandler Me.opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler Me.opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
