@@ -28,6 +28,7 @@ Public Class SCCM_Select_Specs
         AddHandler opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -67,9 +68,11 @@ Public Class SCCM_Select_Specs
                 opt1LayerCopperOnTopWithoutMask.Checked = False
                 opt1LayerCopperOnBottomWithoutMask.Checked = False
                 opt2LayerWithoutMask.Checked = False
-                ' Any with-mask choice resets the Advanced combo. Setting SelectedItem raises
-                ' cboComboBox_SelectedIndexChanged when the index actually changes.
+                ' Any with-mask choice resets the Advanced combo. Its handler is detached so that
+                ' its "N/A" case does not check opt4LayerWithMask over this choice.
+                RemoveHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
                 cboAdvancedLayerCount.SelectedItem = "N/A"
+                AddHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
         End Select
 
     End Sub
@@ -214,7 +217,12 @@ Public Class SCCM_Select_Specs
                                 Case "10LayerWithMask"
                                     opt10LayerWithMask.Checked = True
                                 Case Else
-                                    MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    If XMLNode.InnerText.EndsWith(" Layer") Then
+                                        ' Saved from the advanced layer count combo, e.g. "12 Layer"
+                                        cboAdvancedLayerCount.SelectedItem = XMLNode.InnerText.Substring(0, XMLNode.InnerText.Length - " Layer".Length)
+                                    Else
+                                        MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    End If
                             End Select
                         Case "ContainsPlatedThroughHoles"
                             Select Case XMLNode.InnerText
