@@ -18,6 +18,7 @@ Public Class SOLTAVIK_Select_Specs
         AddHandler opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt4LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt6LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -67,7 +68,11 @@ Public Class SOLTAVIK_Select_Specs
                 opt6LayerWithoutMask.Checked = False
 
                 'In this screen, the Advanced Layer Count combo box should be set to N/A.
+                ' Its handler is detached so that its "N/A" case does not check
+                ' opt4LayerWithMask over this choice.
+                RemoveHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
                 cboAdvancedLayerCount.SelectedItem = "N/A"
+                AddHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
 
         End Select
 
@@ -222,8 +227,8 @@ Public Class SOLTAVIK_Select_Specs
                         Case "SelectedSpec"
                             strTempSpecValue = xNode.InnerText
                             ' Values are the radio button names without "opt", as produced by
-                            ' DetermineSelectedSpec. Any other text shows the alert and leaves the
-                            ' current selection.
+                            ' DetermineSelectedSpec, or an advanced count such as "12 Layer". Any
+                            ' other text shows the alert and leaves the current selection.
                             Select Case strTempSpecValue
                                 Case "1LayerCopperOnTopWithoutMask"
                                     opt1LayerCopperOnTopWithoutMask.Checked = True
@@ -250,7 +255,11 @@ Public Class SOLTAVIK_Select_Specs
                                 Case "10LayerWithMask"
                                     opt10LayerWithMask.Checked = True
                                 Case Else
-                                    MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    If strTempSpecValue.EndsWith(" Layer") Then
+                                        cboAdvancedLayerCount.SelectedItem = strTempSpecValue.Substring(0, strTempSpecValue.Length - " Layer".Length)
+                                    Else
+                                        MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    End If
                             End Select
 
                         Case "ContainsPlatedThroughHoles"
