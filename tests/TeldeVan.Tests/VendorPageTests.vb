@@ -74,6 +74,16 @@ Public Class VendorPageTests
                        Assert.Same(info, Shown(host))
                        Assert.Equal("ENIG", info.cboSelectSurfaceFinish.Text)
                        Assert.Equal("None", info.cboSolderMaskBottom.Text)
+
+                       ' A with-mask board type clears the without-mask group, so it is the spec saved.
+                       host.EZPCBQuote.btnBack.PerformClick()
+                       UI.Pump()
+                       specs.opt1LayerCopperOnBottomWithMask.Checked = True
+                       Assert.False(specs.opt1LayerCopperOnTopWithoutMask.Checked)
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Assert.Same(info, Shown(host))
+                       Assert.Equal("1LayerCopperOnBottomWithMask", ReportValue(info, "Select_Specs/SelectedSpec"))
                        Assert.Empty(dialogs.Seen)
                    End Using
                End Sub)
