@@ -32,6 +32,7 @@ Public Class TPEL_Select_Specs
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
 
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
@@ -72,9 +73,11 @@ Public Class TPEL_Select_Specs
                 opt1LayerCopperOnTopWithoutMask.Checked = False
                 opt1LayerCopperOnBottomWithoutMask.Checked = False
                 opt2LayerWithoutMask.Checked = False
-                ' When the selected item actually changes, this raises
-                ' cboComboBox_SelectedIndexChanged.
+                ' The combo handler is detached so that its "N/A" case does not check
+                ' opt4LayerWithMask over this choice.
+                RemoveHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
                 cboAdvancedLayerCount.SelectedItem = "N/A"
+                AddHandler cboAdvancedLayerCount.SelectedIndexChanged, AddressOf cboComboBox_SelectedIndexChanged
         End Select
 
     End Sub
@@ -225,7 +228,12 @@ Public Class TPEL_Select_Specs
                                     opt10LayerWithMask.Checked = True
 
                                 Case Else
-                                    MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    If strSelected.EndsWith(" Layer") Then
+                                        ' Saved from the advanced layer count combo, e.g. "12 Layer"
+                                        cboAdvancedLayerCount.SelectedItem = strSelected.Substring(0, strSelected.Length - " Layer".Length)
+                                    Else
+                                        MessageBox.Show("Additional cases need to be handled in PLCM_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    End If
                             End Select
                         ' Boolean.ToString writes "True" or "False", and these cases compare
                         ' case-sensitively against exactly those strings.
