@@ -32,6 +32,7 @@ Public Class TWCM_Select_Specs
         AddHandler opt1LayerCopperOnTopWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
