@@ -24,6 +24,7 @@ Public Class VACM_Select_Specs
         AddHandler Me.opt1LayerCopperOnBottomWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
 
         AddHandler Me.opt1LayerCopperOnTopWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
+        AddHandler Me.opt1LayerCopperOnBottomWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt2LayerWithoutMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt2LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
         AddHandler Me.opt4LayerWithMask.CheckedChanged, AddressOf optRB_CheckedChanged
