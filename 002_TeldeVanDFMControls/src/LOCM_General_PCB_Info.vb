@@ -560,6 +560,7 @@ Public Class LOCM_General_PCB_Info
 
         'Get General_PCB_Info node
         Dim CNode As Xml.XmlNode = XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, General_PCB_Info")
+        If CNode Is xmlDoc.DocumentElement Then Exit Sub
 
         Dim childBoardThickness, childCopperWeight, childNumberOfBoardLayers, childSurfaceFinish, childSilkScreenColorTop, childSilkScreenColorBottom, childSolderMaskTop, childSolderMaskBottom As Xml.XmlNode
 
