@@ -655,6 +655,7 @@ Public Class MFGD_General_PCB_Info
         ' <DFMRules, General_PCB_Info>
 
         xmnDFMR = XMLReportFile.GetXMLNode(xmlFormDoc, "DFMRules, General_PCB_Info")
+        If xmnDFMR Is xmlFormDoc.DocumentElement Then Exit Sub
 
         If xmnDFMR.HasChildNodes Then
 
