@@ -504,6 +504,7 @@ Public Class MMCM_General_PCB_Info
         newDoc = GetXMLDocument(XMZFormName)
 
         Dim topNode As System.Xml.XmlNode = XMLReportFile.GetXMLNode(newDoc, "DFMRules, General_PCB_Info")
+        If topNode Is newDoc.DocumentElement Then Exit Sub
 
         If topNode.HasChildNodes Then
             Dim childNode As System.Xml.XmlNode
