@@ -495,6 +495,7 @@ Public Class PCCM_General_PCB_Info
         Dim XMLFormReportFile As New Xml.XmlDocument
         XMLFormReportFile = GetXMLDocument(XMZFormName)
         Dim oGeneral_PCB_InfoNode As Xml.XmlNode = XMLReportFile.GetXMLNode(XMLFormReportFile, "DFMRules, General_PCB_Info")
+        If oGeneral_PCB_InfoNode Is XMLFormReportFile.DocumentElement Then Exit Sub
 
         ' The For bound is read once, before any removal, so taking FirstChild on each pass
         ' removes every child. With 8 children it runs 8 times and leaves the node empty.
