@@ -552,6 +552,7 @@ Public Class PLCM_General_PCB_Info
         xmlMyDoc = GetXMLDocument(XMZFormName)
 
         Dim xmlMySubElement As XmlNode = XMLReportFile.GetXMLNode(xmlMyDoc, "DFMRules, General_PCB_Info")
+        If xmlMySubElement Is xmlMyDoc.DocumentElement Then Exit Sub
         'clear out the existing children nodes
         If xmlMySubElement.HasChildNodes Then
             ' Count is read once before the loop, and the first child is removed each pass, so
