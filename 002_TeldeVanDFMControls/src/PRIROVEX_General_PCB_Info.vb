@@ -548,6 +548,7 @@ Public Class PRIROVEX_General_PCB_Info
         Dim xmldoc As New System.Xml.XmlDocument
         xmldoc = GetXMLDocument(XMZFormName)
         Dim xmlnodeDFMRules As System.Xml.XmlNode = XMLReportFile.GetXMLNode(xmldoc, "DFMRules, General_PCB_Info")
+        If xmlnodeDFMRules Is xmldoc.DocumentElement Then Exit Sub
         'DFMRules node is created because the select items are DFM rules
         If xmlnodeDFMRules.HasChildNodes Then
             For Me.intLoop = 0 To xmlnodeDFMRules.ChildNodes.Count - 1
