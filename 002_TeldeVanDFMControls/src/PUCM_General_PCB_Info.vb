@@ -586,6 +586,7 @@ Public Class PUCM_General_PCB_Info
         Dim XmlDoc As New XmlDocument
         XmlDoc = GetXMLDocument(XMZFormName)
         Dim DFMRules As XmlNode = XMLReportFile.GetXMLNode(XmlDoc, "DFMRules, General_PCB_Info")
+        If DFMRules Is XmlDoc.DocumentElement Then Exit Sub
         Dim BoardThickness As XmlNode, CopperWeight_Outer As XmlNode, CopperWeight_Inner As XmlNode, NumberOfBoardLayers As XmlNode
         Dim SurfaceFinish As XmlNode, SilkScreenColorTop As XmlNode, SilkScreenColorBottom As XmlNode
         Dim SolderMaskTop As XmlNode, SolderMaskBottom As XmlNode
