@@ -480,6 +480,7 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
         Dim xmlDom As New Xml.XmlDocument
         xmlDom = GetXMLDocument(XMZFormName)
         Dim xmlElement As Xml.XmlNode = XMLReportFile.GetXMLNode(xmlDom, "DFMRules, General_PCB_Info")
+        If xmlElement Is xmlDom.DocumentElement Then Exit Sub
         If xmlElement.HasChildNodes Then
             ' The count is fixed when the loop starts, and each pass removes whatever node is
             ' first, so the section is emptied completely. Walking ChildNodes by index while
