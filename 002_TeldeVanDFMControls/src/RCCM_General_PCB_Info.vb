@@ -632,6 +632,7 @@ Public Class RCCM_General_PCB_Info
         pOldXMLReport = GetXMLDocument(XMZFormName)
 
         Dim myNode As XmlNode = XMLReportFile.GetXMLNode(pOldXMLReport, "DFMRules, General_PCB_Info")
+        If myNode Is pOldXMLReport.DocumentElement Then Exit Sub
         Dim myChildNode As XmlNode
         If myNode.HasChildNodes Then
             ' The For bound is read once, so this runs once for each original child. Always
