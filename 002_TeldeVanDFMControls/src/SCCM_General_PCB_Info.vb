@@ -525,6 +525,7 @@ PostLoad:
         Dim XmlDoc As New System.Xml.XmlDocument
         XmlDoc = GetXMLDocument(XMZFormName)
         Dim CommonInfoNode As System.Xml.XmlNode = XMLReportFile.GetXMLNode(XmlDoc, "DFMRules, General_PCB_Info")
+        If CommonInfoNode Is XmlDoc.DocumentElement Then Exit Sub
 
         'If the node has child nodes, erase them
         If CommonInfoNode.HasChildNodes Then
