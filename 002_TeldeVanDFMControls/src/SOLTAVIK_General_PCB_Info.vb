@@ -516,6 +516,7 @@ Public Class SOLTAVIK_General_PCB_Info
         xmlDocument = GetXMLDocument(XMZFormName) 'sets xmlthisdocument to the memory stored xmzbuffer for this form
         'delete any previous Form_Report child nodes of the Form_Report node
         Dim xmlNodeOuter As XmlNode = XMLReportFile.GetXMLNode(xmlDocument, "DFMRules, General_PCB_Info")
+        If xmlNodeOuter Is xmlDocument.DocumentElement Then Exit Sub
 
         If xmlNodeOuter.HasChildNodes Then
             ' The upper bound is evaluated once, and the first child is removed each pass.
