@@ -457,6 +457,7 @@ Public Class TPEL_General_PCB_Info
         xd = GetXMLDocument(XMZFormName)
 
         Dim xnmyNode As Xml.XmlNode = XMLReportFile.GetXMLNode(xd, "DFMRules, General_PCB_Info")
+        If xnmyNode Is xd.DocumentElement Then Exit Sub
 
         ' The count is read once when the loop starts, and each pass removes the current first
         ' child, so the node ends empty. Removing while iterating ChildNodes would skip every
