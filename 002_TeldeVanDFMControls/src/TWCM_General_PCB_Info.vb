@@ -557,6 +557,7 @@ Public Class TWCM_General_PCB_Info
         xmlDoc = GetXMLDocument(XMZFormName)
 
         Dim xmlGeneral_PCB_Info As Xml.XmlNode = XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, General_PCB_Info")
+        If xmlGeneral_PCB_Info Is xmlDoc.DocumentElement Then Exit Sub
 
         If xmlGeneral_PCB_Info.HasChildNodes Then
             ' The count is read once because ChildNodes is live and shrinks as nodes are removed.
