@@ -515,6 +515,7 @@ Public Class VACM_General_PCB_Info
         Dim xmlDoc As New XmlDocument
         xmlDoc = GetXMLDocument(XMZFormName)
         Dim nodevariables As Xml.XmlNode = XMLReportFile.GetXMLNode(xmlDoc, "DFMRules, General_PCB_Info")
+        If nodevariables Is xmlDoc.DocumentElement Then Exit Sub
         If nodevariables.HasChildNodes Then
             ' The count is taken once and the first child is removed each pass. Removing while
             ' walking the live ChildNodes list would skip every second node.
