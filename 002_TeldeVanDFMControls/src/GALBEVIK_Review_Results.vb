@@ -11,6 +11,7 @@ Partial Public Class GALBEVIK_Review_Results
     Private strWhatToDoNext As String = ""
     Private strRuleName As String = ""
     Private strRuleStatus As String = ""
+    Private strRerunDFMRulesWithErrorsText As String = Nothing
     Dim cstrDFMRuleNameAndStatus As New Collection(Of String)
     Dim strDFMRuleNameAndStatus As String = ""
 
@@ -174,6 +175,12 @@ Partial Public Class GALBEVIK_Review_Results
 
     End Sub
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
 
         CreateRulesWithStatusCollections()
 
