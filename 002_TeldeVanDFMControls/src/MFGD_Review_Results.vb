@@ -14,6 +14,7 @@ Public Class MFGD_Review_Results
     Dim strWhatToDoNext As String = ""
     Dim strRuleName As String = ""
     Dim strRuleStatus As String = ""
+    Dim strRerunDFMRulesWithErrorsText As String = Nothing
     Dim cstrDFMRuleNameAndStatus As New Collection(Of String)
     Dim strDFMRuleNameAndStatus As String = ""
     Dim cstrRulesWithStatus_OK As Collection(Of String) = New Collection(Of String)
@@ -119,6 +120,12 @@ Public Class MFGD_Review_Results
     End Sub
 
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
         ' Must run before DetermineWorstCaseStatus, which reads only the four status collections
         ' that this call rebuilds.
         CreateRulesWithStatusCollections()
