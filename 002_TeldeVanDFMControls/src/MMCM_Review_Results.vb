@@ -9,6 +9,7 @@ Public Class MMCM_Review_Results
     Private strWhatToDoNext As String = "" 'URL, ReviewDFMReport, GetAQuote, ContinueToReportGeneration
     Private strRuleName As String = ""
     Private strRuleStatus As String = ""
+    Private strRerunDFMRulesWithErrorsText As String = Nothing
     Private cstrDFMRuleNameAndStatus As New Collection(Of String)
     Private strDFMRuleNameAndStatus As String = ""
     Private cstrRulesWithStatus_OK As New Collection(Of String)
@@ -102,6 +103,12 @@ Public Class MMCM_Review_Results
     End Sub
 
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
         CreateRulesWithStatusCollections()
         strWorstCaseStatus = DetermineWorstCaseStatus()
         Select Case strWorstCaseStatus
