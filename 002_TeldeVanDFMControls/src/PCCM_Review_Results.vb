@@ -21,6 +21,7 @@ Public Class PCCM_Review_Results
     Private strWhatToDoNext As String = ""
     Private strRuleName As String = ""
     Private strRuleStatus As String = ""
+    Private strRerunDFMRulesWithErrorsText As String = Nothing
 
     ''' <summary>
     ''' Holds one "name, status" string per rule, rebuilt on each check.
@@ -177,6 +178,12 @@ Public Class PCCM_Review_Results
 #Region "PerformCheck Function"
 
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
 
         CreateRulesWithStatusCollections()
 
