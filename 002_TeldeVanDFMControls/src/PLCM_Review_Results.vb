@@ -14,6 +14,7 @@ Public Class PLCM_Review_Results
     Private strWhatToDoNext As String = ""
     Private strRuleName As String = ""
     Private strRuleStatus As String = ""
+    Private strRerunDFMRulesWithErrorsText As String = Nothing
     ''' <summary>
     ''' Entries take the form "name, status", one for each rule read from the report.
     ''' </summary>
@@ -131,6 +132,12 @@ Public Class PLCM_Review_Results
     End Sub
 
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
         CreateRulesWithStatusCollections()
 
         strWorstCaseStatus = DetermineWorstCaseStatus()
