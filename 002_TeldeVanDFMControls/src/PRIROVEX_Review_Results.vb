@@ -16,6 +16,7 @@ Public Class PRIROVEX_Review_Results
     Dim strWhatToDoNext As String = ""
     Dim strRuleName As String = ""
     Dim strRuleStatus As String = ""
+    Dim strRerunDFMRulesWithErrorsText As String = Nothing
     ''' <summary>
     ''' Holds one "Name, Status" string per rule, rebuilt on every check.
     ''' </summary>
@@ -119,6 +120,12 @@ Public Class PRIROVEX_Review_Results
     End Sub
 
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
         CreateRulesWithStatusCollections()
         strWorstCaseStatus = DetermineWorstCaseStatus()
         Select Case strWorstCaseStatus
