@@ -15,6 +15,7 @@ Public Class SCCM_Review_Results
 
     Private strRuleName As String = ""
     Private strRuleStatus As String = ""
+    Private strRerunDFMRulesWithErrorsText As String = Nothing
     ''' <summary>
     ''' Entries take the form "name, status".
     ''' </summary>
@@ -139,6 +140,12 @@ Public Class SCCM_Review_Results
     End Sub
 
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
 
         Call CreateRulesWithStatusCollections()
 
