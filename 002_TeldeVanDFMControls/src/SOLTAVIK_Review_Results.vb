@@ -14,6 +14,7 @@ Public Class SOLTAVIK_Review_Results
 
     Dim strRuleName As String = ""
     Dim strRuleStatus As String = ""
+    Dim strRerunDFMRulesWithErrorsText As String = Nothing
     Dim cstrDFMRuleNameAndStatus As New Collections.ObjectModel.Collection(Of String)
     Dim strDFMRuleNameAndStatus As String = ""
 
@@ -129,6 +130,12 @@ Public Class SOLTAVIK_Review_Results
     End Sub
 
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
 
         '1. Create four collections of the rules that were executed that have a specific status: OK, Question, Warning, Error.
         '2. Report on what was found
