@@ -11,6 +11,7 @@ Public Class TWCM_Review_Results
     Private strWhatToDoNext As String = ""
     Private strRuleName As String = ""
     Private strRuleStatus As String = ""
+    Private strRerunDFMRulesWithErrorsText As String = Nothing
     Private cstrDFMRuleNameAndStatus As New Collection(Of String)
     Private strDFMRuleNameAndStatus As String = ""
     Private cstrRulesWithStatus_OK As New Collection(Of String)
@@ -119,6 +120,12 @@ Public Class TWCM_Review_Results
     End Sub
 
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
         'Create strWorstCaseStatus; will always initialize to OK; OK = no errors, no warnings
         'Then collect strings of rule names, indexed by status: OK, Warning, Error and Question
         'Then choose the WorstCaseStatus as Error > Warning > Question > OK
