@@ -15,6 +15,7 @@ Public Class VACM_Review_Results
     Dim strWhatToDoNext As String = ""
     Dim strRuleName As String = ""
     Dim strRuleStatus As String = ""
+    Dim strRerunDFMRulesWithErrorsText As String = Nothing
     ''' <summary>
     ''' Holds one "name, status" string per rule read from the report.
     ''' </summary>
@@ -140,6 +141,12 @@ Public Class VACM_Review_Results
 #End Region
 
     Private Sub PerformCheck()
+        If strRerunDFMRulesWithErrorsText Is Nothing Then
+            strRerunDFMRulesWithErrorsText = optRerunDFMRulesWithErrors.Text
+        End If
+        optRerunDFMRulesWithErrors.Text = strRerunDFMRulesWithErrorsText
+        grpWhatWouldYouLikeToDoNext.Enabled = True
+        btnOK.Enabled = True
 
         CreateRulesWithStatusCollections()
         ' The status collections must be filled before the worst case is worked out.
