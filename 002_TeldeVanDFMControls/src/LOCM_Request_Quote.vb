@@ -679,6 +679,7 @@ Public Class LOCM_Request_Quote
             ' SaveMasterBinFile uses, and the save produces the .ezj file that
             ' TransferFileToWebServer sends or moves.
             RetrieveMyWebJobData()
+            If MyWebJobData Is Nothing Then Exit Sub
             SaveMasterBinFile()
             TransferFileToWebServer()
             DFMStatus = "OK"
@@ -851,7 +852,7 @@ Public Class LOCM_Request_Quote
     End Function
     Private Sub RetrieveMyWebJobData()
         ' RequestJobNumberV2's result replaces this instance. If the call throws, MyWebJobData
-        ' stays this empty object, and the key, IV and quote label keep their earlier values.
+        ' is set to Nothing, so RequestQuote stops.
         MyWebJobData = New TeldeVan.Comm.WebComm.WebServices.WebJobData()
         'Request Job Number
         Try
@@ -865,6 +866,7 @@ Public Class LOCM_Request_Quote
             lblQuoteNumber.Text = MyWebJobData.JobNumber.ToString
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            MyWebJobData = Nothing
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -917,6 +919,7 @@ Public Class LOCM_Request_Quote
 
                     MyWebFileTransfer.UploadFile(strBinFileName, "")
                     strMessage = "Job details successfully submitted to TeldeVan."
+                    MessageBox.Show(strMessage, "Job Details OK", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     'Update EZPCBQuote with the JobNumber
                     SetEZPCBQuoteProperty("JobNumber", MyWebJobData.JobNumber.ToString)
                     SetEZPCBQuoteProperty("ShowQuoteWindow", strQuoteParametersFileName)
@@ -988,6 +991,7 @@ Public Class LOCM_Request_Quote
                     ' ShowQuoteWindow.
                     MyWebFileTransfer.UploadFile(strBinFileName, "")
                     strMessage = "Job details successfully submitted to TeldeVan." & vbCrLf & vbCrLf & "You can retrieve and unlock the job files using ""DirectToFloor""."
+                    MessageBox.Show(strMessage, "Job Details OK", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
         Catch ex As System.Exception
