@@ -693,12 +693,13 @@ Public Class RCCM_Request_Quote
         UpdateFormReport(XMZFormName)
         BuildMyWebUserData()
         RetrieveMyWebJobData()
+        If MyWebJobData Is Nothing Then Exit Sub
         SaveMasterBinFile()
 
         TransferFileToWebServer()
 
-        ' The step is marked OK and Next is enabled once these calls return, whatever message any
-        ' of them showed.
+        ' The step is marked OK and Next is enabled once these calls return. A failed job number
+        ' request ends the request above.
         DFMStatus = "OK"
         SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
         SetEZPCBQuoteProperty("FloatButtonStatus", "Disabled")
@@ -849,6 +850,7 @@ Public Class RCCM_Request_Quote
             lblQuoteNumber.Text = MyWebJobData.JobNumber.ToString
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            MyWebJobData = Nothing
             Exit Sub
         Finally
             Cursor = Cursors.Default
@@ -963,6 +965,7 @@ Public Class RCCM_Request_Quote
                     myFileXfer1.UploadFile(strEncodedFileName, "")
                     strMessage = "Job details successfully submitted to TeldeVan." & vbCrLf & vbCrLf & _
                                  "You can retrieve and unlock the job files using " & Chr(34) & "DirectToFloor" & Chr(34) & "."
+                    MessageBox.Show(strMessage, "Job Details OK", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
 
