@@ -794,6 +794,7 @@ Public Class PUCM_Request_Quote
             ' Use my web service system account to retrieve a new jobnumber
             ' which I can use to create my own unique bin file.
             Me.RetrieveMyWebJobData()
+            If Me.MyWebJobData Is Nothing Then Exit Sub
 
             ' Save the new jobnumber to the masterJob bin file, which I will
             ' then be able to create my own unique bin file from.
@@ -975,8 +976,8 @@ Public Class PUCM_Request_Quote
         Try
             Me.Cursor = Cursors.WaitCursor
             ' The key and IV come from the service response and are what SaveMasterBinFile later
-            ' passes to SaveEncodedMasterFile. An exception here only shows a message, and
-            ' RequestQuote still goes on to save.
+            ' passes to SaveEncodedMasterFile. An exception here shows a message and leaves
+            ' MyWebJobData Nothing, so RequestQuote stops.
             Me.MyWebJobData = Me.MyWebComm.RequestJobNumberV2(Me.MyWebUserData)
 
             ' Get my symmetric key and IV for later use.
@@ -988,6 +989,7 @@ Public Class PUCM_Request_Quote
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Me.MyWebJobData = Nothing
 
         Finally
             Me.Cursor = Cursors.Default
@@ -1145,6 +1147,9 @@ Public Class PUCM_Request_Quote
                         strJobDetailsMessage = "Job details successfully submitted to TeldeVan." _
                             & vbNewLine & vbNewLine & "You can retrieve and unlock the job files " _
                             & "using ""DirectToFloor""."
+                        MessageBox.Show(strJobDetailsMessage, _
+                            "Job Details OK", MessageBoxButtons.OK, _
+                            MessageBoxIcon.Information)
 
                     End If
 
