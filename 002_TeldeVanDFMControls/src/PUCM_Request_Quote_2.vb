@@ -786,6 +786,7 @@ Public Class PUCM_Request_Quote_2
         If strBuildWebUserData = "OK" Then
             'Send a request to the TeldeVan server for a Job Number.
             RetrieveMyWebJobData()
+            If MyWebJobData Is Nothing Then Exit Sub
 
             'The job data has been successfully assigned a JobNumber and the job data/job parametes forms are now locked.
             SaveMasterBinFile()
@@ -1077,6 +1078,7 @@ Public Class PUCM_Request_Quote_2
                     strUploadMessage = "Job details successfully submitted to TeldeVan." & vbNewLine & _
                                        vbNewLine & _
                                        "You can retrieve and unlock the job files using ""DirectToFloor""."
+                    MessageBox.Show(strUploadMessage, "Job Details OK", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             End If
 
