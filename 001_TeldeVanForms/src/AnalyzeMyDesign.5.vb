@@ -17,7 +17,7 @@ Partial Public Class AnalyzeMyDesign
             End Try
         End If
 
-        If strDecrypted <> "" Then
+        If strDecrypted <> "" AndAlso oXMLDocument.Item("DFMRuleSet") IsNot Nothing Then
 
             Dim Xml_FirstLevelNode As Xml.XmlNode = Nothing
             Dim Xml_SecondLevelNode As Xml.XmlNode = Nothing
