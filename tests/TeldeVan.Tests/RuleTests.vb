@@ -128,6 +128,10 @@ Public Class RuleTests
                        Dim dimensions As CMST_Board_Dimensions = Rule(Of CMST_Board_Dimensions)(host)
                        dimensions.btnReCheck.PerformClick()
                        Assert.Equal("Error", dimensions.DFMStatus)
+                       ' A reply without the outline's line measures nothing; the step does not pass.
+                       File.WriteAllText(Path.Combine(strReplies, "GetDimensions.txt"), "")
+                       dimensions.btnReCheck.PerformClick()
+                       Assert.Equal("Error", dimensions.DFMStatus)
                        host.RepliesDirectory = Program.SampleReplies
                        dimensions.btnReCheck.PerformClick()
                        Assert.Equal("OK", dimensions.DFMStatus)
@@ -213,6 +217,12 @@ Public Class RuleTests
                        Assert.Equal(0, Node(host, "Board Dimensions").ImageIndex)
                        Assert.Equal(3, Node(host, "Align Copper Layers").ImageIndex)
                        Assert.Equal(3, Node(host, "Align Remaining Layers").ImageIndex)
+
+                       ' Without internal routs both Rout Data rules are skipped; Back steps over them.
+                       StepTo(host, "Format Rout Data")
+                       q.btnBack.PerformClick()
+                       UI.Pump(20)
+                       Assert.Equal("Only Preset Sizes", RuleShown(host))
                    End Using
                End Sub)
     End Sub
@@ -354,13 +364,24 @@ Public Class RuleTests
                        Dim host As HostWindow = StartQuote(dialogs)
                        Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
 
-                       ' Silkscreen findings are warnings; Next stays open (StopOnSilkScreenWarnings = No).
+                       ' One finding is under the error limit, two under the warning limit; the page shows
+                       ' Warning and Next stays open (StopOnSilkScreenWarnings = No).
                        StepTo(host, "Minimum Character Thickness")
                        Assert.Equal(1, Sent(host, "MinimumTraceWidth, 0.005, 0.006, 4"))
-                       Assert.Equal("0 Errors", q.lblErrors.Text)
+                       Assert.Equal("1 Errors", q.lblErrors.Text)
                        Assert.Equal("2 Warnings", q.lblWarnings.Text)
                        Assert.Equal("Warning", Rule(Of CMST_Minimum_Character_Thickness)(host).DFMStatus)
                        Assert.True(q.btnNext.Enabled)
+                       ' A re-check that finds nothing; Show Next then has nothing to show.
+                       Dim strNothingFound As String = Replies()
+                       File.WriteAllText(Path.Combine(strNothingFound, "MinimumTraceWidth.txt"), "")
+                       host.RepliesDirectory = strNothingFound
+                       Dim thickness As CMST_Minimum_Character_Thickness = Rule(Of CMST_Minimum_Character_Thickness)(host)
+                       thickness.btnReCheck.PerformClick()
+                       thickness.btnShowNext.PerformClick()
+                       Assert.Equal("OK", thickness.DFMStatus)
+                       host.RepliesDirectory = Program.SampleReplies
+                       thickness.btnReCheck.PerformClick()
 
                        NextRule(host)
                        Assert.Equal("Minimum Character Spacing", RuleShown(host))
