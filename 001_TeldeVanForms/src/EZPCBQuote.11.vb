@@ -47,11 +47,11 @@ Partial Public Class EZPCBQuote
         ' Collect up all the rules in the XMZ file in case the user decides to analyze all the rules at once
         ' Load the XML document
         Try
-            ' A parse failure is reported and clears strXMLData, so the rules are then not read.
+            ' A parse failure is reported, and the document then has no DFMRuleSet root, so the
+            ' rules are not read.
             xmlDocument.LoadXml(strXMLData)
         Catch ex As Xml.XmlException
             MessageBox.Show(ex.Message)
-            strXMLData = ""
         End Try
 
 
@@ -234,7 +234,6 @@ Partial Public Class EZPCBQuote
                 xmlDocument.LoadXml(strXMLData)
             Catch ex As Xml.XmlException
                 MessageBox.Show(ex.Message)
-                strXMLData = ""
             End Try
         End If
 

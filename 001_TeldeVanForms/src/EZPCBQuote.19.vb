@@ -330,7 +330,7 @@ Partial Public Class EZPCBQuote
                 Select Case blnBetaMode
                     ' booContinue stays True, so this case matches only when blnBetaMode is True.
                     Case booContinue
-                        If aPCBVendor.IsBeta AndAlso aPCBVendor.ID <> "300" AndAlso aPCBVendor.ID <> "790" AndAlso aPCBVendor.ID <> "820" AndAlso aPCBVendor.ID <> "850" Then
+                        If aPCBVendor.IsBeta AndAlso Not m_PCBVendors.Contains(aPCBVendor) Then
                             ' A Beta vendor whose ID is also in the fixed list above was already
                             ' added there and is not added again.
                             m_PCBVendors.Add(aPCBVendor)

@@ -1000,17 +1000,8 @@ Public Class CMST_Minimum_Trace_Width
 
 
         ' A zero minimum means the tier has no rule for this weight, so its option is disabled.
-        If dblMTW_Requirement_MediumCost = 0 Then
-            optMediumCostErrors.Enabled = False
-        Else
-            optMediumCostErrors.Enabled = True
-        End If
-
-        If dblMTW_Requirement_LowestCost = 0 Then
-            optLowestCostErrors.Enabled = False
-        Else
-            optLowestCostErrors.Enabled = True
-        End If
+        optMediumCostErrors.Enabled = (dblMTW_Requirement_MediumCost <> 0)
+        optLowestCostErrors.Enabled = (dblMTW_Requirement_LowestCost <> 0)
 
         'Display MTW Requirements of this Spec for Selected Board Cost
         'If there is a medium and/or lowest cost, then display all relevant values; otherwise, only show the highest cost

@@ -439,7 +439,6 @@ Partial Public Class DFMReportViewerAndPrinter
                             ' The XML goes out as UTF-8 and replaces any file of that name.
                             Using xtrWriter As New XmlTextWriter(strNameOfDFMReportFileToSave, Encoding.UTF8)
                                 Doc.WriteTo(xtrWriter)
-                                xtrWriter.Close()
                             End Using
 
                             ' This call sits inside the Try, so it runs only when building and writing
