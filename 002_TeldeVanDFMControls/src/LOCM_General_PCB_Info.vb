@@ -239,6 +239,7 @@ Public Class LOCM_General_PCB_Info
         If Not CNode Is xmlDoc.DocumentElement Then
             If CNode.HasChildNodes Then
                 'For each child node
+                Dim strSavedThickness As String = ""
 
                 For Each childNode As Xml.XmlNode In CNode.ChildNodes
                     'Select Case based on Name of childNode
@@ -247,7 +248,7 @@ Public Class LOCM_General_PCB_Info
                             ' Empty values are skipped so the defaults from PopulateControls
                             ' remain selected.
                             If childNode.InnerText <> "" Then
-                                cboSelectBoardThickness.SelectedItem = childNode.InnerText
+                                strSavedThickness = childNode.InnerText
                             End If
                         Case "CopperWeight"
                             If childNode.InnerText <> "" Then
@@ -256,6 +257,7 @@ Public Class LOCM_General_PCB_Info
                         Case "NumberOfBoardLayers"
                             If childNode.InnerText <> "" Then
                                 lblNumberOfBoardLayers.Text = childNode.InnerText
+                                m_NumberOfBoardLayers = childNode.InnerText
                             End If
                         Case "SurfaceFinish"
                             If childNode.InnerText <> "" Then
@@ -282,6 +284,10 @@ Public Class LOCM_General_PCB_Info
                             MessageBox.Show("Additional cases need to be handled in SCQT_General_PCB_Info; LoadControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                     End Select
                 Next
+                ' Thickness is selected after copper weight, which rebuilds the thickness list.
+                If strSavedThickness <> "" Then
+                    cboSelectBoardThickness.SelectedItem = strSavedThickness
+                End If
             End If
         End If
 
@@ -414,7 +420,7 @@ Public Class LOCM_General_PCB_Info
                 'SolderMask Processes
                 'SilkScreen Processes
                 lblInstruction.Text = "" 'No instruction should be necessary - only one possible thickness
-                ' The bottom silkscreen is fixed to None in both rule sets, which is why
+                ' The bottom silkscreen is fixed to None in every rule set, which is why
                 ' m_SilkScreenColorBottom is set to "None" directly below.
                 cboSilkScreenColorBottom.SelectedItem = "None"
                 cboSilkScreenColorBottom.Enabled = False
@@ -516,6 +522,12 @@ Public Class LOCM_General_PCB_Info
                 'Copper Weight 35 and 70
                 'SolderMask Processes
                 'SilkScreen Processes
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Stop)
         End Select
@@ -527,6 +539,8 @@ Public Class LOCM_General_PCB_Info
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
         blnDontRespond = False
     End Sub
 
