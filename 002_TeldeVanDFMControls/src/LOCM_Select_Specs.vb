@@ -422,7 +422,8 @@ Public Class LOCM_Select_Specs
         ' A section with no children is filled with all five elements. Later saves only rewrite
         ' elements that already exist, by name, so an element missing from an existing section is
         ' never added.
-        If XMLCondition.HasChildNodes() = False Then
+        If XMLCondition Is doc.DocumentElement Then ' the node was not found, so the section is not written
+        ElseIf XMLCondition.HasChildNodes() = False Then
 
             Dim elemDFMControl As XmlElement
 
