@@ -113,6 +113,8 @@ Public Class LOST_Identify_Layers
 
             ' Names not listed get "SIG".
             Select Case strLayerName ' Determine our correct LayerType
+                Case "BoardOutline"
+                    tempInfo.LayerType = "BOL"
                 Case "PlatedDrills"
                     tempInfo.LayerType = "PTH"
                 Case "NonPlatedDrills"
@@ -701,6 +703,7 @@ Public Class LOST_Identify_Layers
 
         'First of all we delete prior backup files
         Dim dirFilesBackup As New System.IO.DirectoryInfo(strOriginalCustomerDirectory)
+        dirFilesBackup.Create()
         For Each FoundFile As System.IO.FileInfo In dirFilesBackup.GetFiles()
             FoundFile.Delete()
         Next
@@ -965,6 +968,9 @@ Public Class LOST_Identify_Layers
     Private Sub DrawControls()
         pnlBottom.Hide()
         pnlBottom.SuspendLayout()
+        For intIndex As Integer = pnlBottom.Controls.Count - 1 To 0 Step -1
+            pnlBottom.Controls(intIndex).Dispose()
+        Next
         If pnlBottom.Controls.Count <> 0 Then pnlBottom.Controls.Clear()
 
         strSelectedSpec = GetSelectedSpec()
