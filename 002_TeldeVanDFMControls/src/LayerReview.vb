@@ -210,10 +210,10 @@ Public Class LayerReview
 
   Private Sub spl_SplitterMoving(ByVal sender As Object, ByVal sea As SplitterEventArgs)
     Dim splReview As Splitter = Me.splReviewSpeed
-    Dim intTimerInterval As Int32 = splReview.SplitPosition
+    Dim intTimerInterval As Int32 = sea.SplitY - pnlReviewSpeed_Top.Top
     ' Only positions 0 to 100, the range that maps to 0 to 10 s, update the label while dragging.
     If intTimerInterval < 101 AndAlso intTimerInterval > -1 Then
-      lblReviewSpeed.Text = FormatLabelContents(GetTimerInterval())
+      lblReviewSpeed.Text = FormatLabelContents(CInt(intTimerInterval * intMaximumTimeDelay / 100))
     End If
   End Sub
 
@@ -307,6 +307,8 @@ Public Class LayerReview
     ' Saved as "X, Y" screen coordinates, e.g. "120, 340". StartPosition is Manual, so the form
     ' keeps whatever location the host gives it.
     SetEZPCBQuoteProperty("LayerReviewLocation", Me.Location.X.ToString & ", " & Me.Location.Y.ToString)
+    tmrReviewDelay.Stop()
+    tmrReviewDelay.Dispose()
   End Sub
 
   Private Sub LayerReview_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
