@@ -281,13 +281,14 @@ Public Class MFGD_General_PCB_Info
                 ' Nodes are applied in document order, and each changed selection runs the
                 ' handler. A solder mask value of "None" can therefore reset the surface finish
                 ' set by an earlier SurfaceFinish node.
+                Dim strSavedThickness As String = ""
                 For Each xmlChildNode In xmnDFMR.ChildNodes
                     Select Case xmlChildNode.Name
 
                         Case "BoardThickness"
                             ' Empty values are skipped so the rule-set default remains.
                             If xmlChildNode.InnerText <> "" Then
-                                cboSelectBoardThickness.SelectedItem = xmlChildNode.InnerText
+                                strSavedThickness = xmlChildNode.InnerText
                             End If
                         Case "CopperWeight"
                             If xmlChildNode.InnerText <> "" Then
@@ -295,9 +296,10 @@ Public Class MFGD_General_PCB_Info
                             End If
                         Case "NumberOfBoardLayers"
                             If xmlChildNode.InnerText <> "" Then
-                                ' Only the label changes; intNumberOfBoardLayers keeps the value
-                                ' parsed from the spec.
+                                ' Only the label and its field change; intNumberOfBoardLayers keeps
+                                ' the value parsed from the spec.
                                 Me.lblNumberOfBoardLayers.Text = xmlChildNode.InnerText
+                                m_NumberOfBoardLayers = xmlChildNode.InnerText
                             End If
                         Case "SurfaceFinish"
                             If xmlChildNode.InnerText <> "" Then
@@ -327,6 +329,10 @@ Public Class MFGD_General_PCB_Info
                     End Select
 
                 Next
+                ' Thickness is selected after copper weight, which rebuilds the thickness list.
+                If strSavedThickness <> "" Then
+                    cboSelectBoardThickness.SelectedItem = strSavedThickness
+                End If
 
             End If
 
@@ -597,17 +603,25 @@ Public Class MFGD_General_PCB_Info
                 End Select
 
             Case "BralaRel"
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
 
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Select
 
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
         m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString()
-        ' Both rule sets above select "None" for the bottom silkscreen, so this matches the combo.
+        ' Every rule set above selects "None" for the bottom silkscreen, so this matches the combo.
         m_SilkScreenColorBottom = "None"
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString()
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString()
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString()
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString()
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString()
 
@@ -672,9 +686,8 @@ Public Class MFGD_General_PCB_Info
 
         End If
 
-        ' Elements are read back on load in the order written here. BoardThickness precedes
-        ' CopperWeight, so the copper weight handler, which rebuilds the thickness list, looks for
-        ' the thickness already restored.
+        ' Elements are read back on load in the order written here, except BoardThickness, which
+        ' is selected after CopperWeight, because the copper weight handler rebuilds its list.
         xmlBoardThickness = xmlFormDoc.CreateElement("BoardThickness")
         ' Every combo must have a selection here; otherwise SelectedItem is Nothing and ToString
         ' throws.
