@@ -222,16 +222,13 @@ Public Class MMCM_General_PCB_Info
         ' Saved values are applied only when the node found is not the document root.
         If Not (topNode Is newDoc.DocumentElement) Then
             If topNode.HasChildNodes Then
+                Dim strSavedThickness As String = ""
                 For Each childNode As System.Xml.XmlNode In topNode.ChildNodes
                     Select Case childNode.Name
-                        ' UpdateFormReport writes BoardThickness before CopperWeight. The
-                        ' thickness chosen here is then what the copper-weight handler tries to
-                        ' restore after it rebuilds the thickness list.
                         Case "BoardThickness"
                             ' An empty saved value leaves the default from PopulateControls in
                             ' place.
-                            If childNode.InnerText = "" Then Exit Select
-                            cboSelectBoardThickness.SelectedItem = childNode.InnerText
+                            strSavedThickness = childNode.InnerText
                         Case "CopperWeight"
                             If childNode.InnerText = "" Then Exit Select
                             cboSelectCopperWeight.SelectedItem = childNode.InnerText
@@ -257,6 +254,8 @@ Public Class MMCM_General_PCB_Info
                             MessageBox.Show("Additional cases need to be handled in SCQT_General_PCB_Info; LoadControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Select
                 Next
+                ' Thickness is selected after copper weight, which rebuilds the thickness list.
+                If strSavedThickness <> "" Then cboSelectBoardThickness.SelectedItem = strSavedThickness
             End If
         End If
         ' Reaching this point marks the step as complete, so the user may move forward or back.
@@ -360,6 +359,7 @@ Public Class MMCM_General_PCB_Info
         Dim lngLayersIndex As Integer = strSelectedSpec.IndexOf("L"c)
         If lngLayersIndex <> -1 Then
             Me.lblNumberOfBoardLayers.Text = strSelectedSpec.Substring(0, lngLayersIndex)
+            m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
             Try
                 intNumberOfBoardLayers = CType(lblNumberOfBoardLayers.Text, Integer)
             Catch ex As Exception
@@ -469,6 +469,12 @@ Public Class MMCM_General_PCB_Info
                         cboSolderMaskBottom.Enabled = False
                 End Select
             Case "LeitOn"
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
@@ -477,6 +483,7 @@ Public Class MMCM_General_PCB_Info
         ' The bottom silkscreen is forced to "None", matching the selections made above.
         m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString
         m_SilkScreenColorBottom = "None"
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
@@ -515,8 +522,8 @@ Public Class MMCM_General_PCB_Info
                 topNode.RemoveChild(childNode)
             Next
         End If
-        ' The node order matters when loading: BoardThickness must come before CopperWeight, as
-        ' noted in LoadDFMControlFromFormReport.
+        ' LoadDFMControlFromFormReport selects BoardThickness after CopperWeight, whose handler
+        ' rebuilds the thickness list.
         Dim BoardThickness As XmlNode = newDoc.CreateElement("BoardThickness")
         BoardThickness.InnerText = cboSelectBoardThickness.SelectedItem.ToString
         topNode.AppendChild(BoardThickness)
