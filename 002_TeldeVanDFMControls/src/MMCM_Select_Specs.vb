@@ -138,7 +138,10 @@ Public Class MMCM_Select_Specs
                         Return
                     Case Else
                 End Select
-                ' A layer count from the combobox has been selected, so uncheck the grpPCBWithMask radiobuttons
+                ' A layer count from the combobox has been selected, so uncheck the grpPCBWithoutMask and grpPCBWithMask radiobuttons
+                opt1LayerCopperOnTopWithoutMask.Checked = False
+                opt1LayerCopperOnBottomWithoutMask.Checked = False
+                opt2LayerWithoutMask.Checked = False
                 Dim objRB As RadioButton = Nothing
                 For Each ctlMask As Control In grpPCBWithMask.Controls
                     ' The type is checked because the group also holds lblAdvanced and
@@ -411,7 +414,8 @@ Public Class MMCM_Select_Specs
         ' In this branch only child elements that already exist are rewritten, and missing ones
         ' are not added. The values come from the m_ fields, while the create branch below reads
         ' the checkboxes directly.
-        If nodeParent.HasChildNodes Then ' Node exists, so just update it
+        If nodeParent Is xmlDoc.DocumentElement Then ' the node was not found, so the section is not written
+        ElseIf nodeParent.HasChildNodes Then ' Node exists, so just update it
             For Each nodeElement As XmlNode In nodeParent.ChildNodes
                 Select Case nodeElement.Name
                     Case "SelectedSpec"
