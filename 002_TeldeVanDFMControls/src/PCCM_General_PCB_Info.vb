@@ -216,10 +216,11 @@ Public Class PCCM_General_PCB_Info
         ' from PopulateControls stay.
         If oGeneral_PCB_InfoNode IsNot XMLFormReportFile.DocumentElement Then
             If oGeneral_PCB_InfoNode.HasChildNodes Then
+                Dim strSavedThickness As String = ""
                 For Each oNode As Xml.XmlNode In oGeneral_PCB_InfoNode.ChildNodes
                     Select Case oNode.Name
                         Case "BoardThickness"
-                            If oNode.InnerText <> "" Then cboSelectBoardThickness.SelectedItem = oNode.InnerText
+                            strSavedThickness = oNode.InnerText
                         Case "CopperWeight"
                             If oNode.InnerText <> "" Then cboSelectCopperWeight.SelectedItem = oNode.InnerText
                         Case "NumberOfBoardLayers"
@@ -242,6 +243,8 @@ Public Class PCCM_General_PCB_Info
                              "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Select
                 Next
+                ' Thickness is selected after copper weight, which rebuilds the thickness list.
+                If strSavedThickness <> "" Then cboSelectBoardThickness.SelectedItem = strSavedThickness
             End If
         End If
         ' Status and button states are set whether or not saved values were found.
@@ -452,7 +455,12 @@ Public Class PCCM_General_PCB_Info
                 End Select
 
             Case "BralaRel"
-                'Do nothing
+                Me.cboSilkScreenColorBottom.SelectedItem = "None"
+                Me.cboSilkScreenColorTop.SelectedIndex = 0
+                Me.cboSelectBoardThickness.SelectedIndex = 0
+                Me.cboSelectCopperWeight.SelectedIndex = 0
+                Me.cboSolderMaskTop.SelectedIndex = 1
+                Me.cboSolderMaskBottom.SelectedIndex = 1
             Case Else
                 MessageBox.Show( _
                    "Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", _
@@ -460,10 +468,12 @@ Public Class PCCM_General_PCB_Info
         End Select
 
         ' The handler was muted during population, so the cached fields are filled from the final
-        ' selections here. Bottom silk screen is "None" because the Standard and Extended branches
-        ' above both select it.
+        ' selections here. Bottom silk screen is "None" because every branch above selects it.
         m_SilkScreenColorTop = Me.cboSilkScreenColorTop.SelectedItem.ToString
         m_SilkScreenColorBottom = "None"
+
+        m_NumberOfBoardLayers = Me.lblNumberOfBoardLayers.Text
+        m_SurfaceFinish = Me.cboSelectSurfaceFinish.SelectedItem.ToString
 
         m_BoardThickness = Me.cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight = Me.cboSelectCopperWeight.SelectedItem.ToString
@@ -506,9 +516,8 @@ Public Class PCCM_General_PCB_Info
             Next
         End If
 
-        ' Element names must match the Case labels in LoadDFMControlFromFormReport. BoardThickness
-        ' is written before CopperWeight so that on reload the copper handler finds the saved
-        ' thickness in m_BoardThickness and keeps it if the rebuilt list still offers it.
+        ' Element names must match the Case labels in LoadDFMControlFromFormReport, which selects
+        ' BoardThickness after CopperWeight, because the copper handler rebuilds the thickness list.
         Dim oBoardThicknessNode As Xml.XmlNode = XMLFormReportFile.CreateElement("BoardThickness")
         oBoardThicknessNode.InnerText = Me.cboSelectBoardThickness.SelectedItem.ToString
         oGeneral_PCB_InfoNode.AppendChild(oBoardThicknessNode)
