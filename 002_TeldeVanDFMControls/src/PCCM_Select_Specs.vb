@@ -123,9 +123,11 @@ Public Class PCCM_Select_Specs
                         ' without-mask group through optRB_CheckedChanged.
                         opt4LayerWithMask.Checked = True
                     Case Else
-                        ' A numeric count unchecks every radio button in the with-mask group, so
-                        ' DetermineSelectedSpec falls through to the combo. The without-mask
-                        ' buttons are left as they are.
+                        ' A numeric count unchecks every radio button in both groups, so
+                        ' DetermineSelectedSpec falls through to the combo.
+                        opt1LayerCopperOnTopWithoutMask.Checked = False
+                        opt1LayerCopperOnBottomWithoutMask.Checked = False
+                        opt2LayerWithoutMask.Checked = False
                         Dim objRB As RadioButton = Nothing
                         ' Only controls whose type name is exactly RadioButton are unchecked. The
                         ' label and the combo itself are skipped.
