@@ -280,6 +280,8 @@ Public Class PLCM_General_PCB_Info
             End If
         End If
 
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
+
         ' Every load marks the step OK and enables Next and Back, whatever was restored.
         DFMStatus = "OK"
         SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
@@ -407,8 +409,8 @@ Public Class PLCM_General_PCB_Info
 
         End If
 
-        ' Throws if SurfaceFinishes is empty. m_SurfaceFinish is not refreshed here, because the
-        ' handler is suppressed and the block below does not set it.
+        ' Throws if SurfaceFinishes is empty. m_SurfaceFinish is read back with the other fields
+        ' at the end of this method, because the handler is suppressed.
         cboSelectSurfaceFinish.SelectedIndex = 0
         If cboSelectSurfaceFinish.Items.Count > 1 Then
             cboSelectSurfaceFinish.Enabled = True
@@ -426,8 +428,8 @@ Public Class PLCM_General_PCB_Info
                 cboSilkScreenColorBottom.SelectedItem = "None"
                 cboSilkScreenColorBottom.Enabled = False
                 If cboSilkScreenColorTop.Items.Count >= 2 Then 'Has both a Black and a White Item so default is white for backward compatibility
-                    ' Index 0 is the "None" entry placed first in the list.
-                    cboSilkScreenColorTop.SelectedIndex = 0
+                    ' Index 1 is the first silk-screen process, after the "None" entry.
+                    cboSilkScreenColorTop.SelectedIndex = 1
                 Else 'Has only 1 or less items so select the first one in the bottom waffle, if there is one.
                     cboSilkScreenColorTop.SelectedIndex = 0
                 End If
@@ -477,7 +479,7 @@ Public Class PLCM_General_PCB_Info
                 cboSilkScreenColorBottom.Enabled = True
                 If cboSilkScreenColorTop.Items.Count >= 2 Then 'Has both a Black and a White Item so default is white for backward compatibility
                     cboSilkScreenColorTop.Enabled = True
-                    cboSilkScreenColorTop.SelectedIndex = 0
+                    cboSilkScreenColorTop.SelectedIndex = 1
                 Else 'Has only 1 or less items so select the first one in the bottom waffle, if there is one.
                     cboSilkScreenColorTop.SelectedIndex = 0
                     cboSilkScreenColorTop.Enabled = False
@@ -512,6 +514,7 @@ Public Class PLCM_General_PCB_Info
         m_SilkScreenColorBottom = "None" 'MUST BE SET TO NONE - AS LOST HAS NO BOTTOM SIDE SILK SCREEN PRODUCT OPTION
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
 
