@@ -120,8 +120,8 @@ Public Class PLCM_Select_Specs
     End Sub
 
     ''' <summary>
-    ''' N/A falls back to 4 layers with mask. Any numeric count unchecks every with-mask radio
-    ''' button, so DetermineSelectedSpec falls through to the combo box text.
+    ''' N/A falls back to 4 layers with mask. Any numeric count unchecks every radio button, so
+    ''' DetermineSelectedSpec falls through to the combo box text.
     ''' </summary>
     Private Sub cboComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal ea As System.EventArgs)
         Dim ctlComboBox As ComboBox = CType(sender, ComboBox)
@@ -134,6 +134,9 @@ Public Class PLCM_Select_Specs
                         opt4LayerWithMask.Checked = True
 
                     Case Else
+                        opt1LayerCopperOnTopWithoutMask.Checked = False
+                        opt1LayerCopperOnBottomWithoutMask.Checked = False
+                        opt2LayerWithoutMask.Checked = False
                         Dim ctlTempRadioButton As RadioButton = Nothing
                         For Each ctlTempControl As Control In grpPCBWithMask.Controls
                             ' The exact type name is compared, so the label and combo box in the
