@@ -519,6 +519,8 @@ Public Class PRIROVEX_General_PCB_Info
         m_SilkScreenColorBottom = "None"
         m_BoardThickness = Me.cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight = Me.cboSelectCopperWeight.SelectedItem.ToString
+        m_SurfaceFinish = Me.cboSelectSurfaceFinish.SelectedItem.ToString
+        m_NumberOfBoardLayers = Me.lblNumberOfBoardLayers.Text
         m_SolderMaskTop = Me.cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = Me.cboSolderMaskBottom.SelectedItem.ToString
 
