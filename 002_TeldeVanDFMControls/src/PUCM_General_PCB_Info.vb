@@ -60,6 +60,7 @@ Public Class PUCM_General_PCB_Info
             Case "cboSilkScreenColorTop"
                 m_SilkScreenColorTop = cbo.SelectedItem.ToString
             Case "cboSolderMaskBottom"
+                m_SolderMaskBottom = cbo.SelectedItem.ToString
                 ' Raised before the mirror assignment below. That assignment fires this handler
                 ' for the top list, and without the flag the two lists would copy back and forth.
                 blnDontRespond = True
@@ -72,8 +73,10 @@ Public Class PUCM_General_PCB_Info
                 End Select
                 ' Any other vendor gets the same mask on both sides.
                 Me.cboSolderMaskTop.SelectedItem = cbo.SelectedItem
+                m_SolderMaskTop = Me.cboSolderMaskTop.SelectedItem.ToString
                 blnDontRespond = False
             Case "cboSolderMaskTop"
+                m_SolderMaskTop = cbo.SelectedItem.ToString
                 ' Mirror of the bottom case above: a top change is copied to the bottom list,
                 ' except for this vendor.
                 blnDontRespond = True
@@ -83,6 +86,7 @@ Public Class PUCM_General_PCB_Info
                         Exit Sub
                 End Select
                 Me.cboSolderMaskBottom.SelectedItem = cbo.SelectedItem
+                m_SolderMaskBottom = Me.cboSolderMaskBottom.SelectedItem.ToString
                 blnDontRespond = False
         End Select
 
@@ -337,6 +341,7 @@ Public Class PUCM_General_PCB_Info
             MessageBox.Show("Could not determine number of board layers.  Please contact TeldeVan Technical Support." & vbNewLine & vbNewLine &
                             "Error occurred in ""LOST_General_PCB_Info; LoadDFMControlFromFormReport""", "Alert to Programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' Leaves before the rule-set lists and the default selections are set.
+            blnDontRespond = False
             Exit Sub
         End If
 
@@ -541,6 +546,8 @@ Public Class PUCM_General_PCB_Info
         Me.m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
         Me.m_CopperWeight_OuterLayers = Me.cboSelectCopperWeight_OuterLayers.SelectedItem.ToString
         m_CopperWeight_InnerLayers = Me.cboSelectCopperWeight_InnerLayers.SelectedItem.ToString
+        Me.m_SurfaceFinish = Me.cboSelectSurfaceFinish.SelectedItem.ToString
+        Me.m_NumberOfBoardLayers = Me.lblNumberOfBoardLayers.Text
         Me.m_SolderMaskTop = Me.cboSolderMaskTop.SelectedItem.ToString
         Me.m_SolderMaskBottom = Me.cboSolderMaskBottom.SelectedItem.ToString
 
