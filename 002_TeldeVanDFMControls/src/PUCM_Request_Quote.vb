@@ -37,6 +37,10 @@ Public Class PUCM_Request_Quote
     ''' Set in PerformCheck under the temporary directory, and empty until then.
     ''' </summary>
     Private strQuoteParametersFileName As String = ""
+    ''' <summary>
+    ''' Set by TransferFileToWebServer when the job file could not be transferred.
+    ''' </summary>
+    Private blnTransferFailed As Boolean = False
 #End Region
     Private Sub AddEventHandlers()
         AddHandler btnShowQuoteFlow.Click, AddressOf btnButton_Click
@@ -802,6 +806,7 @@ Public Class PUCM_Request_Quote
 
             If Me.chkUploadJobToTeldeVan.Checked Then
                 Me.TransferFileToWebServer()
+                If Me.blnTransferFailed Then Exit Sub
             End If
 
             ' All processing is now complete and it is OK to proceed to the
@@ -834,13 +839,13 @@ Public Class PUCM_Request_Quote
         ' Assign user ID.
         Try
             Me.Cursor = Cursors.WaitCursor
-            ' When the label reads "???", neither UserID nor UserCatagory is assigned here, and
-            ' both keep the values of a new WebUserData.
+            ' When the label reads "???", no quote can be requested and the method returns
+            ' "Error".
             If Me.lblEZPCBQuoteUserID.Text <> "???" Then
                 Me.MyWebUserData.UserID = Me.lblEZPCBQuoteUserID.Text
                 ' Only IDs beginning with "100" are checked by IsVendorLockCode; every other ID is
                 ' Untrusted. An ID shorter than three characters makes Substring throw, and the
-                ' Catch below shows the message while the method goes on.
+                ' Catch below shows the message and returns "Error".
                 If Me.lblEZPCBQuoteUserID.Text.Substring(0, 3) = "100" Then
                     Dim keyStatus As WebServices.KeyStatus
                     Dim b As Boolean = Me.MyWebComm.IsVendorLockCode _
@@ -855,9 +860,14 @@ Public Class PUCM_Request_Quote
                     ' Default User catagory unless later modified.
                     Me.MyWebUserData.UserCatagory = WebServices.UserType.Untrusted
                 End If
+            Else
+                MessageBox.Show("You will need a valid User ID before you can request a Quote.", _
+                    "Invalid User ID or User ID Not Installed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return "Error"
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Return "Error"
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -1018,6 +1028,7 @@ Public Class PUCM_Request_Quote
         Dim strSharedApplicationMessage As String = ""
         Dim InstallationAreaDiagnosticMessage As String = ""
         Dim strInstallationAreaPath As String = ""
+        Me.blnTransferFailed = False
 
         ' Create and assign my MyWebFileTransfer object
         Try
@@ -1062,6 +1073,7 @@ Public Class PUCM_Request_Quote
 
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
+                    Me.blnTransferFailed = True
                 End Try
 
 
@@ -1159,6 +1171,7 @@ Public Class PUCM_Request_Quote
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Me.blnTransferFailed = True
 
         End Try
 
