@@ -58,6 +58,7 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
             Case "cboSilkScreenColorTop"
                 m_SilkScreenColorTop = cbox.SelectedItem.ToString
             Case "cboSolderMaskBottom"
+                m_SolderMaskBottom = cbox.SelectedItem.ToString
                 ' Set before mirroring so the assignment to the other mask box does not re-enter
                 ' this handler and bounce back. Every exit path must clear it again, or all later
                 ' changes are ignored.
@@ -70,9 +71,11 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
                         Exit Sub
                     Case Else
                         cboSolderMaskTop.SelectedItem = cbox.SelectedItem
+                        m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
                 End Select
                 blnDontRespond = False
             Case "cboSolderMaskTop"
+                m_SolderMaskTop = cbox.SelectedItem.ToString
                 ' Same mirroring as the bottom case, in the other direction.
                 blnDontRespond = True
                 Select Case VendorName
@@ -81,6 +84,7 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
                         Exit Sub
                     Case Else
                         cboSolderMaskBottom.SelectedItem = cbox.SelectedItem
+                        m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
                 End Select
                 blnDontRespond = False
         End Select
@@ -204,6 +208,7 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
             End If
         End If
         ' Reached after every load, whether or not a saved section was found.
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
         DFMStatus = "OK" 'If everything loads OK, then set status to OK
         SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
         SetEZPCBQuoteProperty("BackButtonStatus", "Enabled")
@@ -276,6 +281,7 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
             Dim strMsg As String = "Could not determine number of board layers.  Please contact TeldeVan Technical Support." & vbCrLf & vbCrLf _
              & "Error occurred in ""LOST_General_PCB_Info; LoadDFMControlFromFormReport"""
             MessageBox.Show(strMsg, "Alert to Programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            blnDontRespond = False
             Exit Sub
         End If
         ' "Standard" offers one fixed value per choice and disables the boxes. "Advanced" offers
@@ -452,6 +458,7 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
         ' "None" for the bottom silkscreen matches the index 0 chosen above.
         m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString
         m_SilkScreenColorBottom = "None"
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight_OuterLayers = cboSelectCopperWeight_OuterLayers.SelectedItem.ToString
         m_CopperWeight_InnerLayers = cboSelectCopperWeight_InnerLayers.SelectedItem.ToString
