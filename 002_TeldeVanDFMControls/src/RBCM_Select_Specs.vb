@@ -320,7 +320,9 @@ Public Class RBCM_Select_Specs
     ' A new section is filled from the check boxes directly. An existing one is updated from the
     ' m_ fields instead. Only elements already present are overwritten; missing ones are not
     ' added.
-    If xmlParentNode.HasChildNodes = False Then
+    If xmlParentNode Is xmlDoc.DocumentElement Then
+      ' The Select_Specs section is not present in the report, so nothing is written to it.
+    ElseIf xmlParentNode.HasChildNodes = False Then
       Dim xmlChild As XmlElement
 
       xmlChild = xmlDoc.CreateElement("SelectedSpec")
