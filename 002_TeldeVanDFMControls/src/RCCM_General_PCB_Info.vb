@@ -269,15 +269,15 @@ Public Class RCCM_General_PCB_Info
 
         ElseIf myNode.HasChildNodes Then
             ' Handlers are live here, so each restored value runs the same logic as a user pick.
-            ' UpdateFormReport writes BoardThickness before CopperWeight; the copper weight
-            ' restore rebuilds the thickness list and reselects the thickness just restored if it
-            ' is still offered. The mask nodes mirror each other, so SolderMaskBottom, read last,
-            ' decides both.
+            ' The copper weight restore rebuilds the thickness list, so the saved thickness is
+            ' selected after the loop. The mask nodes mirror each other, so SolderMaskBottom, read
+            ' last, decides both.
+            Dim strSavedThickness As String = ""
             For Each myChildNode As XmlNode In myNode.ChildNodes
                 Select Case myChildNode.Name
                     Case "BoardThickness"
                         If (myChildNode.InnerText <> "") Then
-                            cboSelectBoardThickness.SelectedItem = myChildNode.InnerText
+                            strSavedThickness = myChildNode.InnerText
                         End If
 
                     Case "CopperWeight"
@@ -326,7 +326,10 @@ Public Class RCCM_General_PCB_Info
 
                 End Select
             Next
+            If strSavedThickness <> "" Then cboSelectBoardThickness.SelectedItem = strSavedThickness
         End If 'End if for myHasChildNodes
+
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
 
         ' There are no DFM checks for this step, so it reports OK once loaded.
         DFMStatus = "OK"
@@ -468,7 +471,7 @@ Public Class RCCM_General_PCB_Info
 
         ' "Standard" locks board thickness, copper weight and bottom silk screen to their first
         ' entries. "Extended" replaces the copper and thickness lists. "LeitOn" leaves the lists
-        ' as loaded and sets no selection.
+        ' as loaded and selects the first entry of each, and the first mask after "None".
         Select Case RuleSetName
             Case "Standard"
                 lblInstruction.Text = ""
@@ -584,6 +587,12 @@ Public Class RCCM_General_PCB_Info
                 End Select
 
             Case "LeitOn"
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
 
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", _
@@ -593,11 +602,12 @@ Public Class RCCM_General_PCB_Info
         End Select
 
         ' Needed because the handler was suppressed while these selections were made. Bottom silk
-        ' screen is "None" in both handled rule sets.
+        ' screen is "None" in every handled rule set.
         m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString()
         m_SilkScreenColorBottom = "None"
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString()
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString()
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString()
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString()
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString()
 
@@ -643,8 +653,8 @@ Public Class RCCM_General_PCB_Info
             Next
         End If
 
-        ' Element order matters to LoadDFMControlFromFormReport: BoardThickness must come before
-        ' CopperWeight.
+        ' LoadDFMControlFromFormReport selects BoardThickness after restoring CopperWeight, so the
+        ' saved thickness survives the rebuilt thickness list.
         Dim BoardThickness As XmlNode = pOldXMLReport.CreateElement("BoardThickness")
         BoardThickness.InnerText = cboSelectBoardThickness.SelectedItem.ToString()
         myNode.AppendChild(BoardThickness)
