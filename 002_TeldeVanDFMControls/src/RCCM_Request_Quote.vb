@@ -24,6 +24,10 @@ Public Class RCCM_Request_Quote
     ''' </summary>
     Private MySymmetricKey() As Byte
     Private MySymmetricIV() As Byte
+    ''' <summary>
+    ''' Set when BuildMyWebUserData ends early or the transfer fails, so RequestQuote stops.
+    ''' </summary>
+    Private blnQuoteStepFailed As Boolean = False
 
     Private fileEncoding As Encoding = Encoding.UTF8
 
@@ -151,7 +155,7 @@ Public Class RCCM_Request_Quote
                 If cstrDFMResults.Count > 1 Then
                     lblEZPCBQuoteUserID.Text = cstrDFMResults.Item(1).Trim
                     ' "???" is the placeholder meaning no valid user ID. BuildMyWebUserData also
-                    ' skips the ID and category when it sees it.
+                    ' refuses the request when it sees it.
                     If lblEZPCBQuoteUserID.Text = "???" Then
                         MessageBox.Show("Your copy of EZPCBQuote does not contain a valid User ID.  You will need a valid User ID before you can request a Quote.  Please contact TeldeVan and request a valid User ID.", "Invalid User ID or User ID Not Installed", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
@@ -690,16 +694,19 @@ Public Class RCCM_Request_Quote
     Private Sub RequestQuote()
         ' This runs before the job number is fetched, so the QuoteNumber stored here is the
         ' previous label text ("TBD" on a first request).
+        blnQuoteStepFailed = False
         UpdateFormReport(XMZFormName)
         BuildMyWebUserData()
+        If blnQuoteStepFailed Then Exit Sub
         RetrieveMyWebJobData()
         If MyWebJobData Is Nothing Then Exit Sub
         SaveMasterBinFile()
 
         TransferFileToWebServer()
+        If blnQuoteStepFailed Then Exit Sub
 
-        ' The step is marked OK and Next is enabled once these calls return. A failed job number
-        ' request ends the request above.
+        ' The step is marked OK and Next is enabled once these calls return. A failed build, job
+        ' number request or upload ends the request above.
         DFMStatus = "OK"
         SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
         SetEZPCBQuoteProperty("FloatButtonStatus", "Disabled")
@@ -750,12 +757,17 @@ Public Class RCCM_Request_Quote
                 Else
                     MyWebUserData.UserCatagory = WebServices.UserType.Customer
                 End If
+            Else
+                MessageBox.Show("You will need a valid User ID before you can request a Quote.", "Invalid User ID or User ID Not Installed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                blnQuoteStepFailed = True
+                Exit Sub
             End If
             ' A blank job name or revision ends the build here, with focus moved to the field to
             ' fill.
             If txtJobName.Text.Length = 0 Then
                 MessageBox.Show("The ""Job Name"" text box cannot be blank.  Please enter a Job Name and try again.", "Job Name Cannot Be Blank", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtJobName.Focus()
+                blnQuoteStepFailed = True
                 Exit Sub
             Else
                 MyWebUserData.JobName = txtJobName.Text
@@ -766,6 +778,7 @@ Public Class RCCM_Request_Quote
             If txtRevision.Text.Length = 0 Then
                 MessageBox.Show("The ""Revision"" text box cannot be blank.  Please enter a ""Revision Value"" (such as ""A"", ""1"", etc. and try again.", "Revision Cannot Be Blank", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 txtRevision.Focus()
+                blnQuoteStepFailed = True
                 Exit Sub
             Else
                 MyWebUserData.JobRev = txtRevision.Text
@@ -808,6 +821,7 @@ Public Class RCCM_Request_Quote
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            blnQuoteStepFailed = True
             Exit Sub
         Finally
             Cursor = Cursors.Default
@@ -827,6 +841,7 @@ Public Class RCCM_Request_Quote
             MyWebUserData.JobFileHashCode = byteHash
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            blnQuoteStepFailed = True
             Exit Sub
         Finally
             Cursor = Cursors.Default
@@ -906,6 +921,7 @@ Public Class RCCM_Request_Quote
                     Refresh()
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
+                    blnQuoteStepFailed = True
                 End Try
 
             ElseIf MyWebUserData.UserCatagory = WebServices.UserType.Vendor Then
@@ -971,6 +987,7 @@ Public Class RCCM_Request_Quote
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            blnQuoteStepFailed = True
         End Try
 
     End Sub
