@@ -268,6 +268,8 @@ Public Class SCCM_General_PCB_Info
 ' Reached whether or not anything was loaded, so the status is always "OK" after a load.
 PostLoad:
 
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
+
         'Set the status of this DFM control
         DFMStatus = "OK"
         'Set the property in Quote to enable the following buttons
@@ -494,6 +496,7 @@ PostLoad:
         ' Each combo must have a selection by this point, or SelectedItem.ToString throws.
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
 
