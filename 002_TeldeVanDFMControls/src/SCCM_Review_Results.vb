@@ -247,12 +247,12 @@ Public Class SCCM_Review_Results
 
         For Each strNext As String In cstrDFMRuleNameAndStatus
 
-            ' This splits on every comma, so a rule name that holds a comma puts part of the name
-            ' into the status and lands in Case Else. Example: "Trace Width, Warning" gives "Trace
+            ' The status follows the last comma, so a rule name may itself hold commas.
+            ' Example: "Trace Width, Warning" gives "Trace
             ' Width" and "Warning".
             astrNextParts = strNext.Split(CChar(","))
-            strRuleName = astrNextParts(0).Trim
-            strRuleStatus = astrNextParts(1).Trim
+            strRuleName = strNext.Substring(0, strNext.LastIndexOf(",")).Trim
+            strRuleStatus = astrNextParts(astrNextParts.Length - 1).Trim
 
             Select Case strRuleStatus
                 Case "OK"
