@@ -463,6 +463,7 @@ Public Class SOLTAVIK_General_PCB_Info
                         cboSolderMaskBottom.Enabled = False
                     ' Specs without a mask force both sides to "None".
                     Case "2LayerWithoutMask", "4LayerWithoutMask", "6LayerWithoutMask"
+                        RemoveHALSurfaceFinish()
                         cboSolderMaskTop.SelectedItem = "None"
                         cboSolderMaskTop.Enabled = False
                         cboSolderMaskBottom.SelectedItem = "None"
@@ -487,6 +488,8 @@ Public Class SOLTAVIK_General_PCB_Info
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
 
         blnDontRespond = False
     End Sub
