@@ -135,15 +135,20 @@ Public Class SOLTAVIK_Select_Specs
 
                 'Untoggle any radio buttons in the grpPCBWithMask
                 Dim rb As RadioButton = Nothing
-                ' Only the With Mask group is cleared. It also holds lblAdvanced and this combo,
-                ' which the exact type-name test skips. A checked Without Mask button stays
-                ' checked and is still picked first by DetermineSelectedSpec.
+                ' The With Mask group also holds lblAdvanced and this combo, which the exact
+                ' type-name test skips. The Without Mask buttons are cleared after it, so
+                ' DetermineSelectedSpec falls back to the combo.
                 For Each ctrl As Control In grpPCBWithMask.Controls
                     If ctrl.GetType.Name = "RadioButton" Then
                         rb = CType(ctrl, RadioButton)
                         rb.Checked = False
                     End If
                 Next
+                opt1LayerCopperOnTopWithoutMask.Checked = False
+                opt1LayerCopperOnBottomWithoutMask.Checked = False
+                opt2LayerWithoutMask.Checked = False
+                opt4LayerWithoutMask.Checked = False
+                opt6LayerWithoutMask.Checked = False
             Case Else
         End Select
 
