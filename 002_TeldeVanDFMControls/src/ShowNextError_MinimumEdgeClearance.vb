@@ -30,6 +30,7 @@ Public Class ShowNextError_MinimumEdgeClearance
             strY2 = "TBD"
             strMEC = "TBD"
             strErrorMargin = "TBD"
+            strMEC_Requirement = "TBD"
 
         Else
 
