@@ -256,7 +256,7 @@ Public Class ShowNextError_MinimumSpacing
                 Case ""
                     strSelectedCostType = "HighestCost"
                     If WarningCount_HighestCost <> 0 Then
-                        iStartIndex = 0
+                        iStartIndex = Me.ErrorCount
                     End If
                 Case "HighestCost"
                     If WarningCount_HighestCost <> 0 Then
