@@ -106,6 +106,7 @@ Public Class TEST_Geometry_Rules
                 ' Markers are hidden by the service before the file they were read from is
                 ' deleted.
                 WF_DFMResults("No", "ShowErrors, False, " & m_strMarkerFileName)
+                WF_DFMResults("Yes", "")
 
                 If IO.File.Exists(TempDirectory & "\" & m_strMarkerFileName) Then
                     Try
