@@ -60,7 +60,7 @@ Public Class TEST_Traces_To_Polygon
                         txtBoardOutlineLayerNumber.Focus()
                         txtBoardOutlineLayerNumber.SelectAll()
                         Exit Sub
-                    ElseIf intLayerNumber > 255 Then
+                    ElseIf intLayerNumber < 0 OrElse intLayerNumber > 255 Then
                         MessageBox.Show(txtBoardOutlineLayerNumber.Text & " is not a valid layer number. Please enter a number between 1 and 255, inclusive.", "Invalid Layer Number", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         txtBoardOutlineLayerNumber.Focus()
                         txtBoardOutlineLayerNumber.SelectAll()
