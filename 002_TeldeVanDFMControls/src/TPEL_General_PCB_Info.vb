@@ -55,6 +55,7 @@ Public Class TPEL_General_PCB_Info
             Case "cboSilkScreenColorTop"
                 m_SilkScreenColorTop = cb.SelectedItem.ToString
             Case "cboSolderMaskBottom"
+                m_SolderMaskBottom = cb.SelectedItem.ToString
                 ' Raised before the other combo is assigned, so its own SelectedIndexChanged
                 ' returns at once. It must be lowered again on every exit, or all later user
                 ' changes are ignored.
@@ -67,8 +68,10 @@ Public Class TPEL_General_PCB_Info
                         Exit Sub
                 End Select
                 cboSolderMaskTop.SelectedItem = cb.SelectedItem
+                m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
                 blnDontRespond = False
             Case "cboSolderMaskTop"
+                m_SolderMaskTop = cb.SelectedItem.ToString
                 blnDontRespond = True
                 Select Case VendorName
                     Case "RalneRio"
@@ -76,6 +79,7 @@ Public Class TPEL_General_PCB_Info
                         Exit Sub
                 End Select
                 cboSolderMaskBottom.SelectedItem = cb.SelectedItem
+                m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
                 blnDontRespond = False
         End Select
     End Sub
@@ -244,6 +248,7 @@ Public Class TPEL_General_PCB_Info
         Dim NumberOfBoardLayersIndex As Integer = strSelectedSpec.IndexOf("L"c)
         If NumberOfBoardLayersIndex <> -1 Then
             lblNumberOfBoardLayers.Text = strSelectedSpec.Substring(0, NumberOfBoardLayersIndex)
+            m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
             Try
                 intNumberOfBoardLayers = CInt(lblNumberOfBoardLayers.Text)
             Catch ex As Exception
@@ -251,6 +256,7 @@ Public Class TPEL_General_PCB_Info
             End Try
         Else
             MessageBox.Show("Could not determine number of board layers.  Please contact TeldeVan Technical Support." & vbCrLf & vbCrLf & "Error occurred in ""LOST_General_PCB_Info; LoadDFMControlFromFormReport""", "Alert to Programmer!", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            blnDontRespond = False
             Exit Sub
         End If
         Select Case RuleSetName
@@ -430,6 +436,7 @@ Public Class TPEL_General_PCB_Info
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight_OuterLayers = cboSelectCopperWeight_OuterLayers.SelectedItem.ToString
         m_CopperWeight_InnerLayers = cboSelectCopperWeight_InnerLayers.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
         ' From here user and restore changes update the m_ fields through the handler.
