@@ -129,7 +129,11 @@ Public Class TPEL_Review_Pick_And_Place
                     Next
 
                     ' Create Fiducial markers
-                    BuildMarkerCollection()
+                    Dim strMarkerRetVal As String = BuildMarkerCollection()
+                    If strMarkerRetVal <> "" Then
+                        MessageBox.Show(strMarkerRetVal)
+                        Exit Sub
+                    End If
                     ' Write Marker file
                     WriteMarkerFile()
                     LoadREFDESComboBox()
@@ -189,6 +193,7 @@ Public Class TPEL_Review_Pick_And_Place
                     DetermineButtonEnableStatus()
                     ShowMarker(intIndex)
                 Else
+                    DetermineButtonEnableStatus()
                     MessageBox.Show(strRetVal2)
                 End If
 
@@ -304,8 +309,9 @@ Public Class TPEL_Review_Pick_And_Place
         End If
 
         ' Our read-only stream.
-        Dim srRead As New System.IO.StreamReader(strFileNameToRead)
+        Dim srRead As System.IO.StreamReader = Nothing
         Try
+            srRead = New System.IO.StreamReader(strFileNameToRead)
             Me.Cursor = Cursors.WaitCursor
             ' Peek returns -1 at end of file, so an empty file leaves both collections empty.
             While (srRead.Peek() <> -1) ' Not at end of file.
@@ -337,10 +343,12 @@ Public Class TPEL_Review_Pick_And_Place
             strAry = strTemp1.Split(",")
             Select Case strAry(0).StartsWith("Design Name")
                 Case True ' Found it.
-                    ' This needs at least 12 characters in the first field. For "Design Name:
-                    ' Board", Substring(12) gives " Board" and Trim gives "Board". Only the text
-                    ' before the first comma is read.
-                    strRetVal = strAry(0).Substring(12).Trim
+                    ' For "Design Name: Board", Substring(12) gives " Board" and Trim gives
+                    ' "Board". When the first field holds only the label, the next field is read.
+                    strRetVal = strAry(0).Substring(Math.Min(12, strAry(0).Length)).Trim
+                    If strRetVal = "" AndAlso strAry.Length > 1 Then
+                        strRetVal = strAry(1).Trim
+                    End If
 
                     Exit For
                 Case False
@@ -557,7 +565,7 @@ Public Class TPEL_Review_Pick_And_Place
     ''' <summary>
     ''' Builds one marker per line of cstrNewComponentData, placed on TopCopper when SYM_MIRROR is
     ''' NO and on BottomCopper when it is YES. Returns "" on success. Otherwise it returns the first
-    ''' conversion error and stops, leaving fewer markers than components.
+    ''' conversion or field-count error and stops, leaving fewer markers than components.
     ''' </summary>
     Private Function BuildMarkerCollection() As String
         Dim strRetVal As String = ""
@@ -577,6 +585,11 @@ Public Class TPEL_Review_Pick_And_Place
             '   0      1       2    3     4      5    6      7       8 
             'REFDES,DEVTYPE,VALUE,TOL,COMPACK,SYMX,SYMY,SYMROTE,SYMMIR
 
+            If strAry.GetUpperBound(0) < 8 Then
+                strRetVal = "Not enough component data values in line: " & strNewLine
+                Exit For
+            End If
+
             strREFDES_New = strAry(0).Trim
             strSYM_X_New = strAry(5).Trim
             strSYM_Y_New = strAry(6).Trim
@@ -590,7 +603,7 @@ Public Class TPEL_Review_Pick_And_Place
             End Try
 
             Try
-                dblSYM_Y_Current = c2dbl(strSYM_Y_New, ciUS)
+                dblSYM_Y_New = c2dbl(strSYM_Y_New, ciUS)
             Catch ex As Exception
                 strRetVal = ex.Message
                 Exit For
@@ -608,6 +621,8 @@ Public Class TPEL_Review_Pick_And_Place
                     strLayerNumber = GetLayerNumberOf("BottomCopper", cstrLayerNames)
 
                 Case Else
+                    strSide = ""
+                    strLayerNumber = ""
 
             End Select
 
