@@ -104,9 +104,8 @@ Public Class TPEL_Select_Specs
     End Sub
 
     ''' <summary>
-    ''' "N/A" falls back to the 4-layer with-mask button. A numeric count clears every with-mask
-    ''' radio button, so DetermineSelectedSpec reaches the combo box, unless a without-mask button
-    ''' is still checked.
+    ''' "N/A" falls back to the 4-layer with-mask button. A numeric count clears every radio
+    ''' button, so DetermineSelectedSpec reaches the combo box.
     ''' </summary>
     Private Sub cboComboBox_SelectedIndexChanged(sender As Object, ea As EventArgs)
         Dim c As ComboBox = CType(sender, ComboBox)
@@ -116,6 +115,9 @@ Public Class TPEL_Select_Specs
                     Case "N/A"
                         opt4LayerWithMask.Checked = True
                     Case Else
+                        opt1LayerCopperOnTopWithoutMask.Checked = False
+                        opt1LayerCopperOnBottomWithoutMask.Checked = False
+                        opt2LayerWithoutMask.Checked = False
                         Dim BtnLayerCtrl As RadioButton = Nothing
                         ' This code is just meant to un-check anything if the user is increasing the board layer count; We don't look to change the selected spec here automatically
                         For Each ctrl As Control In grpPCBWithMask.Controls
@@ -200,8 +202,8 @@ Public Class TPEL_Select_Specs
                     Dim strChildName As String = xnlChild.Name
                     Select Case strChildName
                         ' The saved text is a radio button name without its "opt" prefix, e.g.
-                        ' "6LayerWithMask" from opt6LayerWithMask. Renaming a button means
-                        ' changing this list too.
+                        ' "6LayerWithMask" from opt6LayerWithMask, or a combo box count followed
+                        ' by " Layer". Renaming a button means changing this list too.
                         Case "SelectedSpec"
                             strSelected = xnlChild.InnerText
                             Select Case strSelected
