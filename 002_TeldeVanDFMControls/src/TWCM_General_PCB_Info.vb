@@ -230,14 +230,14 @@ Public Class TWCM_General_PCB_Info
         If xmlGeneral_PCB_Info IsNot xmlDoc.DocumentElement Then
             If xmlGeneral_PCB_Info.HasChildNodes Then
                 ' Children are applied in document order, and each selection runs the handler.
-                ' UpdateFormReport writes BoardThickness before CopperWeight. When the copper
-                ' weight then rebuilds the thickness list, it keeps the restored thickness if that
-                ' thickness is still offered.
+                ' The copper weight rebuilds the thickness list, so the saved thickness is
+                ' selected after the loop.
+                Dim strSavedThickness As String = ""
                 For Each childXmlNode As Xml.XmlNode In xmlGeneral_PCB_Info.ChildNodes
                     Select Case childXmlNode.Name
                         Case "BoardThickness"
                             If childXmlNode.InnerText <> "" Then
-                                cboSelectBoardThickness.SelectedItem = childXmlNode.InnerText
+                                strSavedThickness = childXmlNode.InnerText
                             End If
                         Case "CopperWeight"
                             If childXmlNode.InnerText <> "" Then
@@ -275,8 +275,13 @@ Public Class TWCM_General_PCB_Info
                             MessageBox.Show("Additional cases need to be handled in SCQT_General_PCB_Info; LoadControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Select
                 Next
+                If strSavedThickness <> "" Then
+                    cboSelectBoardThickness.SelectedItem = strSavedThickness
+                End If
             End If
         End If
+
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
 
         ' Set on every load. This step never blocks the wizard.
         DFMStatus = "OK"
@@ -502,6 +507,12 @@ Public Class TWCM_General_PCB_Info
                 End Select
 
             Case "LeitOn"
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
@@ -509,12 +520,13 @@ Public Class TWCM_General_PCB_Info
         ' Needs a selection in each of these combos, or SelectedItem is Nothing and ToString
         ' throws.
         m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString
-        ' Set directly because both rule sets select "None" for the bottom silkscreen while the
+        ' Set directly because every rule set selects "None" for the bottom silkscreen while the
         ' handler is suppressed.
         m_SilkScreenColorBottom = "None"
 
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
 
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
