@@ -231,13 +231,14 @@ Public Class VACM_General_PCB_Info
         ElseIf nodevariables.HasChildNodes Then
             Dim child As Xml.XmlNode
             ' Children are applied in file order with the change handler live. CopperWeight comes
-            ' after BoardThickness and rebuilds the thickness list, keeping the saved thickness
-            ' only where the new list still offers it. SolderMask comes after SurfaceFinish, and a
-            ' saved "None" mask resets the finish to the first entry.
+            ' after BoardThickness and rebuilds the thickness list, so the saved thickness is
+            ' selected after the loop. SolderMask comes after SurfaceFinish, and a saved "None"
+            ' mask resets the finish to the first entry.
+            Dim strSavedBoardThickness As String = ""
             For Each child In nodevariables.ChildNodes
                 Select Case child.Name
                     Case "BoardThickness"
-                        If child.InnerText <> "" Then cboSelectBoardThickness.SelectedItem = CStr(child.InnerText)
+                        If child.InnerText <> "" Then strSavedBoardThickness = child.InnerText
                     Case "CopperWeight"
                         If child.InnerText <> "" Then cboSelectCopperWeight.SelectedItem = CStr(child.InnerText)
                     Case "NumberOfBoardLayers"
@@ -261,6 +262,7 @@ Public Class VACM_General_PCB_Info
                         "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Select
             Next
+            If strSavedBoardThickness <> "" Then cboSelectBoardThickness.SelectedItem = strSavedBoardThickness
         End If
         ' After loading, the step reports OK and allows moving on.
         DFMStatus = "OK"
@@ -473,9 +475,15 @@ Public Class VACM_General_PCB_Info
                         cboSolderMaskBottom.SelectedIndex = 1
                         cboSolderMaskBottom.Enabled = False
                 End Select
-            ' "LeitOn" leaves the combos as filled from the rule set arrays, with no selection
-            ' made here.
+            ' "LeitOn" leaves the combos as filled from the rule set arrays and selects the first
+            ' entry of each, and the first mask after "None".
             Case "LeitOn"
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", _
                     "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -489,6 +497,8 @@ Public Class VACM_General_PCB_Info
         m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
         m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
         m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
+        m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
         blnDontRespond = False
     End Sub
     Public Overrides Sub StartDFMStep(ByVal strAutoOrManual As String, _
