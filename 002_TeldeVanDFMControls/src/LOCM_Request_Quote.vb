@@ -26,6 +26,11 @@ Public Class LOCM_Request_Quote
     ''' </summary>
     Dim MySymmetricKey() As Byte
     Dim MySymmetricIV() As Byte
+    ''' <summary>
+    ''' Set by TransferFileToWebServer when the job file could not be uploaded, so RequestQuote
+    ''' stops.
+    ''' </summary>
+    Dim blnTransferFailed As Boolean = False
 
     Private textEncoding As Encoding = Encoding.UTF8
 
@@ -682,6 +687,7 @@ Public Class LOCM_Request_Quote
             If MyWebJobData Is Nothing Then Exit Sub
             SaveMasterBinFile()
             TransferFileToWebServer()
+            If blnTransferFailed Then Exit Sub
             DFMStatus = "OK"
 
             'Enable the Next Button or if the control is set to Auto Advance mode advance
@@ -746,6 +752,9 @@ Public Class LOCM_Request_Quote
                 Else
                     MyWebUserData.UserCatagory = TeldeVan.Comm.WebComm.WebServices.UserType.EndUser
                 End If
+            Else
+                MessageBox.Show("You will need a valid User ID before you can request a Quote.", "Invalid User ID or User ID Not Installed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return "Error"
             End If
 
 
@@ -902,6 +911,7 @@ Public Class LOCM_Request_Quote
         Dim strMessage As String = ""
         Dim strAttachmentTitle As String = ""
         Dim strAttachmentExtension As String = ""
+        blnTransferFailed = False
         '*******************************************************************************
         Try
             Dim strBinFileName As String = System.IO.Path.GetDirectoryName(EZPCBQuoteFileName)
@@ -925,6 +935,7 @@ Public Class LOCM_Request_Quote
                     SetEZPCBQuoteProperty("ShowQuoteWindow", strQuoteParametersFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
+                    blnTransferFailed = True
                 End Try
             ElseIf MyWebUserData.UserCatagory = UserType.Manufacturer Then
                 ' The folder dialog appears only while no folder is stored. An OK result stores
@@ -996,6 +1007,7 @@ Public Class LOCM_Request_Quote
             End If
         Catch ex As System.Exception
             MessageBox.Show(ex.Message)
+            blnTransferFailed = True
         End Try
     End Sub
     ''' <summary>
