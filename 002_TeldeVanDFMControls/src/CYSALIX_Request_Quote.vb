@@ -23,6 +23,11 @@ Public Class CYSALIX_Request_Quote
     ''' </summary>
     Dim MySymmetricKey() As Byte
     Dim MySymmetricIV() As Byte
+    ''' <summary>
+    ''' Set by TransferFileToWebServer when the job file could not be uploaded, so RequestQuote
+    ''' stops.
+    ''' </summary>
+    Dim blnTransferFailed As Boolean = False
     Dim encoding As System.Text.Encoding = System.Text.Encoding.UTF8
 #End Region
     Dim cstrQuoteParameters As New Collections.ObjectModel.Collection(Of String)
@@ -146,7 +151,7 @@ Public Class CYSALIX_Request_Quote
 
                 lblEZPCBQuoteUserID.Text = cstrDFMResults.Item(1).Trim
                 ' "???" is the marker for a missing or invalid ID. BuildMyWebUserData checks for
-                ' the same text and then leaves UserID and UserCatagory unset.
+                ' the same text and then refuses the request.
                 If lblEZPCBQuoteUserID.Text = "???" Then
                     Dim msg As String = "Your copy of EZPCBQuote does not contain a valid User ID.  You will need a valid User ID before you can request a Quote.  Please contact TeldeVan and request a valid User ID."
                     Dim caption As String = "Invalid User ID or User ID Not Installed"
@@ -514,6 +519,7 @@ Public Class CYSALIX_Request_Quote
             If MyWebJobData Is Nothing Then Exit Sub
             SaveMasterBinFile()
             TransferFileToWebServer()
+            If blnTransferFailed Then Exit Sub
 
             DFMStatus = "OK"
             SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
@@ -537,7 +543,7 @@ Public Class CYSALIX_Request_Quote
         MyWebUserData = New TeldeVan.Comm.WebComm.WebServices.WebUserData
         Try
             Me.Cursor = Cursors.WaitCursor
-            ' With "???", UserID and UserCatagory keep their defaults.
+            ' With "???", no quote can be requested and this returns "Error".
             If lblEZPCBQuoteUserID.Text <> "???" Then
                 MyWebUserData.UserID = lblEZPCBQuoteUserID.Text
                 ' The label holds at least three characters here ("TBD" by default, or an ID). A
@@ -555,6 +561,9 @@ Public Class CYSALIX_Request_Quote
                 Else
                     MyWebUserData.UserCatagory = TeldeVan.Comm.WebComm.WebServices.UserType.TeldeVanUser
                 End If
+            Else
+                MessageBox.Show("You will need a valid User ID before you can request a Quote.", "Invalid User ID or User ID Not Installed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return "Error"
             End If
             ' An empty job name or revision returns "Error" and puts the focus on the empty box.
             If txtJobName.Text.Length = 0 Then
@@ -672,6 +681,7 @@ Public Class CYSALIX_Request_Quote
         Dim strCheckForJobFileOK As String = ""
         Dim strUnlockedFilesDirectoryName = ""
         Dim strMsgBoxMsg = ""
+        blnTransferFailed = False
         Try
             Dim strBinFileName = System.IO.Path.GetDirectoryName(EZPCBQuoteFileName)
             ' With EZPCBQuoteFileName "C:\Jobs\board.xmz" and job 1042, this gives
@@ -693,6 +703,7 @@ Public Class CYSALIX_Request_Quote
                     SetEZPCBQuoteProperty("ShowQuoteWindow", strQuoteParametersFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
+                    blnTransferFailed = True
                 End Try
                 Exit Sub
             End If
@@ -740,6 +751,7 @@ Public Class CYSALIX_Request_Quote
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            blnTransferFailed = True
             Exit Sub
         End Try
     End Sub
