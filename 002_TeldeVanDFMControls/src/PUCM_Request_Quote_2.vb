@@ -32,6 +32,11 @@ Public Class PUCM_Request_Quote_2
     ''' </summary>
     Private MySymmetricKey As Byte()
     Private MySymmetricIV As Byte()
+    ''' <summary>
+    ''' Set by TransferFileToWebServer when the job file could not be uploaded, so RequestQuote
+    ''' stops.
+    ''' </summary>
+    Private blnTransferFailed As Boolean = False
     Private encoding As System.Text.Encoding = System.Text.Encoding.UTF8
 
     Private cstrQuoteParameters As New Collections.ObjectModel.Collection(Of String)
@@ -796,10 +801,11 @@ Public Class PUCM_Request_Quote_2
             ' request, so these three calls must keep this order.
             If chkUploadJobToTeldeVan.Checked = True Then
                 TransferFileToWebServer()
+                If blnTransferFailed Then Exit Sub
             End If
 
-            ' These lines run whether or not the upload or move worked, because
-            ' TransferFileToWebServer reports its own errors and returns nothing.
+            ' A failed upload ends the request above; a failed move is only reported by
+            ' TransferFileToWebServer.
             DFMStatus = "OK"
             SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
 
@@ -838,9 +844,12 @@ Public Class PUCM_Request_Quote_2
         Try
             Cursor = Cursors.WaitCursor
 
-            ' "???" marks a missing or invalid ID and is never copied into UserID.
+            ' "???" marks a missing or invalid ID, and no quote can be requested with it.
             If Not lblEZPCBQuoteUserID.Text = "???" Then
                 MyWebUserData.UserID = lblEZPCBQuoteUserID.Text
+            Else
+                MessageBox.Show("You will need a valid User ID before you can request a Quote.", "Invalid User ID or User ID Not Installed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return "Error"
             End If
 
 
@@ -993,6 +1002,7 @@ Public Class PUCM_Request_Quote_2
         Dim strMsg As String = ""
         Dim strCustDirectory As String = ""
         Dim strVendDirectory As String = ""
+        blnTransferFailed = False
 
         Try
 
@@ -1023,6 +1033,7 @@ Public Class PUCM_Request_Quote_2
                     SetEZPCBQuoteProperty("ShowQuoteWindow", strQuoteParametersFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
+                    blnTransferFailed = True
                 End Try
 
             ElseIf MyWebUserData.UserCatagory = WebServices.UserType.BoardShopCustomer Then ' VendorType
@@ -1084,6 +1095,7 @@ Public Class PUCM_Request_Quote_2
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            blnTransferFailed = True
         End Try
 
 
