@@ -143,6 +143,20 @@ Public Class VendorPageTests
                        Assert.False(dialogs.SeenText("path"), String.Join(vbLf, dialogs.Seen))
                        Assert.False(dialogs.SeenText("Root element"), String.Join(vbLf, dialogs.Seen))
                        Assert.False(dialogs.SeenText("User ID"), String.Join(vbLf, dialogs.Seen))
+
+                       ' A host with no user ID installed answers "???": the page then requests no job.
+                       Dim strReplies As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "no-user-id")
+                       Directory.CreateDirectory(strReplies)
+                       For Each strFile As String In Directory.GetFiles(Program.SampleReplies)
+                           File.Copy(strFile, Path.Combine(strReplies, Path.GetFileName(strFile)), True)
+                       Next
+                       File.WriteAllText(Path.Combine(strReplies, "GetUserID.txt"), "10.3.0.1" & vbLf & "???" & vbLf)
+                       host.RepliesDirectory = strReplies
+                       SelectRule(host, "Minimum Spacing")
+                       SelectRule(host, strRule)
+                       Child(Of Button)(page, "btnRequestQuote").PerformClick()
+                       UI.Pump()
+                       Assert.Equal(astrJobsBefore.Length + 1, Directory.GetFiles(strCommDirectory, "*.job.xml").Length)
                    End Using
                End Sub)
     End Sub
