@@ -138,8 +138,8 @@ Public Class ACCM_Select_Specs
     End Sub
 
     ''' <summary>
-    ''' Picking a layer count clears every with-mask radio button, so DetermineSelectedSpec falls
-    ''' through to the combo value. Picking "N/A" checks the 4-layer option instead.
+    ''' Picking a layer count clears every radio button, so DetermineSelectedSpec falls through to
+    ''' the combo value. Picking "N/A" checks the 4-layer option instead.
     ''' </summary>
     Private Sub cboComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal ea As EventArgs)
 
@@ -164,7 +164,10 @@ Public Class ACCM_Select_Specs
 
                     Case Else
 
-                        ' uncheck all controls in With Mask groupbox
+                        ' uncheck all controls in both groupboxes
+                        opt1LayerCopperOnTopWithoutMask.Checked = False
+                        opt1LayerCopperOnBottomWithoutMask.Checked = False
+                        opt2LayerWithoutMask.Checked = False
                         For Each ctrl In grpPCBWithMask.Controls
                             ' The group also holds lblAdvanced and cboAdvancedLayerCount, so
                             ' controls are filtered by type name before being cast.
