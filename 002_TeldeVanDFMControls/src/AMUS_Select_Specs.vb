@@ -113,10 +113,13 @@ Public Class AMUS_Select_Specs
                         'do nothing
                 End Select
                 'If we get to this point the user selected an advanced layer count
-                'Turn off all of the radio buttons in the PCB With Mask Group
+                'Turn off all of the radio buttons in the PCB Without Mask and With Mask Groups
+                Me.opt1LayerCopperOnTopWithoutMask.Checked = False
+                Me.opt1LayerCopperOnBottomWithoutMask.Checked = False
+                Me.opt2LayerWithoutMask.Checked = False
                 Dim rb As RadioButton = Nothing
-                ' With every with-mask button cleared, DetermineSelectedSpec falls through to the
-                ' combo box value. Each clear re-enters optRB_CheckedChanged and exits at once.
+                ' With every button cleared, DetermineSelectedSpec falls through to the combo box
+                ' value. Each clear re-enters optRB_CheckedChanged and exits at once.
                 For Each ctrl As Control In Me.grpPCBWithMask.Controls
                     ' This compares the exact type name, so a subclass of RadioButton would not
                     ' match.
