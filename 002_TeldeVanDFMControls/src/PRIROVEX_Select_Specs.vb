@@ -106,9 +106,8 @@ Public Class PRIROVEX_Select_Specs
     End Sub
 
     ''' <summary>
-    ''' A real advanced layer count replaces the radio choice. Unchecking every radio button in the
-    ''' with-mask group leaves DetermineSelectedSpec with no checked button there, so it uses the
-    ''' combo text.
+    ''' A real advanced layer count replaces the radio choice. Unchecking every radio button in both
+    ''' groups leaves DetermineSelectedSpec with no checked button, so it uses the combo text.
     ''' </summary>
     Private Sub cboComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal ea As EventArgs)
         Dim objCbo As ComboBox = sender
@@ -118,6 +117,9 @@ Public Class PRIROVEX_Select_Specs
                     Case "N/A"
                         Me.opt4LayerWithMask.Checked = True
                     Case Else
+                        Me.opt1LayerCopperOnTopWithoutMask.Checked = False
+                        Me.opt1LayerCopperOnBottomWithoutMask.Checked = False
+                        Me.opt2LayerWithoutMask.Checked = False
                         Dim objRB As RadioButton = Nothing
                         For Each objControl As Control In Me.grpPCBWithMask.Controls
                             ' The group also holds lblAdvanced and the combo itself, so only
