@@ -111,10 +111,13 @@ Public Class SCCM_Select_Specs
                         ' Going back to "N/A" makes 4 Layer the with-mask selection again.
                         opt4LayerWithMask.Checked = True
                     Case Else
-                        'uncheck all the radiobuttons in the With Mask group
+                        'uncheck all the radiobuttons in the Without Mask and With Mask groups
+                        opt1LayerCopperOnTopWithoutMask.Checked = False
+                        opt1LayerCopperOnBottomWithoutMask.Checked = False
+                        opt2LayerWithoutMask.Checked = False
                         Dim rb As RadioButton
-                        ' Choosing a layer count clears every with-mask radio, so
-                        ' DetermineSelectedSpec finds none there and falls back to the combo text.
+                        ' Choosing a layer count clears every radio, so DetermineSelectedSpec
+                        ' finds none and falls back to the combo text.
                         For Each ctl As Control In grpPCBWithMask.Controls
                             If ctl.GetType.Name = "RadioButton" Then
                                 rb = ctl
