@@ -106,8 +106,8 @@ Public Class PUCM_Select_Specs
     End Sub
 
     ''' <summary>
-    ''' "N/A" falls back to the 4-layer option with mask. A numeric count unchecks every option with
-    ''' mask so that DetermineSelectedSpec can fall through to the combo.
+    ''' "N/A" falls back to the 4-layer option with mask. A numeric count unchecks every option so
+    ''' that DetermineSelectedSpec can fall through to the combo.
     ''' </summary>
     Private Sub cboComboBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal ea As System.EventArgs)
 
@@ -122,8 +122,9 @@ Public Class PUCM_Select_Specs
                     Exit Sub
                 End If
 
-                ' A checked option without mask is left alone, and DetermineSelectedSpec still
-                ' returns it before the combo value.
+                opt1LayerCopperOnTopWithoutMask.Checked = False
+                opt1LayerCopperOnBottomWithoutMask.Checked = False
+                opt2LayerWithoutMask.Checked = False
                 Dim optRB As RadioButton = Nothing
                 For Each ctrl As Control In grpPCBWithMask.Controls
                     ' Matches the exact type name, so the label and the combo in this group are
