@@ -6,15 +6,21 @@ Public Class VendorPageTests
 
     ''' <summary>
     ''' Starts the program with the vendor saved in SmartDFM.cfg, working offline so that every
-    ''' vendor folder of the default rule sets is listed, and presses Start.
+    ''' vendor folder of the default rule sets is listed, and presses Start. Another rule set name
+    ''' is the vendor's Standard rule set loaded under that name, as Load DFM Rule Set keeps it.
     ''' </summary>
-    Private Shared Function StartQuote(ByVal strVendor As String) As HostWindow
+    Private Shared Function StartQuote(ByVal strVendor As String, Optional ByVal strRuleSet As String = "Standard") As HostWindow
         Program.Forget()
         Directory.CreateDirectory(Program.DataDirectory)
         File.WriteAllLines(Path.Combine(Program.DataDirectory, "SmartDFM.cfg"), {
             "TeldeVan EZPCBQuote Configuration File", "EZPCBQuote Version = 1.0.0.0", "Start, Application Settings",
             "tsmiQuote_WorkOffline = Checked", "optAutoOrManual = Manual", "StopAfterXErrors = 5000",
-            "SelectedVendorName = " & strVendor, "SelectedDFMRuleSetName = Standard", "End, Application Settings"})
+            "SelectedVendorName = " & strVendor, "SelectedDFMRuleSetName = " & strRuleSet, "End, Application Settings"})
+        If strRuleSet <> "Standard" Then
+            Dim strOffline As String = Path.Combine(Program.LocalDirectory, "Offline DFM Rule Sets", strVendor)
+            Directory.CreateDirectory(strOffline)
+            File.Copy(Path.Combine(Application.StartupPath, "Default DFM Rule Sets", strVendor, "Standard.xmz"), Path.Combine(strOffline, strRuleSet & ".xmz"))
+        End If
         Dim host As HostWindow = Program.Start()
         host.EZPCBQuote.btnStart.PerformClick()
         UI.Pump()
@@ -84,6 +90,17 @@ Public Class VendorPageTests
                        UI.Pump()
                        Assert.Same(info, Shown(host))
                        Assert.Equal("1LayerCopperOnBottomWithMask", ReportValue(info, "Select_Specs/SelectedSpec"))
+                       Assert.Empty(dialogs.Seen)
+                       host.Close()
+
+                       ' An Advanced rule set adds the layer-count combo; a count picked there clears a without-mask board type.
+                       host = StartQuote("RalneRio", "Advanced")
+                       specs = DirectCast(Shown(host), PUCM_Select_Specs)
+                       specs.opt2LayerWithoutMask.Checked = True
+                       specs.cboAdvancedLayerCount.SelectedItem = "12"
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("12 Layer", ReportValue(Shown(host), "Select_Specs/SelectedSpec"))
                        Assert.Empty(dialogs.Seen)
                    End Using
                End Sub)
