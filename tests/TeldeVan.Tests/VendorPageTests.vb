@@ -268,6 +268,15 @@ Public Class VendorPageTests
                        Assert.Equal("SetLayerVisibility, Only, 9, 11", host.Requests.Last())
                        page.btnBackREFDES.PerformClick()
                        Assert.Equal("C2", page.txtREFDES.Text)
+
+                       ' A design-name line whose first field holds only the label has the name in the next field.
+                       Dim astrLines As String() = File.ReadAllLines(strCsv)
+                       astrLines(0) = "Design Name,Board2"
+                       strCsv = Path.Combine(host.EZPCBQuote.TempDirectory, "PickAndPlace2.csv")
+                       File.WriteAllLines(strCsv, astrLines)
+                       page.btnBrowse.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("Board2", page.txtDesignName.Text)
                    End Using
                End Sub)
     End Sub
