@@ -30,9 +30,7 @@ Public Class ShowNextError_MinimumDrillPad
                 lblXCoordinate.Text = "N/A"
                 lblYCoordinate.Text = "N/A"
                 lblErrorMargin.Text = "N/A"
-                ' The requirement keeps the value from the last parsed record instead of showing
-                ' N/A.
-                lblRequirement.Text = ">= " & strEdgeToEdgePad_Requirement
+                lblRequirement.Text = "N/A"
                 Exit Sub
         End Select
 
