@@ -165,6 +165,7 @@ Public Class RuleTests
                        Assert.Equal("Question", identify.DFMStatus)
                        Assert.False(q.btnNext.Enabled)
                        SetUncheckedRows(identify)
+                       Program.Find(Of Button)(identify.pnlBottom).Single(Function(btn) btn.Name = "btnSetBoardOutline").PerformClick()
                        Assert.Equal("OK", identify.DFMStatus)
                        Assert.True(q.btnNext.Enabled)
 
@@ -172,6 +173,7 @@ Public Class RuleTests
                        Assert.Equal("Set Layer Polarity", RuleShown(host))
                        Assert.Equal(9, Program.FormReport(host).SelectNodes("/PCBData/DFMRules/Identify_Layers/Layer").Count)
                        Assert.Equal("SIG", Report(host, "Identify_Layers/Layer[LayerName='2']/LayerType"))
+                       Assert.Equal("BOL", Report(host, "Identify_Layers/Layer[LayerName='BoardOutline']/LayerType"))
 
                        NextRule(host)
                        Assert.Equal("Board Dimensions", RuleShown(host))
