@@ -511,6 +511,9 @@ Public Class RuleTests
                        Assert.Equal(1, Sent(host, "MinimumTraceWidth, 0.008, 1"))
                        Assert.Equal(3, geometry.lstDFMResults.Items.Count)
                        Assert.True(File.Exists(q.TempDirectory & "\TempMarkers.txt"))
+                       ' Clear List hides the markers and gives the interface back.
+                       geometry.btnClearList.PerformClick()
+                       Assert.True(q.Enabled)
                    End Using
                End Sub)
     End Sub
