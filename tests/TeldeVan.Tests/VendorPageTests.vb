@@ -102,6 +102,29 @@ Public Class VendorPageTests
                        UI.Pump()
                        Assert.Equal("12 Layer", ReportValue(Shown(host), "Select_Specs/SelectedSpec"))
                        Assert.Empty(dialogs.Seen)
+
+                       ' TeldeVan LLC's top silk screen defaults to its first colour, not to None.
+                       host.Close()
+                       host = StartQuote("TeldeVan LLC")
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("White", DirectCast(Shown(host), PLCM_General_PCB_Info).cboSilkScreenColorTop.Text)
+
+                       ' Extended rules: 2,0 mm is offered only with 70 µm, and both come back on reload.
+                       host.Close()
+                       host = StartQuote("BralaRel GmbH", "Extended")
+                       DirectCast(Shown(host), LOCM_Select_Specs).opt2LayerWithMask.Checked = True
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Dim locm As LOCM_General_PCB_Info = DirectCast(Shown(host), LOCM_General_PCB_Info)
+                       locm.cboSelectCopperWeight.SelectedItem = "70 µm"
+                       locm.cboSelectBoardThickness.SelectedItem = "2,0 mm"
+                       host.EZPCBQuote.btnBack.PerformClick()
+                       UI.Pump()
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("70 µm", locm.cboSelectCopperWeight.Text)
+                       Assert.Equal("2,0 mm", locm.cboSelectBoardThickness.Text)
                    End Using
                End Sub)
     End Sub
