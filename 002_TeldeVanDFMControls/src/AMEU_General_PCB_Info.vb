@@ -218,16 +218,16 @@ Public Class AMEU_General_PCB_Info
         If Not (objReportNode Is objDoc.DocumentElement) Then
             If objReportNode.HasChildNodes = True Then
                 ' Saved values are set with handlers active, so their order matters.
-                ' BoardThickness comes before CopperWeight, so the copper rule can keep the saved
-                ' thickness. The mask nodes come after SurfaceFinish, so a saved "None" mask
+                ' CopperWeight rebuilds the thickness list, so the saved thickness is selected
+                ' after the loop. The mask nodes come after SurfaceFinish, so a saved "None" mask
                 ' resets the finish to the first entry.
+                Dim strSavedThickness As String = ""
                 For Each n As System.Xml.XmlNode In objReportNode.ChildNodes
                     Select Case n.Name
                         Case "BoardThickness"
                             'Please mod GetSelectedSpec upon dev of new standard.
                             If Not n.InnerText = "" Then
-                                cboSelectBoardThickness.SelectedItem = n.InnerText
-                                m_BoardThickness = n.InnerText
+                                strSavedThickness = n.InnerText
                             End If
 
                         Case "CopperWeight"
@@ -264,6 +264,9 @@ Public Class AMEU_General_PCB_Info
                             MessageBox.Show("Additional cases need to be handled in SCQT_General_PCB_Info; LoadControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Select
                 Next
+                If Not strSavedThickness = "" Then
+                    cboSelectBoardThickness.SelectedItem = strSavedThickness
+                End If
             End If
         End If
         'End: load saved values
@@ -496,19 +499,26 @@ Public Class AMEU_General_PCB_Info
 
                 End Select
             Case "LeitOn"
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
 
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
-        ' A combo without a selection has SelectedItem Nothing, which gives an empty string here.
-        m_SilkScreenColorTop = Convert.ToString(cboSilkScreenColorTop.SelectedItem)
+        ' Every combo must have a selection by this point. SelectedItem is Nothing otherwise, and
+        ' ToString fails.
+        m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString
         m_SilkScreenColorBottom = "None"
 
-        m_BoardThickness = Convert.ToString(cboSelectBoardThickness.SelectedItem)
-        m_CopperWeight = Convert.ToString(cboSelectCopperWeight.SelectedItem)
-        m_SolderMaskTop = Convert.ToString(cboSolderMaskTop.SelectedItem)
-        m_SolderMaskBottom = Convert.ToString(cboSolderMaskBottom.SelectedItem)
-        m_SurfaceFinish = Convert.ToString(cboSelectSurfaceFinish.SelectedItem)
+        m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
+        m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
+        m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
+        m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
         m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
         Finally
             blnDontRespond = False
@@ -551,8 +561,7 @@ Public Class AMEU_General_PCB_Info
             Next
         End If
 
-        ' Elements are written in the order the load step needs: thickness before copper weight,
-        ' and surface finish before the masks.
+        ' Elements are written in the order the load step needs: surface finish before the masks.
         Dim objBoardThickness As System.Xml.XmlNode
         objBoardThickness = objDoc.CreateElement("BoardThickness")
         objBoardThickness.InnerText = cboSelectBoardThickness.SelectedItem.ToString
