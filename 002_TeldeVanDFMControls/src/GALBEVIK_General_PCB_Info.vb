@@ -257,15 +257,14 @@ Public Class GALBEVIK_General_PCB_Info
         If xmlRules IsNot xmlForm.DocumentElement Then  'It's not there because it's root node is the documentElement
             If xmlRules.HasChildNodes Then
                 ' The handlers are active here, so each assignment below behaves as a user choice.
-                ' Order matters: UpdateFormReport writes BoardThickness before CopperWeight, so
-                ' the copper handler finds the saved thickness in m_BoardThickness and keeps it if
-                ' the new list contains it.
+                ' The copper handler rebuilds the thickness list, so the saved thickness is
+                ' selected after the loop.
+                Dim strSavedThickness As String = ""
                 For Each xmlChildNode As XmlNode In xmlRules.ChildNodes
                     Select Case xmlChildNode.Name
                         Case "BoardThickness"
                             If Not xmlChildNode.InnerText = "" Then
-                                m_BoardThickness = xmlChildNode.InnerText
-                                cboSelectBoardThickness.SelectedItem = xmlChildNode.InnerText
+                                strSavedThickness = xmlChildNode.InnerText
                             End If
 
                         Case "CopperWeight"
@@ -316,6 +315,9 @@ Public Class GALBEVIK_General_PCB_Info
                             MessageBox.Show("Additional cases need to be handled in SCQT_General_PCB_Info; LoadControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Select
                 Next xmlChildNode
+                If Not strSavedThickness = "" Then
+                    cboSelectBoardThickness.SelectedItem = strSavedThickness
+                End If
             End If
 
         End If
@@ -600,21 +602,27 @@ Public Class GALBEVIK_General_PCB_Info
                 End Select
 
             Case "LeitOn"
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
 
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
 
         ' The field values must be copied here because the handlers ignored the selections made
-        ' above. A combo box without a selection gives an empty string.
+        ' above. Each combo box must have a selection by this point, or ToString fails on Nothing.
         m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
-        m_SurfaceFinish = Convert.ToString(cboSelectSurfaceFinish.SelectedItem)
-        m_SilkScreenColorTop = Convert.ToString(cboSilkScreenColorTop.SelectedItem)
+        m_SurfaceFinish = cboSelectSurfaceFinish.SelectedItem.ToString
+        m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString
         m_SilkScreenColorBottom = "None"
-        m_BoardThickness = Convert.ToString(cboSelectBoardThickness.SelectedItem)
-        m_CopperWeight = Convert.ToString(cboSelectCopperWeight.SelectedItem)
-        m_SolderMaskTop = Convert.ToString(cboSolderMaskTop.SelectedItem)
-        m_SolderMaskBottom = Convert.ToString(cboSolderMaskBottom.SelectedItem)
+        m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString
+        m_CopperWeight = cboSelectCopperWeight.SelectedItem.ToString
+        m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
+        m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
 
         blnDontRespond = False
     End Sub
@@ -656,8 +664,8 @@ Public Class GALBEVIK_General_PCB_Info
             Next intLoop
         End If
 
-        ' Write order is the order LoadDFMControlFromFormReport replays. BoardThickness must stay
-        ' ahead of CopperWeight, and the solder mask entries after SurfaceFinish.
+        ' Write order is the order LoadDFMControlFromFormReport replays. The solder mask entries
+        ' must stay after SurfaceFinish.
         Dim xmlBoardThickness As XmlNode = xmlForm.CreateElement("BoardThickness")
         xmlBoardThickness.InnerText = cboSelectBoardThickness.SelectedItem.ToString
         xmlRules.AppendChild(xmlBoardThickness)
