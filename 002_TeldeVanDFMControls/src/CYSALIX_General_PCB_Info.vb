@@ -297,15 +297,15 @@ Public Class CYSALIX_General_PCB_Info
         ' from PopulateControls stay.
         If xNode_to_traverse IsNot xDoc.DocumentElement Then    'AKA This isn't the document element
             If xNode_to_traverse.HasChildNodes Then
-                ' Restoring fires the handlers, because responses are on. UpdateFormReport writes
-                ' BoardThickness before CopperWeight, so when the copper weight handler rebuilds
-                ' the thickness list, it keeps the restored thickness if it is still offered.
+                ' Restoring fires the handlers, because responses are on. The copper weight
+                ' handler rebuilds the thickness list, so the saved thickness is selected after
+                ' the loop.
+                Dim strSavedThickness As String = ""
                 For Each xNode In xNode_to_traverse.ChildNodes
                     Select Case xNode.Name
                         Case "BoardThickness"
                             If xNode.InnerText <> "" Then
-                                cboSelectBoardThickness.SelectedItem = xNode.InnerText
-                                m_BoardThickness = xNode.InnerText
+                                strSavedThickness = xNode.InnerText
                             End If
                         Case "CopperWeight"
                             If xNode.InnerText <> "" Then
@@ -342,6 +342,9 @@ Public Class CYSALIX_General_PCB_Info
                             MessageBox.Show("Additional cases need to be handled in SCQT_General_PCB_Info; LoadControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Select
                 Next
+                If strSavedThickness <> "" Then
+                    cboSelectBoardThickness.SelectedItem = strSavedThickness
+                End If
             End If
         End If
         ' Once loaded, this step always reports OK and enables Next and Back.
@@ -616,6 +619,12 @@ Public Class CYSALIX_General_PCB_Info
                 End Select      'End Solder Mask section
 
             Case "BralaRel"
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
 
             Case Else
 
@@ -625,13 +634,13 @@ Public Class CYSALIX_General_PCB_Info
 
         'Set initial class values
         m_NumberOfBoardLayers = lblNumberOfBoardLayers.Text
-        m_SilkScreenColorTop = Convert.ToString(Me.cboSilkScreenColorTop.SelectedItem)
+        m_SilkScreenColorTop = Me.cboSilkScreenColorTop.SelectedItem.ToString
         m_SilkScreenColorBottom = "None"
-        m_BoardThickness = Convert.ToString(Me.cboSelectBoardThickness.SelectedItem)
-        m_CopperWeight = Convert.ToString(Me.cboSelectCopperWeight.SelectedItem)
-        m_SurfaceFinish = Convert.ToString(Me.cboSelectSurfaceFinish.SelectedItem)
-        m_SolderMaskTop = Convert.ToString(cboSolderMaskTop.SelectedItem)
-        m_SolderMaskBottom = Convert.ToString(cboSolderMaskBottom.SelectedItem)
+        m_BoardThickness = Me.cboSelectBoardThickness.SelectedItem.ToString
+        m_CopperWeight = Me.cboSelectCopperWeight.SelectedItem.ToString
+        m_SurfaceFinish = Me.cboSelectSurfaceFinish.SelectedItem.ToString
+        m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
+        m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
 
         ' Responses are turned back on only after all lists and selections are final.
         blnDontRespond = False
