@@ -125,6 +125,16 @@ Public Class VendorPageTests
                        UI.Pump()
                        Assert.Equal("70 µm", locm.cboSelectCopperWeight.Text)
                        Assert.Equal("2,0 mm", locm.cboSelectBoardThickness.Text)
+
+                       ' A BralaRel rule set keeps the lists as the rule set gives them, with a choice in each.
+                       host.Close()
+                       host = StartQuote("BralaRel GmbH", "BralaRel")
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Assert.IsType(Of LOCM_General_PCB_Info)(Shown(host))
+                       host.EZPCBQuote.btnBack.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("0.062 in", ReportValue(Shown(host), "General_PCB_Info/BoardThickness"))
                    End Using
                End Sub)
     End Sub
