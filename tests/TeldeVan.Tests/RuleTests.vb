@@ -165,6 +165,7 @@ Public Class RuleTests
                        Assert.Equal("Question", identify.DFMStatus)
                        Assert.False(q.btnNext.Enabled)
                        SetUncheckedRows(identify)
+                       Program.Find(Of Button)(identify.pnlBottom).Single(Function(btn) btn.Name = "btnSetBoardOutline").PerformClick()
                        Assert.Equal("OK", identify.DFMStatus)
                        Assert.True(q.btnNext.Enabled)
 
@@ -172,6 +173,7 @@ Public Class RuleTests
                        Assert.Equal("Set Layer Polarity", RuleShown(host))
                        Assert.Equal(9, Program.FormReport(host).SelectNodes("/PCBData/DFMRules/Identify_Layers/Layer").Count)
                        Assert.Equal("SIG", Report(host, "Identify_Layers/Layer[LayerName='2']/LayerType"))
+                       Assert.Equal("BOL", Report(host, "Identify_Layers/Layer[LayerName='BoardOutline']/LayerType"))
 
                        NextRule(host)
                        Assert.Equal("Board Dimensions", RuleShown(host))
@@ -509,6 +511,9 @@ Public Class RuleTests
                        Assert.Equal(1, Sent(host, "MinimumTraceWidth, 0.008, 1"))
                        Assert.Equal(3, geometry.lstDFMResults.Items.Count)
                        Assert.True(File.Exists(q.TempDirectory & "\TempMarkers.txt"))
+                       ' Clear List hides the markers and gives the interface back.
+                       geometry.btnClearList.PerformClick()
+                       Assert.True(q.Enabled)
                    End Using
                End Sub)
     End Sub

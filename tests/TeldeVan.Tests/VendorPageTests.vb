@@ -6,15 +6,21 @@ Public Class VendorPageTests
 
     ''' <summary>
     ''' Starts the program with the vendor saved in SmartDFM.cfg, working offline so that every
-    ''' vendor folder of the default rule sets is listed, and presses Start.
+    ''' vendor folder of the default rule sets is listed, and presses Start. Another rule set name
+    ''' is the vendor's Standard rule set loaded under that name, as Load DFM Rule Set keeps it.
     ''' </summary>
-    Private Shared Function StartQuote(ByVal strVendor As String) As HostWindow
+    Private Shared Function StartQuote(ByVal strVendor As String, Optional ByVal strRuleSet As String = "Standard") As HostWindow
         Program.Forget()
         Directory.CreateDirectory(Program.DataDirectory)
         File.WriteAllLines(Path.Combine(Program.DataDirectory, "SmartDFM.cfg"), {
             "TeldeVan EZPCBQuote Configuration File", "EZPCBQuote Version = 1.0.0.0", "Start, Application Settings",
             "tsmiQuote_WorkOffline = Checked", "optAutoOrManual = Manual", "StopAfterXErrors = 5000",
-            "SelectedVendorName = " & strVendor, "SelectedDFMRuleSetName = Standard", "End, Application Settings"})
+            "SelectedVendorName = " & strVendor, "SelectedDFMRuleSetName = " & strRuleSet, "End, Application Settings"})
+        If strRuleSet <> "Standard" Then
+            Dim strOffline As String = Path.Combine(Program.LocalDirectory, "Offline DFM Rule Sets", strVendor)
+            Directory.CreateDirectory(strOffline)
+            File.Copy(Path.Combine(Application.StartupPath, "Default DFM Rule Sets", strVendor, "Standard.xmz"), Path.Combine(strOffline, strRuleSet & ".xmz"))
+        End If
         Dim host As HostWindow = Program.Start()
         host.EZPCBQuote.btnStart.PerformClick()
         UI.Pump()
@@ -85,6 +91,50 @@ Public Class VendorPageTests
                        Assert.Same(info, Shown(host))
                        Assert.Equal("1LayerCopperOnBottomWithMask", ReportValue(info, "Select_Specs/SelectedSpec"))
                        Assert.Empty(dialogs.Seen)
+                       host.Close()
+
+                       ' An Advanced rule set adds the layer-count combo; a count picked there clears a without-mask board type.
+                       host = StartQuote("RalneRio", "Advanced")
+                       specs = DirectCast(Shown(host), PUCM_Select_Specs)
+                       specs.opt2LayerWithoutMask.Checked = True
+                       specs.cboAdvancedLayerCount.SelectedItem = "12"
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("12 Layer", ReportValue(Shown(host), "Select_Specs/SelectedSpec"))
+                       Assert.Empty(dialogs.Seen)
+
+                       ' TeldeVan LLC's top silk screen defaults to its first colour, not to None.
+                       host.Close()
+                       host = StartQuote("TeldeVan LLC")
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("White", DirectCast(Shown(host), PLCM_General_PCB_Info).cboSilkScreenColorTop.Text)
+
+                       ' Extended rules: 2,0 mm is offered only with 70 µm, and both come back on reload.
+                       host.Close()
+                       host = StartQuote("BralaRel GmbH", "Extended")
+                       DirectCast(Shown(host), LOCM_Select_Specs).opt2LayerWithMask.Checked = True
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Dim locm As LOCM_General_PCB_Info = DirectCast(Shown(host), LOCM_General_PCB_Info)
+                       locm.cboSelectCopperWeight.SelectedItem = "70 µm"
+                       locm.cboSelectBoardThickness.SelectedItem = "2,0 mm"
+                       host.EZPCBQuote.btnBack.PerformClick()
+                       UI.Pump()
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("70 µm", locm.cboSelectCopperWeight.Text)
+                       Assert.Equal("2,0 mm", locm.cboSelectBoardThickness.Text)
+
+                       ' A BralaRel rule set keeps the lists as the rule set gives them, with a choice in each.
+                       host.Close()
+                       host = StartQuote("BralaRel GmbH", "BralaRel")
+                       host.EZPCBQuote.btnNext.PerformClick()
+                       UI.Pump()
+                       Assert.IsType(Of LOCM_General_PCB_Info)(Shown(host))
+                       host.EZPCBQuote.btnBack.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("0.062 in", ReportValue(Shown(host), "General_PCB_Info/BoardThickness"))
                    End Using
                End Sub)
     End Sub
@@ -143,6 +193,20 @@ Public Class VendorPageTests
                        Assert.False(dialogs.SeenText("path"), String.Join(vbLf, dialogs.Seen))
                        Assert.False(dialogs.SeenText("Root element"), String.Join(vbLf, dialogs.Seen))
                        Assert.False(dialogs.SeenText("User ID"), String.Join(vbLf, dialogs.Seen))
+
+                       ' A host with no user ID installed answers "???": the page then requests no job.
+                       Dim strReplies As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "no-user-id")
+                       Directory.CreateDirectory(strReplies)
+                       For Each strFile As String In Directory.GetFiles(Program.SampleReplies)
+                           File.Copy(strFile, Path.Combine(strReplies, Path.GetFileName(strFile)), True)
+                       Next
+                       File.WriteAllText(Path.Combine(strReplies, "GetUserID.txt"), "10.3.0.1" & vbLf & "???" & vbLf)
+                       host.RepliesDirectory = strReplies
+                       SelectRule(host, "Minimum Spacing")
+                       SelectRule(host, strRule)
+                       Child(Of Button)(page, "btnRequestQuote").PerformClick()
+                       UI.Pump()
+                       Assert.Equal(astrJobsBefore.Length + 1, Directory.GetFiles(strCommDirectory, "*.job.xml").Length)
                    End Using
                End Sub)
     End Sub
@@ -237,6 +301,15 @@ Public Class VendorPageTests
                        Assert.Equal("SetLayerVisibility, Only, 9, 11", host.Requests.Last())
                        page.btnBackREFDES.PerformClick()
                        Assert.Equal("C2", page.txtREFDES.Text)
+
+                       ' A design-name line whose first field holds only the label has the name in the next field.
+                       Dim astrLines As String() = File.ReadAllLines(strCsv)
+                       astrLines(0) = "Design Name,Board2"
+                       strCsv = Path.Combine(host.EZPCBQuote.TempDirectory, "PickAndPlace2.csv")
+                       File.WriteAllLines(strCsv, astrLines)
+                       page.btnBrowse.PerformClick()
+                       UI.Pump()
+                       Assert.Equal("Board2", page.txtDesignName.Text)
                    End Using
                End Sub)
     End Sub
