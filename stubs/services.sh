@@ -43,7 +43,7 @@ start)
         dotnet build "$here/SqlServer/SqlServer.vbproj" >"$dir/build.log" 2>&1
         exe=$(ls -t "$here"/SqlServer/bin/*/net48/SqlServer.exe | head -n 1)
     fi
-    launch sql mono "$exe" --data "$dir/sql" --rulesets "${TELDEVAN_RULESETS:-$here/../001_TeldeVanForms/src/Default DFM Rule Sets}"
+    launch sql mono "$exe" --data "$dir/sql" --rulesets "${TELDEVAN_RULESETS:-$here/../TeldeVan.Forms/src/Default DFM Rule Sets}"
     launch smtp /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:1025 -c aiosmtpd.handlers.Mailbox "$dir/mail"
     launch ftp /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 21 -w -d "$dir/ftp" -u FTP_USER -P FTP_PASSWORD
     wait_port sql 1433
