@@ -1,6 +1,6 @@
 -- SQL Server stand-in: catalog MyPCBQuote (sql.quotes.example, sql.quoteserver.example, sql.dbhost.example,
--- dbserver1.example), in SQLite. The columns are those the plug-in's statements use (EZPCBQuote.19.vb, EZQJob.vb,
--- UnlockJob.vb, PrepareRequestForQuote.5.vb, RequestQuoteFromFavoritePCBManufacturers.vb,
+-- dbserver1.example), in SQLite. The columns are those the plug-in's statements use (EZPCBQuote.VendorsAndRuleSets.vb, EZQJob.vb,
+-- UnlockJob.vb, PrepareRequestForQuote.SendRequest.vb, RequestQuoteFromFavoritePCBManufacturers.vb,
 -- EditMyFavoritePCBManufacturers.vb). The declared types give the types the stand-in sends back: INT, BIT,
 -- NVARCHAR, VARBINARY. Bit columns hold 1 and 0; the stand-in turns the T-SQL literals 'True'/'False' into those.
 CREATE TABLE Vendors (
@@ -35,7 +35,7 @@ CREATE TABLE Jobs (
     SymIVLen INT
 );
 
--- The vendors the plug-in keeps at startup (300, 790, 820, 850; EZPCBQuote.19.vb), the beta vendor of the beta
+-- The vendors the plug-in keeps at startup (300, 790, 820, 850; EZPCBQuote.VendorsAndRuleSets.vb), the beta vendor of the beta
 -- Welcome screen, and two classic manufacturers for the favourites lists. No logos: the forms show NotSet.png.
 INSERT INTO Vendors (ID, Name, IsElite, IsEZPCBQuoteManufacturer, IsReleased, IsBeta, IsActive, IsClassic, Logo, QuoteContact, QuoteEmailAddress) VALUES
     (300, 'LeitOn GmbH', 1, 1, 1, 0, 1, 0, NULL, 'Anna Keller', 'quotes@leiton.example'),

@@ -1,5 +1,5 @@
 -- SQL Server stand-in: catalog SmartDFM (sql.example), in SQLite. The columns are those the plug-in's statements
--- use (EZPCBQuote.8.vb, EZPCBQuote.18.vb). The declared types give the types the stand-in sends back.
+-- use (EZPCBQuote.UnlockJobAndStartQuote.vb, EZPCBQuote.ConfigFileAndJobNumbers.vb). The declared types give the types the stand-in sends back.
 CREATE TABLE NewJobs (
     JobNumber INTEGER PRIMARY KEY,
     CreatedByUserID NVARCHAR,

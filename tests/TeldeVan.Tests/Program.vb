@@ -44,7 +44,7 @@ Public NotInheritable Class Program
         Return found
     End Function
 
-    ''' <summary>The .xmz recipe of EZPCBQuote.24.vb: Rijndael, key and IV from Rfc2898DeriveBytes of a passphrase and eight zero bytes.</summary>
+    ''' <summary>The .xmz recipe of EZPCBQuote.EncryptionAndRegions.vb: Rijndael, key and IV from Rfc2898DeriveBytes of a passphrase and eight zero bytes.</summary>
     Public Shared Function Encrypt(ByVal abytData As Byte(), Optional ByVal strKey As String = "YOUR-ENCRYPTION-PASSPHRASE", Optional ByVal blnDecrypt As Boolean = False) As Byte()
         Using rijndael As New Security.Cryptography.RijndaelManaged
             Dim keyGenerator As New Security.Cryptography.Rfc2898DeriveBytes(strKey, New Byte(7) {})

@@ -32,7 +32,7 @@ Public Class SettingsTests
     End Function
 
     ''' <summary>
-    ''' Writes a rule set the way EZPCBQuote.24.vb's EncryptXMLString does: the UTF-8 text,
+    ''' Writes a rule set the way EZPCBQuote.EncryptionAndRegions.vb's EncryptXMLString does: the UTF-8 text,
     ''' Rijndael with key and IV from Rfc2898DeriveBytes of the passphrase and eight zero bytes.
     ''' With an expiry date, an ED element (encrypted the way DecryptED reads it) ends the header.
     ''' </summary>

@@ -38,7 +38,7 @@ Public Class StartTests
         Return quote.pnlDFMDetailsBottom.Controls.OfType(Of DFMUserControl).Single()
     End Function
 
-    ''' <summary>Writes a rule set the way the program stores one: the .xmz encryption of EZPCBQuote.24.vb.</summary>
+    ''' <summary>Writes a rule set the way the program stores one: the .xmz encryption of EZPCBQuote.EncryptionAndRegions.vb.</summary>
     Private Shared Sub WriteRuleSet(ByVal strFileName As String, ByVal strVersion As String, ByVal strMinimumDLLVersion As String)
         Dim strXML As String = "<DFMRuleSet><DFMHeader><DFMRuleSetVersion>" & strVersion & "</DFMRuleSetVersion>" &
             "<PCBVendorName>RalneRio</PCBVendorName><PCBVendorID>790</PCBVendorID><DFMRuleSetName>" & Path.GetFileNameWithoutExtension(strFileName) &

@@ -1,5 +1,5 @@
 ' Build tool: writes <destination>\<Vendor>\<RuleSet>.xmz for every <source>\<Vendor>\<RuleSet>.xml,
-' encrypted the way EZPCBQuote.24.vb's EncryptXMLString writes rule sets and DecryptXMZFile reads
+' encrypted the way EZPCBQuote.EncryptionAndRegions.vb's EncryptXMLString writes rule sets and DecryptXMZFile reads
 ' them: the UTF-8 text of the XML, Rijndael with the 128-bit block, key and IV from
 ' Rfc2898DeriveBytes of the passphrase and eight zero bytes.
 '
