@@ -1,4 +1,4 @@
-''' <summary>J12 and J23: quote files (.ezq) from the Quote menu and the host, and the host's other calls.</summary>
+''' <summary>Quote files (.ezq) from the Quote menu and the host, and the host's other calls.</summary>
 Public Class QuoteFileTests
 
     Private Const SavableRule As String = "Outline Is Unbroken Path"
@@ -132,7 +132,7 @@ Public Class QuoteFileTests
                End Sub)
     End Sub
 
-    ''' <summary>J23: the host's Close asks to save changed work; Cancel keeps the plug-in open, Yes saves.</summary>
+    ''' <summary>The host's Close asks to save changed work; Cancel keeps the plug-in open, Yes saves.</summary>
     <Fact>
     Public Sub CloseAsksToSaveChangesCancelKeepsItOpenYesSaves()
         UI.Run(Sub()
@@ -192,7 +192,7 @@ Public Class QuoteFileTests
                End Sub)
     End Sub
 
-    ''' <summary>J23: SaveEZQFile, ComputeHC and CursorPosition as the host calls them.</summary>
+    ''' <summary>SaveEZQFile, ComputeHC and CursorPosition as the host calls them.</summary>
     <Fact>
     Public Sub HostCallsSaveEZQFileComputeHCAndCursorPosition()
         UI.Run(Sub()

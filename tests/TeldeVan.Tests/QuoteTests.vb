@@ -1,4 +1,4 @@
-''' <summary>J14–J18: get a quote, request quotes from favourite manufacturers, budgetary quote, send my file, unlock a job.</summary>
+''' <summary>Get a quote, request quotes from favourite manufacturers, budgetary quote, send my file, unlock a job.</summary>
 Public Class QuoteTests
 
 #Region "Helpers"
@@ -142,7 +142,7 @@ Public Class QuoteTests
 
 #End Region
 
-    ''' <summary>J14: the instant quote gets a job number from dbo.NewJobs, stores its hash and quote parameters and uploads the zipped quote.</summary>
+    ''' <summary>The instant quote gets a job number from dbo.NewJobs, stores its hash and quote parameters and uploads the zipped quote.</summary>
     <Fact>
     Public Sub GetAQuoteAssignsAJobNumberStoresTheJobAndUploadsIt()
         UI.Run(Sub()
@@ -169,7 +169,7 @@ Public Class QuoteTests
     End Sub
 
     ''' <summary>
-    ''' J18: Quote → Unlock Job (the menu item login shows) checks the job file's hash against dbo.NewJobs and the
+    ''' Quote → Unlock Job (the menu item login shows) checks the job file's hash against dbo.NewJobs and the
     ''' locking code against dbo.LogInRights; the host has no dongle, so the job is refused and nothing is unlocked.
     ''' </summary>
     <Fact>
@@ -196,7 +196,7 @@ Public Class QuoteTests
     End Sub
 
     ''' <summary>
-    ''' J15: Get a Quote from the analyzer for LeitOn GmbH (300) requests quotes from the favourite manufacturers:
+    ''' Get a Quote from the analyzer for LeitOn GmbH (300) requests quotes from the favourite manufacturers:
     ''' favourites edited (one from dbo.Vendors, one unlisted), return address and options set, contact info given,
     ''' and the request sent: a job number from the web-service stand-in, its password in dbo.Jobs, the job file
     ''' uploaded, and one mail per favourite with the Excel parameters.
@@ -320,7 +320,7 @@ Public Class QuoteTests
     End Sub
 
     ''' <summary>
-    ''' J16: with errors in the design (a board larger than RalneRio makes) Get a Quote shows Budgetary Quote Only;
+    ''' With errors in the design (a board larger than RalneRio makes) Get a Quote shows Budgetary Quote Only;
     ''' its "Send To TeldeVan" sends the zipped quote to support, and the choice is saved.
     ''' </summary>
     <Fact>
@@ -352,7 +352,7 @@ Public Class QuoteTests
                End Sub)
     End Sub
 
-    ''' <summary>J17: the checklist toolbar's Send My File To TeldeVan zips the saved quote and mails it to support.</summary>
+    ''' <summary>The checklist toolbar's Send My File To TeldeVan zips the saved quote and mails it to support.</summary>
     <Fact>
     Public Sub SendMyFileFromTheToolbarMailsTheZippedQuote()
         UI.Run(Sub()
@@ -376,7 +376,7 @@ Public Class QuoteTests
                End Sub)
     End Sub
 
-    ''' <summary>J18: a job file changed since its quote no longer has the hash dbo.NewJobs holds, and is refused for that.</summary>
+    ''' <summary>A job file changed since its quote no longer has the hash dbo.NewJobs holds, and is refused for that.</summary>
     <Fact>
     Public Sub UnlockJobRefusesAJobFileChangedSinceItsQuote()
         UI.Run(Sub()

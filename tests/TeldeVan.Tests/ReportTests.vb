@@ -1,5 +1,5 @@
 ''' <summary>
-''' J9–J11: Generate Reports (the rule page and the analyzer's form), the DFM Report Viewer and
+''' Generate Reports (the rule page and the analyzer's form), the DFM Report Viewer and
 ''' Printer, and the DFM Summary, each on the form report of a run made from the start.
 ''' </summary>
 Public Class ReportTests
@@ -7,7 +7,7 @@ Public Class ReportTests
     ''' <summary>The rules run before the reports: enough for every section to find its node.</summary>
     Private Shared ReadOnly RulesToRun As String() = {"Board Dimensions", "Minimum Trace Width", "Minimum Spacing"}
 
-    ''' <summary>J9: the Generate Reports page, its XML parameters, bitmaps and report viewer.</summary>
+    ''' <summary>The Generate Reports page, its XML parameters, bitmaps and report viewer.</summary>
     <Fact>
     Public Sub GenerateReportsPageShowsAndPrintsTheReportOfThisRun()
         UI.Run(Sub()
@@ -119,8 +119,8 @@ Public Class ReportTests
     End Sub
 
     ''' <summary>
-    ''' J9 from the analyzer: its Generate Reports form and report viewer, then the DFM Summary
-    ''' (J11) of the analyzed run.
+    ''' The analyzer's Generate Reports form and report viewer, then the DFM Summary of the
+    ''' analyzed run.
     ''' </summary>
     <Fact>
     Public Sub AnalyzerReportsAndSummaryShowTheAnalyzedRun()
@@ -178,7 +178,7 @@ Public Class ReportTests
                End Sub)
     End Sub
 
-    ''' <summary>J10: Tools' viewer on a report file: its sections, preview, print to the PDF queue, page setup, Save As.</summary>
+    ''' <summary>Tools' viewer on a report file: its sections, preview, print to the PDF queue, page setup, Save As.</summary>
     <Fact>
     Public Sub ReportViewerShowsPrintsAndSavesAReportFile()
         UI.Run(Sub()
@@ -248,7 +248,7 @@ Public Class ReportTests
                End Sub)
     End Sub
 
-    ''' <summary>J11: Review DFM Report on the rule tree opens the summary of this run's form report.</summary>
+    ''' <summary>Review DFM Report on the rule tree opens the summary of this run's form report.</summary>
     <Fact>
     Public Sub ReviewDFMReportShowsTheSummaryOfThisRun()
         UI.Run(Sub()

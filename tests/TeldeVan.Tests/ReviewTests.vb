@@ -1,5 +1,5 @@
 ''' <summary>
-''' J5–J8: reviewing the errors one by one, the DFM review, the DFM Analyzer and Layer Review.
+''' Reviewing the errors one by one, the DFM review, the DFM Analyzer and Layer Review.
 ''' The DFM review runs on the host stand-in's sample replies. The replies in data/review are a
 ''' 4-layer board whose inner layers are the last two, with findings for the analyzer; a test lays
 ''' the files of one of its subfolders over them for the rule it looks at.
@@ -103,7 +103,7 @@ Public Class ReviewTests
         analyzer.btnRunSelectedDFMRule.PerformClick()
     End Sub
 
-    ''' <summary>J5: Float opens the error review on the rule's own panel and steps through its markers.</summary>
+    ''' <summary>Float opens the error review on the rule's own panel and steps through its markers.</summary>
     <Fact>
     Public Sub ShowNextErrorStepsThroughTheMarkersOnTheRulesPanel()
         UI.Run(Sub()
@@ -190,7 +190,7 @@ Public Class ReviewTests
     End Sub
 
     ''' <summary>
-    ''' J6: on the sample board, Next from the last rule runs the DFM review of every checked rule;
+    ''' On the sample board, Next from the last rule runs the DFM review of every checked rule;
     ''' its page marks each rule, the form report keeps status and counts, and Review DFM Results
     ''' shows the outcome and its report, and reruns the first rule in error; the review that
     ''' follows writes its own counts.
@@ -274,7 +274,7 @@ Public Class ReviewTests
     End Sub
 
     ''' <summary>
-    ''' J7: the analyzer checks the design against the rule set, marks every rule in its tree and
+    ''' The analyzer checks the design against the rule set, marks every rule in its tree and
     ''' writes the statuses to the form report;
     ''' Run Selected Rule opens that rule's page, where Ignore Errors lets the quote go on; Generate
     ''' Reports, Send, Get a Quote and Start New Job each reach their dialog or step.
@@ -336,7 +336,7 @@ Public Class ReviewTests
                End Sub)
     End Sub
 
-    ''' <summary>J8: the layer review shows the layers one after another and moves the viewer's cursor.</summary>
+    ''' <summary>The layer review shows the layers one after another and moves the viewer's cursor.</summary>
     <Fact>
     Public Sub LayerReviewStepsTheLayersThroughTheHost()
         UI.Run(Sub()

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J4: the DFM rule checks, run from the rule tree after Start the way a user steps through them
+''' The DFM rule checks, run from the rule tree after Start the way a user steps through them
 ''' (Next, Ignore Errors, the rules' own buttons), on the host stand-in's sample replies of a 4-layer
 ''' board and on a second replies folder (data/rules/other).
 ''' </summary>

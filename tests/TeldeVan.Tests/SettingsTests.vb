@@ -1,5 +1,5 @@
 ''' <summary>
-''' J19–J22: settings, information dialogs, log in and out, and a rule set that carries an expiry
+''' Settings, information dialogs, log in and out, and a rule set that carries an expiry
 ''' date (ED).
 ''' </summary>
 Public Class SettingsTests
@@ -52,7 +52,7 @@ Public Class SettingsTests
         Return Program.Find(Of Welcome)(host).Single().cboSelectedDFMRuleSet.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToList()
     End Function
 
-    ''' <summary>J19: Options, Color Preferences and Split Screen View.</summary>
+    ''' <summary>Options, Color Preferences and Split Screen View.</summary>
     <Fact>
     Public Sub OptionsAndColorPreferencesAreSavedAndBackAfterARestart()
         UI.Run(Sub()
@@ -131,7 +131,7 @@ Public Class SettingsTests
                End Sub)
     End Sub
 
-    ''' <summary>J19: Load DFM Rule Set and Work Offline.</summary>
+    ''' <summary>Load DFM Rule Set and Work Offline.</summary>
     <Fact>
     Public Sub LoadedRuleSetIsOfferedWhenWorkingOfflineAfterARestart()
         UI.Run(Sub()
@@ -168,7 +168,7 @@ Public Class SettingsTests
                End Sub)
     End Sub
 
-    ''' <summary>J19: Restore Factory Defaults; No leaves the settings alone.</summary>
+    ''' <summary>Restore Factory Defaults; No leaves the settings alone.</summary>
     <Fact>
     Public Sub RestoreFactoryDefaultsAsksAndThenPutsBackTheDefaultSettings()
         UI.Run(Sub()
@@ -199,7 +199,7 @@ Public Class SettingsTests
                End Sub)
     End Sub
 
-    ''' <summary>J20: Show DFM Parameters, About, Help and the Diagnostic File's password.</summary>
+    ''' <summary>Show DFM Parameters, About, Help and the Diagnostic File's password.</summary>
     <Fact>
     Public Sub InformationDialogsShowTheSelectedRuleSetAndTheDiagnosticFileWantsItsPassword()
         UI.Run(Sub()
@@ -247,7 +247,7 @@ Public Class SettingsTests
                End Sub)
     End Sub
 
-    ''' <summary>J21: a number that does not pass leaves Unlock and Retrieve hidden; Log Out resets the menu.</summary>
+    ''' <summary>Logging in with a number that does not pass leaves Unlock and Retrieve hidden; Log Out resets the menu.</summary>
     <Fact>
     Public Sub LogInWithANumberThatDoesNotPassKeepsUnlockHiddenAndLogOutResets()
         UI.Run(Sub()
@@ -276,7 +276,7 @@ Public Class SettingsTests
                End Sub)
     End Sub
 
-    ''' <summary>J22: a rule set five days from expiry warns, and the chosen reminder lead time is saved.</summary>
+    ''' <summary>A rule set five days from expiry warns, and the chosen reminder lead time is saved.</summary>
     <Fact>
     Public Sub RuleSetNearItsExpiryDateShowsTheTemporaryLicenseWarning()
         UI.Run(Sub()
@@ -304,7 +304,7 @@ Public Class SettingsTests
                End Sub)
     End Sub
 
-    ''' <summary>J22: an expired rule set is refused and the program goes back to its factory defaults.</summary>
+    ''' <summary>An expired rule set is refused and the program goes back to its factory defaults.</summary>
     <Fact>
     Public Sub ExpiredRuleSetIsRefusedAndFactoryDefaultsReturn()
         UI.Run(Sub()

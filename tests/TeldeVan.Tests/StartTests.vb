@@ -1,4 +1,4 @@
-''' <summary>J1–J3: start, choose vendor and rule set, start a quote.</summary>
+''' <summary>Start, choose vendor and rule set, start a quote.</summary>
 Public Class StartTests
 
     Private Shared ReadOnly Property ConfigFileName As String

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J13: the vendor pages of a rule set's tree — Select Specs and General PCB Info, Request Quote,
+''' The vendor pages of a rule set's tree — Select Specs and General PCB Info, Request Quote,
 ''' Review Results, TouchPad's Review Pick And Place.
 ''' </summary>
 Public Class VendorPageTests
