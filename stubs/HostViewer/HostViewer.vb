@@ -76,6 +76,7 @@ Public Class HostWindow
         If strCommand = "DFMCancel" Then BeginInvoke(New MethodInvoker(AddressOf Close))
     End Sub
 
+    ''' <summary>
     ''' Writes the file that SaveBinFile and ExportGeometryFile name in their first argument, and
     ''' CreateBitmapFile in its last one. A name without a folder is written in the plug-in's
     ''' TempDirectory, where the rules read it back.
