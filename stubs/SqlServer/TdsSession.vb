@@ -429,7 +429,7 @@ Friend Class TdsSession
     Private Sub FlushDone(ByVal blnMoreFollows As Boolean)
         If m_PendingDone = 0 Then Return
         m_Writer.Write(m_PendingDone)
-        m_Writer.Write(CUShort(m_PendingStatus Or If(blnMoreFollows, DoneMore, 0US)))
+        m_Writer.Write(m_PendingStatus Or If(blnMoreFollows, DoneMore, 0US))
         m_Writer.Write(0US)
         m_Writer.Write(CULng(Math.Max(m_PendingCount, 0)))
         m_PendingDone = 0
