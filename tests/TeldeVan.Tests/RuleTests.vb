@@ -280,8 +280,7 @@ Public Class RuleTests
                        ' The outline's and the internal rout layer's paths each leave an open end.
                        StepTo(host, "Format Rout Data")
                        Assert.Equal("2 Warnings", q.lblWarnings.Text)
-                       Dim format As CMST_Format_Rout_Data = Rule(Of CMST_Format_Rout_Data)(host)
-                       format.btnAcceptResults.PerformClick()
+                       Rule(Of CMST_Format_Rout_Data)(host).btnAcceptResults.PerformClick()
 
                        NextRule(host)
                        Assert.Equal("Hole Density", RuleShown(host))
