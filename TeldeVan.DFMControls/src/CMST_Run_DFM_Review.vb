@@ -126,8 +126,8 @@ Public Class CMST_Run_DFM_Review
             ndeDFMRule.Name = cstrRunDFMRuleNames(intLoop)
             ndeDFMRule.Text = ndeDFMRule.Name
             ' Every rule starts with the Question icon until its status is set.
-            ndeDFMRule.ImageIndex = 1
-            ndeDFMRule.SelectedImageIndex = 1
+            ndeDFMRule.ImageIndex = DFM_Item.Question
+            ndeDFMRule.SelectedImageIndex = DFM_Item.Question
             tvDFMRulesToVerify.Nodes.Add(ndeDFMRule)
         Next
         tvDFMRulesToVerify.ResumeLayout()
@@ -139,17 +139,17 @@ Public Class CMST_Run_DFM_Review
         ByVal strWarning_Qty As String)
         Select Case strDFMRuleStatus
             Case "OK"
-                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).ImageIndex = 0
-                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).SelectedImageIndex = 0
+                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).ImageIndex = DFM_Item.Check_OK
+                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).SelectedImageIndex = DFM_Item.Check_OK
             Case "Question"
-                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).ImageIndex = 1
-                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).SelectedImageIndex = 1
+                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).ImageIndex = DFM_Item.Question
+                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).SelectedImageIndex = DFM_Item.Question
             Case "Warning"
-                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).ImageIndex = 2
-                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).SelectedImageIndex = 2
+                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).ImageIndex = DFM_Item.Warning
+                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).SelectedImageIndex = DFM_Item.Warning
             Case "Error"
-                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).ImageIndex = 3
-                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).SelectedImageIndex = 3
+                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).ImageIndex = DFM_Item.Cross_Error
+                tvDFMRulesToVerify.Nodes(intDFMRuleIndex).SelectedImageIndex = DFM_Item.Cross_Error
                 Exit Select
             Case Else
                 MessageBox.Show(
