@@ -450,7 +450,7 @@ Public Class CMST_Align_Copper_Layers
                 .ImageList = Me.imglstAlignCopperLayers
                 .BorderStyle = BorderStyle.None
                 .ImageAlign = ContentAlignment.MiddleCenter
-                .ImageIndex = 0
+                .ImageIndex = Status.OK
                 ' The status icon sits 3 pixels right of the layer label, at 1 + 105 + 3 = 109.
                 .Left = intLeft + intWidth + 3
                 .Width = intStatusWidth
@@ -481,7 +481,7 @@ Public Class CMST_Align_Copper_Layers
 
                 If lblLabel.Name.Length > 8 Then
                     If lblLabel.Name.Substring(0, 9) = "lblStatus" Then
-                        lblLabel.ImageIndex = 0
+                        lblLabel.ImageIndex = Status.OK
                     End If
                 End If
 
@@ -980,9 +980,9 @@ Public Class CMST_Align_Copper_Layers
 
                     If strMarginStatus = "Error" Then
                         strStatus = "Error"
-                        Me.lblStatusLeft.ImageIndex = 1
+                        Me.lblStatusLeft.ImageIndex = Status.Cross
                     Else
-                        Me.lblStatusLeft.ImageIndex = 0
+                        Me.lblStatusLeft.ImageIndex = Status.OK
                     End If
 
                 Case "Right"
@@ -991,9 +991,9 @@ Public Class CMST_Align_Copper_Layers
 
                     If strMarginStatus = "Error" Then
                         strStatus = "Error"
-                        Me.lblStatusRight.ImageIndex = 1
+                        Me.lblStatusRight.ImageIndex = Status.Cross
                     Else
-                        Me.lblStatusRight.ImageIndex = 0
+                        Me.lblStatusRight.ImageIndex = Status.OK
                     End If
 
                 Case "Top"
@@ -1002,9 +1002,9 @@ Public Class CMST_Align_Copper_Layers
 
                     If strMarginStatus = "Error" Then
                         strStatus = "Error"
-                        Me.lblStatusTop.ImageIndex = 1
+                        Me.lblStatusTop.ImageIndex = Status.Cross
                     Else
-                        Me.lblStatusTop.ImageIndex = 0
+                        Me.lblStatusTop.ImageIndex = Status.OK
                     End If
 
                 Case "Bottom"
@@ -1013,9 +1013,9 @@ Public Class CMST_Align_Copper_Layers
 
                     If strMarginStatus = "Error" Then
                         strStatus = "Error"
-                        Me.lblStatusBottom.ImageIndex = 1
+                        Me.lblStatusBottom.ImageIndex = Status.Cross
                     Else
-                        Me.lblStatusBottom.ImageIndex = 0
+                        Me.lblStatusBottom.ImageIndex = Status.OK
                     End If
             End Select
 
@@ -1045,9 +1045,9 @@ Public Class CMST_Align_Copper_Layers
                             Select Case strOKorError
 
                                 Case "OK"
-                                    lblLabel.ImageIndex = 0
+                                    lblLabel.ImageIndex = Status.OK
                                 Case "Error"
-                                    lblLabel.ImageIndex = 1
+                                    lblLabel.ImageIndex = Status.Cross
 
                             End Select
 
