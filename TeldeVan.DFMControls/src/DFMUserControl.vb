@@ -3075,20 +3075,20 @@ Public Class DFMUserControl
             Case "sq in"
                 Select Case strUnitsToConvertTo
                     Case "sq mil"
-                        dblConvertedNumber = dblNumbertoConvert * CDbl(1000 ^ 2) ' 1000 mils in 1 inch
+                        dblConvertedNumber = dblNumbertoConvert * (1000 ^ 2) ' 1000 mils in 1 inch
                     Case "sq cm"
-                        dblConvertedNumber = dblNumbertoConvert * CDbl(2.54 ^ 2) ' 2.54 cm in 1 inch
+                        dblConvertedNumber = dblNumbertoConvert * (2.54 ^ 2) ' 2.54 cm in 1 inch
                     Case "sq mm"
-                        dblConvertedNumber = dblNumbertoConvert * CDbl(25.4 ^ 2) ' 25.4 mm in 1 inch
+                        dblConvertedNumber = dblNumbertoConvert * (25.4 ^ 2) ' 25.4 mm in 1 inch
                 End Select
             Case "sq mil"
                 Select Case strUnitsToConvertTo
                     Case "sq in"
-                        dblConvertedNumber = dblNumbertoConvert * CDbl(0.001 ^ 2) ' 1000 mils in 1 inch
+                        dblConvertedNumber = dblNumbertoConvert * (0.001 ^ 2) ' 1000 mils in 1 inch
                     Case "sq cm"
-                        dblConvertedNumber = dblNumbertoConvert * CDbl(0.00254 ^ 2) ' 2.54 cm in 1 inch
+                        dblConvertedNumber = dblNumbertoConvert * (0.00254 ^ 2) ' 2.54 cm in 1 inch
                     Case "sq mm"
-                        dblConvertedNumber = dblNumbertoConvert * CDbl(0.0254 ^ 2) ' 25.4 mm in 1 inch
+                        dblConvertedNumber = dblNumbertoConvert * (0.0254 ^ 2) ' 25.4 mm in 1 inch
                 End Select
             Case "sq cm"
                 Select Case strUnitsToConvertTo
@@ -3138,7 +3138,7 @@ Public Class DFMUserControl
                     strAllowedErrorPercentage = strAllowedErrorPercentage.Substring(0, strAllowedErrorPercentage.Length - 1)
                 End If
 
-                dblAbsoluteErrorLimit = CDbl(0.01 * dblReferenceValue * c2dbl(strAllowedErrorPercentage, ciUS))
+                dblAbsoluteErrorLimit = 0.01 * dblReferenceValue * c2dbl(strAllowedErrorPercentage, ciUS)
                 If Math.Abs(dblReferenceValue - dblValueToCompare) <= dblAbsoluteErrorLimit Then
                     Return True
                 End If

@@ -120,9 +120,9 @@ Public Class frmShowNextError
     ''' <summary>
     ''' Label colours: pale green for zero, red for errors, yellow for warnings.
     ''' </summary>
-    Dim m_clrZeroErrorsOrWarnings As Color = Color.FromArgb(CInt(&H80), CInt(&HFF), CInt(&H80))
-    Dim m_clrErrors As Color = Color.FromArgb(CInt(&HFF), CInt(&H80), CInt(&H80))
-    Dim m_clrWarnings As Color = Color.FromArgb(CInt(&HFF), CInt(&HFF), CInt(&H80))
+    Dim m_clrZeroErrorsOrWarnings As Color = Color.FromArgb(&H80, &HFF, &H80)
+    Dim m_clrErrors As Color = Color.FromArgb(&HFF, &H80, &H80)
+    Dim m_clrWarnings As Color = Color.FromArgb(&HFF, &HFF, &H80)
 
 
     Private m_StartIndex As Integer = 0
