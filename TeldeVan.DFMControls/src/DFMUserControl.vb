@@ -1151,47 +1151,47 @@ Public Class DFMUserControl
     End Function
     Public Function GetLayerNumberOf(ByVal strLayerName As String, ByVal cstrLayerNames As Collection(Of String)) As String
         Dim strLayerNumber As String = ""
-        Dim strAlternateLayerNumber As String = ""
+        Dim strAlternateLayerType As String = ""
         Dim strF10Layer As String
         Dim strNext As String
         Dim astrNextParts() As String
 
         Select Case strLayerName
             Case "Drill"
-                strAlternateLayerNumber = "DRI"
+                strAlternateLayerType = "DRI"
 
             Case "PlatedDrills"
-                strAlternateLayerNumber = "PTH"
+                strAlternateLayerType = "PTH"
 
             Case "NonPlatedDrills"
-                strAlternateLayerNumber = "NTH"
+                strAlternateLayerType = "NTH"
 
             Case "PlatedInternalRouts"
-                strAlternateLayerNumber = "RPI"
+                strAlternateLayerType = "RPI"
 
             Case "NonPlatedInternalRouts"
-                strAlternateLayerNumber = "RNI"
+                strAlternateLayerType = "RNI"
 
             Case "BoardOutline"
-                strAlternateLayerNumber = "BOL"
+                strAlternateLayerType = "BOL"
 
             Case "TopCopper"
-                strAlternateLayerNumber = "CPU"
+                strAlternateLayerType = "CPU"
 
             Case "TopSilkScreen"
-                strAlternateLayerNumber = "SKU"
+                strAlternateLayerType = "SKU"
 
             Case "TopSolderMask"
-                strAlternateLayerNumber = "MSU"
+                strAlternateLayerType = "MSU"
 
             Case "BottomSolderMask"
-                strAlternateLayerNumber = "MSL"
+                strAlternateLayerType = "MSL"
 
             Case "BottomSilkScreen"
-                strAlternateLayerNumber = "SKL"
+                strAlternateLayerType = "SKL"
 
             Case "BottomCopper"
-                strAlternateLayerNumber = "CPL"
+                strAlternateLayerType = "CPL"
         End Select
 
         strF10Layer = ""
@@ -1204,11 +1204,11 @@ Public Class DFMUserControl
             End If
         Next
         If strLayerNumber = "" Then
-            If strAlternateLayerNumber <> "" Then
+            If strAlternateLayerType <> "" Then
                 For Each strNext In cstrLayerNames
                     astrNextParts = strNext.Split(","c)
                     strF10Layer = astrNextParts(2).Trim
-                    If strF10Layer = strAlternateLayerNumber Then
+                    If strF10Layer = strAlternateLayerType Then
                         strLayerNumber = astrNextParts(0).Trim
 
                         Return strLayerNumber
