@@ -388,12 +388,12 @@ Public Class CMST_Format_Rout_Data
 
             Case "GetUnits"
 
-                Dim cstrEagleGets As New Collection(Of String)
+                Dim cstrUnits As New Collection(Of String)
 
-                cstrEagleGets = ReadDFMResultsFile(strReturnedFromVMEZQ)
+                cstrUnits = ReadDFMResultsFile(strReturnedFromVMEZQ)
                 ' Only the first line is read. "inch" is shortened to "in" so it can be compared
                 ' with DFMRuleSetUnits_Rout; any other unit is kept as given.
-                strVMEZUnits = cstrEagleGets(0).Trim
+                strVMEZUnits = cstrUnits(0).Trim
 
                 Select Case strVMEZUnits
                     Case "inch"
