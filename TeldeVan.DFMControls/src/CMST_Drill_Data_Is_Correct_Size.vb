@@ -572,8 +572,7 @@ Public Class CMST_Drill_Data_Is_Correct_Size
             ' If the text does not parse, the message is shown and the function falls off its end,
             ' returning 0. A board dimension of 0 would then flag every drill layer with a
             ' positive size.
-            Dim dblReturnValue As Double = CDbl(astrParts(0).Trim)    'The first element of astrParts is the value
-            Return dblReturnValue
+            Return CDbl(astrParts(0).Trim)    'The first element of astrParts is the value
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try

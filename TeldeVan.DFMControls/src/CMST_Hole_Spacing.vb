@@ -695,17 +695,14 @@ Public Class CMST_Hole_Spacing
         lblErrorMargin.Text = "N/A"
     End Sub
     Private Function CheckResults() As String
-        Dim strCheckResult As String = "OK"
-        Return strCheckResult
+        Return "OK"
     End Function
     ''' <summary>
     ''' Produces at least 3 and at most 6 decimals with a '.' separator. For example, 0.4 gives
     ''' "0.400" and 1.2345678 gives "1.234568".
     ''' </summary>
     Private Function FormatString(ByVal dblDoubleToFormat As Double) As String
-        Dim strFormattedString As String = ""
-        strFormattedString = dblDoubleToFormat.ToString("##0.000###", ciUS)
-        Return strFormattedString
+        Return dblDoubleToFormat.ToString("##0.000###", ciUS)
     End Function
     ''' <summary>
     ''' Rounds to 3 decimals, e.g. 1.23456 gives 1.235. dblIn and dblOut may be the same variable.

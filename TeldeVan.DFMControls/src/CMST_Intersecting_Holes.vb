@@ -339,19 +339,14 @@ Public Class CMST_Intersecting_Holes
     End Sub
 
     Private Function CheckResults() As String
-        Dim strFinalResult As String = "OK"
-
-        Return strFinalResult
+        Return "OK"
 
     End Function
 
     Private Function FormatString(ByVal dblDoubleToFormat As Double) As String
-        Dim strFormattedString As String = ""
         ' Gives at least 3 and at most 6 decimals, using the rule-set culture's separator. For
         ' example, 0.5 becomes "0.500" and 1.2345678 becomes "1.234568".
-        strFormattedString = dblDoubleToFormat.ToString("##0.000###", m_DFMRuleSetCulture)
-
-        Return strFormattedString
+        Return dblDoubleToFormat.ToString("##0.000###", m_DFMRuleSetCulture)
 
     End Function
 

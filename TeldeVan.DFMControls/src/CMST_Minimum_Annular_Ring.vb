@@ -1243,10 +1243,7 @@ Public Class CMST_Minimum_Annular_Ring
         ' Ring width is (pad - hole) / 2, so 2.01 makes each side about 0.5% wider than CD. For HD
         ' 0.040 and CD 0.009 this gives 0.05809, a ring of 0.009045.
         Dim dblNewPadSize = dblCurrentHoleDiameter + 2.01 * dblCD
-        Dim strNewPadSize As String = ""
-        strNewPadSize = dblNewPadSize.ToString("##0.000###", ciUS)
-
-        Return strNewPadSize
+        Return dblNewPadSize.ToString("##0.000###", ciUS)
 
     End Function
 

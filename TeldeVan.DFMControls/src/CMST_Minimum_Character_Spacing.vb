@@ -675,11 +675,9 @@ Public Class CMST_Minimum_Character_Spacing
         Return strStatus
     End Function
     Private Function FormatDouble(ByVal dblValueToFormat As Double) As String
-        Dim strFormattedNumber As String = ""
         ' VB Format uses the current culture and up to six decimals. Example: -0.05 gives "-0.05",
         ' or "-0,05" under a comma culture.
-        strFormattedNumber = Format(dblValueToFormat, "##0.######")
-        Return strFormattedNumber
+        Return Format(dblValueToFormat, "##0.######")
     End Function
     Private Sub SetControls(ByVal strSelectedSpec As String)
         Select Case strSelectedSpec

@@ -504,9 +504,7 @@ Public Class CMST_Minimum_Character_Thickness
     ''' "-0,020000" where the culture uses a comma.
     ''' </summary>
     Private Function FormatDouble(ByVal dblValueToFormat As Double) As String
-        Dim strFormattedValue As String = ""
-        strFormattedValue = Format(dblValueToFormat, "##0.000000")
-        Return strFormattedValue
+        Return Format(dblValueToFormat, "##0.000000")
     End Function
 
     ''' <summary>

@@ -938,7 +938,6 @@ Public Class CMST_Minimum_Drill_Clearance
     End Function
     Private Function GetNewPadSize(ByVal strHoleDiameter As String, ByVal dblEdgeToEdgeClearance_Requirement As Double) As String
         Dim dblVal As Double = 0.0
-        Dim strPadSize As String = ""
         Dim astrParts As String() = strHoleDiameter.Split(CChar(" "))
         Try
             dblVal = c2dbl(astrParts(0).Trim, ciUS)
@@ -948,9 +947,7 @@ Public Class CMST_Minimum_Drill_Clearance
         'Used to just be + Pad_Requirement,
         '     but now we need to use the bigger pad on both sides of the hole.
         Dim dblTemp As Double = dblVal + (2.01 * dblEdgeToEdgeClearance_Requirement)
-        strPadSize = ""
-        strPadSize = dblTemp.ToString("##0.000###", ciUS)
-        Return strPadSize
+        Return dblTemp.ToString("##0.000###", ciUS)
     End Function
     Public Overrides Sub UpdateFormReport(ByVal strFileName As String)
         Dim xmldocReportFile As New Xml.XmlDocument

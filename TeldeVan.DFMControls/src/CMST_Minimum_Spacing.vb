@@ -2415,10 +2415,7 @@ Public Class CMST_Minimum_Spacing
     ''' </summary>
     Private Function FormatDouble(ByVal dblValueToFormat As Double) As String
 
-        Dim strFormattedValue As String = ""
-
-        strFormattedValue = dblValueToFormat.ToString("##0.000###", m_DFMRuleSetCulture)
-        Return strFormattedValue
+        Return dblValueToFormat.ToString("##0.000###", m_DFMRuleSetCulture)
 
     End Function
 #End Region

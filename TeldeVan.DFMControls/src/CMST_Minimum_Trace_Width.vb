@@ -2821,13 +2821,9 @@ Public Class CMST_Minimum_Trace_Width
 
     Private Function FormatDouble(ByVal dblValueToFormat As Double) As String
 
-        Dim strValue As String = ""
-
         ' Uses the rule-set culture with 3 to 6 decimals. 0.1 gives "0.100", or "0,100" under a
         ' comma culture.
-        strValue = dblValueToFormat.ToString("##0.000###", m_DFMRuleSetCulture)
-
-        Return strValue
+        Return dblValueToFormat.ToString("##0.000###", m_DFMRuleSetCulture)
 
     End Function
 

@@ -640,11 +640,9 @@ Public Class CMST_Minimum_Web
     End Function
 
     Private Function FormatDouble(dblValueToFormat As Double) As String
-        Dim returnString As String = ""
         ' This uses at most six decimals in the rule-set culture, so 0.0049999999 prints as
         ' "0.005" and the decimal separator follows that culture.
-        returnString = dblValueToFormat.ToString("##0.######", m_DFMRuleSetCulture)
-        Return returnString
+        Return dblValueToFormat.ToString("##0.######", m_DFMRuleSetCulture)
 
     End Function
 

@@ -1050,8 +1050,7 @@ Public Class DFMUserControl
         End Select
     End Sub
     Public Overridable Function DetermineDFMStatus() As String
-        Dim strDFMStatus As String = "Question"
-        Return strDFMStatus
+        Return "Question"
     End Function
     Public Function ReadDFMResultsFile(ByVal strData As String) As Collection(Of String)
         Dim cstrDFMResults As New Collection(Of String)

@@ -560,11 +560,9 @@ Public Class LayerReview
   End Sub
 
   Private Function FormatLabelContents(ByVal intTimeDelay As Int32) As String
-    Dim strLabel As String = ""
     ' Divides as Double and formats in the current culture: 1500 gives "1.5 s", or "1,5 s" where
     ' the comma is the decimal separator.
-    strLabel = (intTimeDelay / 1000).ToString & " s"
-    Return strLabel
+    Return (intTimeDelay / 1000).ToString & " s"
   End Function
 #End Region
 

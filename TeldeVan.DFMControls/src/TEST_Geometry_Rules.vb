@@ -284,9 +284,7 @@ Public Class TEST_Geometry_Rules
     ''' and 1.23456789 gives "1.234568". m_DFMRuleSetCulture decides the decimal separator.
     ''' </summary>
     Private Function FormatDouble(ByVal dblValueToFormat As Double) As String
-        Dim strValue As String = ""
-        strValue = dblValueToFormat.ToString("##0.000###", m_DFMRuleSetCulture)
-        Return strValue
+        Return dblValueToFormat.ToString("##0.000###", m_DFMRuleSetCulture)
     End Function
 
 #End Region
