@@ -88,9 +88,9 @@ Public Class CMST_Minimum_Trace_Width
     ''' </summary>
     Private Sub btnButton_Click(ByVal sender As Object, ByVal ea As EventArgs)
 
-        Dim rbButton As Button = CType(sender, Button)
+        Dim btnButton As Button = CType(sender, Button)
 
-        Select Case rbButton.Name
+        Select Case btnButton.Name
 
             Case "btnReCheck"
 
