@@ -833,7 +833,7 @@ Public Class CMST_Minimum_Edge_Clearance
         Me.intEndOfCopiedDataLayerNumber = intStartLayerNumberOfCopiedData + Me.cstrLayerNumbersWithErrors.Count
     End Sub
     Public Overrides Function DetermineDFMStatus() As String
-        Dim cstrDFMStatus As String = "OK"
+        Dim strDFMStatus As String = "OK"
         Dim lblStatus As Label
         Dim strLayerNameOfErrorOrWarning As String = ""
         Dim strLayerNameOfLblStatus As String = ""
@@ -853,7 +853,7 @@ Public Class CMST_Minimum_Edge_Clearance
         ' Any entry in cstrLabelDetails, error or warning, makes the status Error.
         If cstrLabelDetails.Count <> 0 Then
             'Status must be changed from "OK" to "Error"
-            cstrDFMStatus = "Error"
+            strDFMStatus = "Error"
             For Each strNext In cstrLabelDetails
                 astrNextParts = strNext.Split("|"c)
                 strLayerName = astrNextParts(1).Trim
@@ -873,7 +873,7 @@ Public Class CMST_Minimum_Edge_Clearance
                 Next
             Next
         End If
-        Return cstrDFMStatus
+        Return strDFMStatus
     End Function
     Private Sub HighlightCorrectErrorsButton()
         ' Ticks come every 750 ms and stop after the tenth: five yellow/blue cycles over 7.5
