@@ -407,7 +407,7 @@ Public Class Summary_Layer_StackUp
         Dim intIndex As Integer = -1
 
         For Me.intLoop = 0 To cstrLayerDescriptions.Count - 1
-            Me.strNext = CStr(cstrLayerDescriptions.Item(intLoop))
+            Me.strNext = cstrLayerDescriptions.Item(intLoop)
             Me.astrNextParts = Me.strNext.Split("|"c)
             If Me.astrNextParts.GetUpperBound(0) >= 0 Then
                 ' The match is exact and case-sensitive on the trimmed part. With duplicate layer

@@ -84,7 +84,7 @@ Public Class Welcome_Beta
             Return m_AnalyzeMyDesign
         End Get
         Set(ByVal Value As Boolean)
-            m_AnalyzeMyDesign = CBool(Value)
+            m_AnalyzeMyDesign = Value
             Select Case m_AnalyzeMyDesign
                 Case True
                     optAnalyzeMyDesign.Checked = True
@@ -99,16 +99,16 @@ Public Class Welcome_Beta
 
     Friend WriteOnly Property QuotePlayerStatus() As String
         Set(ByVal Value As String)
-            m_QuotePlayerStatus = CStr(Value)
+            m_QuotePlayerStatus = Value
         End Set
     End Property
 
     Friend Property StopAfter() As String
         Get
-            Return CStr(m_StopAfter)
+            Return m_StopAfter
         End Get
         Set(ByVal Value As String)
-            m_StopAfter = CStr(Value)
+            m_StopAfter = Value
             ' A value not in the list falls back to the last entry, and the host is told so it
             ' agrees. For example, with 5 rules the fallback is index 4. With an empty list, the
             ' unmatched value is kept and nothing is sent.
@@ -139,7 +139,7 @@ Public Class Welcome_Beta
 
     Friend WriteOnly Property DFMTitle() As String
         Set(ByVal Value As String)
-            m_DFMTitle = CStr(Value)
+            m_DFMTitle = Value
         End Set
     End Property
 
@@ -186,7 +186,7 @@ Public Class Welcome_Beta
     ' "Selected vendor" means the vendor for the currently selected PCB source
     Friend WriteOnly Property SelectedPCBVendorName() As String
         Set(ByVal Value As String)
-            m_SelectedPCBVendorName = CStr(Value)
+            m_SelectedPCBVendorName = Value
 
             ' Whether we update the combobox or not...
             
@@ -219,7 +219,7 @@ Public Class Welcome_Beta
     End Property
     Friend WriteOnly Property SelectedDFMRuleSetName() As String
         Set(ByVal Value As String)
-            m_SelectedDFMRuleSetName = CStr(Value)
+            m_SelectedDFMRuleSetName = Value
 
             ' Whether we update the combobox or not...
 
