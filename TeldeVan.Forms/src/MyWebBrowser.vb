@@ -109,7 +109,7 @@ Public Class MyWebBrowser
 
     Private Sub AddEventHandlers()
         AddHandler Me.tsbWebBrowser_Close.Click, AddressOf tsbWebBrowser_Button_Click
-        AddHandler Me.wbQuoteBrowser.Navigated, AddressOf wbQuoteBrowser_Navigating
+        AddHandler Me.wbQuoteBrowser.Navigated, AddressOf wbQuoteBrowser_Navigated
         AddHandler Me.wbQuoteBrowser.DocumentCompleted, AddressOf wbQuoteBrowser_DocumentCompleted
     End Sub
     Private Sub tsbWebBrowser_Button_Click(ByVal sender As Object, ByVal ea As System.EventArgs)
@@ -123,7 +123,7 @@ Public Class MyWebBrowser
                 'Do nothing!
         End Select
     End Sub
-    Private Sub wbQuoteBrowser_Navigating(ByVal sender As Object, ByVal wbnea As WebBrowserNavigatedEventArgs)
+    Private Sub wbQuoteBrowser_Navigated(ByVal sender As Object, ByVal wbnea As WebBrowserNavigatedEventArgs)
         Select Case wbnea.Url.LocalPath.ToLower
             Case "/quoteclose"
                 Try
