@@ -1394,7 +1394,7 @@ Friend Class EZQJob
     Return strReturnValue
   End Function
 
-  Friend Function GetConnectionString(ByVal strDatabaseName As String) As SqlConnection
+  Friend Function GetConnection(ByVal strDatabaseName As String) As SqlConnection
     Dim cnTeldeVanDatabase As SqlConnection = Nothing
     Select Case strDatabaseName
       Case "MyPCBQuote"

@@ -399,7 +399,7 @@ BypassRetrieveVendorInfo:
         'NOTE   : NA
 
         'Open the Connection to the "MyPCBQuote" database
-        Dim cnnSQL As SqlConnection = Me.GetConnectionString("MyPCBQuote")
+        Dim cnnSQL As SqlConnection = Me.GetConnection("MyPCBQuote")
 
         'Create a SQL TRANSACTION command
         Dim cmmSQL As New SqlCommand
@@ -2254,7 +2254,7 @@ BypassRetrieveVendorInfo:
 
     End Sub
 
-    Private Function GetConnectionString(ByVal strDatabaseName As String) As SqlConnection
+    Private Function GetConnection(ByVal strDatabaseName As String) As SqlConnection
         'PURPOSE: Return a SQL connection
         'INPUT  : NA
         'RETURN : NA

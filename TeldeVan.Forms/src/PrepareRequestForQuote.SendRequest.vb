@@ -278,7 +278,7 @@ Partial Public Class PrepareRequestForQuote
         'generate random password and save to Jobs table
         Dim MyPassword As String = GetRandomPassword()
         ' On this path no message is shown, and the status bar keeps the "Retrieving" text.
-        Dim MyConnection As SqlClient.SqlConnection = MyEZQJob.GetConnectionString("MyPCBQuote")
+        Dim MyConnection As SqlClient.SqlConnection = MyEZQJob.GetConnection("MyPCBQuote")
         If Not MyConnection Is Nothing Then
             Dim MyCommand As New SqlClient.SqlCommand
             MyCommand.Connection = MyConnection

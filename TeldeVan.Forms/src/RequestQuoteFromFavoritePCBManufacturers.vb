@@ -528,7 +528,7 @@ Public Class RequestQuoteFromFavoritePCBManufacturers
         ' Responsible for filling the cstrctFavoriteVendors collection.
 
         'Populate the list of favorite vendors from the actual Vendors Table of the MyPCBQuote Database
-        Dim SqlConnection1 As SqlConnection = Me.GetConnectionString("MyPCBQuote")
+        Dim SqlConnection1 As SqlConnection = Me.GetConnection("MyPCBQuote")
         Dim cmd As New SqlCommand
         Dim reader As SqlDataReader
         cmd.Connection = SqlConnection1
@@ -849,7 +849,7 @@ Public Class RequestQuoteFromFavoritePCBManufacturers
     ''' Returns an unopened connection, or Nothing; the caller opens and closes it. "Marketing" and
     ''' "MyPCBQuote" share one server and login, and the database name is used as the catalog.
     ''' </summary>
-    Private Function GetConnectionString(ByVal strDatabaseName As String) As SqlConnection
+    Private Function GetConnection(ByVal strDatabaseName As String) As SqlConnection
         ' requires: Imports System.Data.SqlClient
 
         Dim sqlConnect As SqlConnection = Nothing

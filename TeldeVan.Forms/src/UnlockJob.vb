@@ -184,7 +184,7 @@ Public Class UnlockJob
 
         Dim cnReadDatabase As SqlConnection = Nothing
         Dim ezqJob As New EZQJob
-        cnReadDatabase = ezqJob.GetConnectionString("MyPCBQuote")
+        cnReadDatabase = ezqJob.GetConnection("MyPCBQuote")
         Dim cmd As SqlCommand = New SqlCommand()
         cmd.Connection = cnReadDatabase
         cmd.CommandText = "SELECT [Password], [IsEligibleToUnlock], "
