@@ -331,8 +331,8 @@ Partial Public Class PrepareRequestForQuote
                 Dim result As String = CheckIfAllInfoSupplied()
                 Select Case result
                     Case "OK"
-                        Dim ste As String = SaveQuoteInfo()
-                        If ste = "OK" Then 'ste = "OK", meaning no error occurred in saving Quote Info to layout.
+                        Dim strSaveQuoteInfoResults As String = SaveQuoteInfo()
+                        If strSaveQuoteInfoResults = "OK" Then 'strSaveQuoteInfoResults = "OK", meaning no error occurred in saving Quote Info to layout.
                             Dim strFailedEmailAttempts As New Collection(Of String)
                             tsslMain.Text = "Sending Request for Quote via email."
                             ' Refresh paints the status text before the e-mail loop blocks the UI
@@ -362,7 +362,7 @@ Partial Public Class PrepareRequestForQuote
                                                 ' afterwards.
                                                 doc.LoadXml(m_XMLExcelParameters)
 
-                                                Dim login As XmlNode = Nothing
+                                                Dim contactInfo As XmlNode = Nothing
                                                 Dim root As XmlNode = doc.DocumentElement
                                                 If root Is Nothing = False Then
                                                     If root.HasChildNodes Then
@@ -373,22 +373,22 @@ Partial Public Class PrepareRequestForQuote
                                                             ' is not changed while it is being enumerated.
                                                             Select Case root_Child0.Name
                                                                 Case "ContactInfo"
-                                                                    login = root_Child0
+                                                                    contactInfo = root_Child0
                                                                     Exit For
                                                                 Case Else
                                                             End Select
                                                         Next
                                                         ' If ContactInfo exists, remove it:
-                                                        If Not login Is Nothing Then root.RemoveChild(login)
+                                                        If Not contactInfo Is Nothing Then root.RemoveChild(contactInfo)
                                                         ' Add the updated ContactInfo:
-                                                        login = doc.CreateElement("ContactInfo")
+                                                        contactInfo = doc.CreateElement("ContactInfo")
                                                         ' The new ContactInfo always goes last under the
                                                         ' root, whatever position the old one had.
-                                                        root.AppendChild(login)
+                                                        root.AppendChild(contactInfo)
                                                         Dim firstName As XmlElement = doc.CreateElement("FirstName")
-                                                        login.AppendChild(firstName)
+                                                        contactInfo.AppendChild(firstName)
                                                         Dim lastName As XmlElement = doc.CreateElement("LastName")
-                                                        login.AppendChild(lastName)
+                                                        contactInfo.AppendChild(lastName)
 
                                                         ' The element set depends on culture. en-US writes
                                                         ' Address1, Address2 and State; every other culture
@@ -401,42 +401,42 @@ Partial Public Class PrepareRequestForQuote
 
                                                                 Dim address1 As XmlElement = doc.CreateElement("Address1")
                                                                 address1.InnerText = txtAddress1_USA.Text
-                                                                login.AppendChild(address1)
+                                                                contactInfo.AppendChild(address1)
 
                                                                 Dim address2 As XmlElement = doc.CreateElement("Address2")
                                                                 address2.InnerText = txtAddress2_USA.Text
-                                                                login.AppendChild(address2)
+                                                                contactInfo.AppendChild(address2)
 
                                                                 Dim city As XmlElement = doc.CreateElement("City")
                                                                 city.InnerText = txtCity_USA.Text
-                                                                login.AppendChild(city)
+                                                                contactInfo.AppendChild(city)
 
                                                                 Dim state As XmlElement = doc.CreateElement("State")
                                                                 ' An empty State element is written when no state is
                                                                 ' selected, so the element is always present in the
                                                                 ' en-US shape.
                                                                 If Not cboState_USA.SelectedItem Is Nothing Then state.InnerText = cboState_USA.SelectedItem.ToString Else state.InnerText = "" ' can happen when Zip Code is derived from City Name.
-                                                                login.AppendChild(state)
+                                                                contactInfo.AppendChild(state)
 
                                                                 Dim zipPostalCode As XmlElement = doc.CreateElement("ZipPostalCode")
                                                                 zipPostalCode.InnerText = txtZipPostalCode_USA.Text
-                                                                login.AppendChild(zipPostalCode)
+                                                                contactInfo.AppendChild(zipPostalCode)
 
                                                                 Dim companyName As XmlElement = doc.CreateElement("CompanyName")
                                                                 companyName.InnerText = txtCompanyName_USA.Text
-                                                                login.AppendChild(companyName)
+                                                                contactInfo.AppendChild(companyName)
 
                                                                 Dim Country As XmlElement = doc.CreateElement("Country")
                                                                 If Not cboCountry_USA.SelectedItem Is Nothing Then Country.InnerText = cboCountry_USA.SelectedItem.ToString Else Country.InnerText = ""
-                                                                login.AppendChild(Country)
+                                                                contactInfo.AppendChild(Country)
 
                                                                 Dim telephoneAreaCode As XmlElement = doc.CreateElement("TelephoneAreaCode")
                                                                 telephoneAreaCode.InnerText = txtTelephoneAreaCode_USA.Text
-                                                                login.AppendChild(telephoneAreaCode)
+                                                                contactInfo.AppendChild(telephoneAreaCode)
 
                                                                 Dim telephoneNumber As XmlElement = doc.CreateElement("TelephoneNumber")
                                                                 telephoneNumber.InnerText = txtTelephoneNumber_USA.Text
-                                                                login.AppendChild(telephoneNumber)
+                                                                contactInfo.AppendChild(telephoneNumber)
 
 
                                                             Case Else
@@ -446,33 +446,33 @@ Partial Public Class PrepareRequestForQuote
 
                                                                 Dim streetAddress As XmlElement = doc.CreateElement("StreetAddress")
                                                                 streetAddress.InnerText = txtStreetAddress_Germany.Text
-                                                                login.AppendChild(streetAddress)
+                                                                contactInfo.AppendChild(streetAddress)
 
                                                                 Dim city As XmlElement = doc.CreateElement("City")
                                                                 city.InnerText = txtCity_Germany.Text
-                                                                login.AppendChild(city)
+                                                                contactInfo.AppendChild(city)
 
                                                                 Dim zipPostalCode As XmlElement = doc.CreateElement("ZipPostalCode")
                                                                 zipPostalCode.InnerText = txtZipPostalCode_Germany.Text
-                                                                login.AppendChild(zipPostalCode)
+                                                                contactInfo.AppendChild(zipPostalCode)
 
                                                                 Dim companyName As XmlElement = doc.CreateElement("CompanyName")
                                                                 companyName.InnerText = txtCompanyName_Germany.Text
-                                                                login.AppendChild(companyName)
+                                                                contactInfo.AppendChild(companyName)
 
 
                                                                 Dim Country As XmlElement = doc.CreateElement("Country")
                                                                 If Not cboCountry_Germany.SelectedItem Is Nothing Then Country.InnerText = cboCountry_Germany.SelectedItem.ToString Else Country.InnerText = ""
-                                                                login.AppendChild(Country)
+                                                                contactInfo.AppendChild(Country)
 
 
                                                                 Dim telephoneAreaCode As XmlElement = doc.CreateElement("TelephoneAreaCode")
                                                                 telephoneAreaCode.InnerText = txtTelephoneAreaCode_Germany.Text
-                                                                login.AppendChild(telephoneAreaCode)
+                                                                contactInfo.AppendChild(telephoneAreaCode)
 
                                                                 Dim telephoneNumber As XmlElement = doc.CreateElement("TelephoneNumber")
                                                                 telephoneNumber.InnerText = txtTelephoneNumber_Germany.Text
-                                                                login.AppendChild(telephoneNumber)
+                                                                contactInfo.AppendChild(telephoneNumber)
 
                                                         End Select
                                                     End If
