@@ -425,7 +425,7 @@ BypassRetrieveVendorInfo:
 
 
         'Create a vendor string to hold vendor name ID
-        Dim strVendor As FavoriteVendor = New FavoriteVendor
+        Dim vdrVendor As FavoriteVendor = New FavoriteVendor
 
         Try
             cnnSQL.Open()
@@ -447,11 +447,11 @@ BypassRetrieveVendorInfo:
             While drSQL.Read
                 'GET the VENDOR NAME
                 intFieldName = drSQL.GetOrdinal("Name")
-                If intFieldName <> -1 Then strVendor.CompanyName = drSQL.GetString(intFieldName)
+                If intFieldName <> -1 Then vdrVendor.CompanyName = drSQL.GetString(intFieldName)
 
                 'GET the VENDOR ID
                 intFieldID = drSQL.GetOrdinal("ID")
-                If intFieldID <> -1 Then strVendor.ID = drSQL.GetInt32(intFieldID).ToString
+                If intFieldID <> -1 Then vdrVendor.ID = drSQL.GetInt32(intFieldID).ToString
 
                 'GET the VENDOR COMPANY LOGO
                 intFieldLogo = drSQL.GetOrdinal("Logo")
@@ -459,47 +459,47 @@ BypassRetrieveVendorInfo:
                     Try
                         abytLogo = CType(drSQL(intFieldLogo), Byte())
                         Dim ms As New MemoryStream(abytLogo)
-                        strVendor.CompanyLogo = Bitmap.FromStream(ms)
+                        vdrVendor.CompanyLogo = Bitmap.FromStream(ms)
                     Catch ex As Exception
                         'There was no logo in the database for this vendor 
                         'so supply one for this vendor.
-                        strVendor.CompanyLogo = New Bitmap(Me.GetType(), "NotSet.png")
+                        vdrVendor.CompanyLogo = New Bitmap(Me.GetType(), "NotSet.png")
                     End Try
                 End If
 
                 intFieldIsElite = drSQL.GetOrdinal("IsElite")
-                If intFieldIsElite <> -1 Then strVendor.IsElite = drSQL.GetBoolean(intFieldIsElite)
+                If intFieldIsElite <> -1 Then vdrVendor.IsElite = drSQL.GetBoolean(intFieldIsElite)
 
                 intFieldIsClassic = drSQL.GetOrdinal("IsClassic")
-                If intFieldIsClassic <> -1 Then strVendor.IsClassic = drSQL.GetBoolean(intFieldIsClassic)
+                If intFieldIsClassic <> -1 Then vdrVendor.IsClassic = drSQL.GetBoolean(intFieldIsClassic)
 
                 intFieldQuoteContact = drSQL.GetOrdinal("QuoteContact")
                 If intFieldQuoteContact <> -1 Then
                     Try
-                        strVendor.ContactName = drSQL.GetString(intFieldQuoteContact)
+                        vdrVendor.ContactName = drSQL.GetString(intFieldQuoteContact)
                     Catch ex As Exception
-                        strVendor.ContactName = "NULL"
+                        vdrVendor.ContactName = "NULL"
                     End Try
                 End If
                 intFieldQuoteEmailAddress = drSQL.GetOrdinal("QuoteEmailAddress")
                 If intFieldQuoteEmailAddress <> -1 Then
                     Try
-                        strVendor.QuoteEmailAddress = drSQL.GetString(intFieldQuoteEmailAddress)
+                        vdrVendor.QuoteEmailAddress = drSQL.GetString(intFieldQuoteEmailAddress)
                     Catch ex As Exception
-                        strVendor.QuoteEmailAddress = "NULL"
+                        vdrVendor.QuoteEmailAddress = "NULL"
                     End Try
                 End If
 
-                strVendor.CompanyDescription = strVendor.CompanyName + " Company description will appear here."
+                vdrVendor.CompanyDescription = vdrVendor.CompanyName + " Company description will appear here."
 
-                If strVendor.IsElite = True Then cstrctFavoriteVendors_Elite.Add(strVendor)
-                If strVendor.IsClassic = True Then cstrctFavoriteVendors_Classic.Add(strVendor)
+                If vdrVendor.IsElite = True Then cstrctFavoriteVendors_Elite.Add(vdrVendor)
+                If vdrVendor.IsClassic = True Then cstrctFavoriteVendors_Classic.Add(vdrVendor)
             End While
 
             drSQL.Close()
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message + ControlChars.NewLine + ControlChars.NewLine + strVendor.CompanyName)
+            MessageBox.Show(ex.Message + ControlChars.NewLine + ControlChars.NewLine + vdrVendor.CompanyName)
 
         Finally
             If cnnSQL IsNot Nothing Then cnnSQL.Close()
