@@ -96,7 +96,7 @@ Public Class EditMyFavoritePCBManufacturers
         AddHandler pboxMyFavoritePCBManufacturer_1.Click, AddressOf pboxPBOX_Click
         AddHandler pboxMyFavoritePCBManufacturer_2.Click, AddressOf pboxPBOX_Click
 
-        AddHandler pboxMyFavoritePCBManufacturer_0.Validating, AddressOf pboxPBOX_Validated
+        AddHandler pboxMyFavoritePCBManufacturer_0.Validating, AddressOf pboxPBOX_Validating
 
 
     End Sub
@@ -332,7 +332,7 @@ Public Class EditMyFavoritePCBManufacturers
 
     End Sub
 
-    Private Sub pboxPBOX_Validated(ByVal sender As Object, ByVal ea As System.EventArgs)
+    Private Sub pboxPBOX_Validating(ByVal sender As Object, ByVal ea As System.EventArgs)
         'PURPOSE: Validate something
         'INPUT  : NA
         'RETURN : NA
@@ -350,7 +350,7 @@ Public Class EditMyFavoritePCBManufacturers
     '|   PUBLIC METHODS:                                                        |
     '+--------------------------------------------------------------------------+
 
-    Private Sub SelectMyFavoritePCBManufacturers_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EditMyFavoritePCBManufacturers_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'PURPOSE: Expand SUB-FTP vendors
         'INPUT  : NA
         'RETURN : NA
