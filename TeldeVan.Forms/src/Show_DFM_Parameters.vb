@@ -529,7 +529,7 @@ Public Class Show_DFM_Parameters
         Me.Close()
     End Sub
 
-    Private Sub Setup_DFM_Parameters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Show_DFM_Parameters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         blnFormLoaded = False
         ' The handler must be attached before UpdateDFMParameters runs. Setting SelectedIndex = 0
         ' there is what first fills the trace width and spacing labels.

@@ -375,7 +375,7 @@ Public Class Welcome_Beta
 
 #Region " Event Handlers "
 
-    Private Sub Welcome_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub Welcome_Beta_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         ' Handlers are attached only here, so properties set before Load raise no events to the
         ' host. The Stop After selection is reapplied here as well.
         AddEventHandlers()
