@@ -196,11 +196,11 @@ Public Class Summary_DFM_Results
                 ' The branch is only reached with a real parent node.
                 If xmlNode_Parent IsNot xmlDocument.DocumentElement Then
                     If xmlNode_Parent.HasChildNodes = True Then
-                        ' Despite its name, True means skip. Rules are collected only while the
+                        ' Rules are collected only while the
                         ' most recent rule-set Name equals DFMRulesTitle. The flag starts False
                         ' and is not reset per rule set, so a DFMRule that appears before any Name
                         ' is collected.
-                        Dim bolDisplayRuleSet As Boolean = False
+                        Dim bolSkipRuleSet As Boolean = False
                         For Each xmlNode_RuleSet As Xml.XmlNode In xmlNode_Parent.ChildNodes
                             If xmlNode_RuleSet.Name = "DFMRuleSet" Then
                                 'Display each Child Node of this RuleSet
@@ -210,13 +210,13 @@ Public Class Summary_DFM_Results
                                         Select Case xml_ChildNode.Name
                                             Case "Name"
                                                 If xml_ChildNode.InnerText <> DFMRulesTitle Then
-                                                    bolDisplayRuleSet = True
+                                                    bolSkipRuleSet = True
                                                 Else
-                                                    bolDisplayRuleSet = False
+                                                    bolSkipRuleSet = False
                                                     lblDFMRulesTitle.Text = xml_ChildNode.InnerText & " DFM Rule Set"
                                                 End If
                                             Case "DFMRule"
-                                                If bolDisplayRuleSet = False Then
+                                                If bolSkipRuleSet = False Then
                                                     If xml_ChildNode.HasChildNodes = True Then
                                                         For Each xmlNode_Temp As Xml.XmlNode In xml_ChildNode.ChildNodes
                                                             Select Case xmlNode_Temp.Name
