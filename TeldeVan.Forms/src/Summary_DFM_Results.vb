@@ -233,20 +233,20 @@ Public Class Summary_DFM_Results
                                                                     ParentNode.Text = strDFMRule_Name
                                                                     Select Case xmlNode_Temp.InnerText
                                                                         Case "OK"
-                                                                            ParentNode.ImageIndex = 0
-                                                                            ParentNode.SelectedImageIndex = 0
+                                                                            ParentNode.ImageIndex = DFM_Item.Check_OK
+                                                                            ParentNode.SelectedImageIndex = DFM_Item.Check_OK
                                                                             cstrDFMRules_OK.Add(ParentNode)
                                                                         Case "Warning"
-                                                                            ParentNode.ImageIndex = 2
-                                                                            ParentNode.SelectedImageIndex = 2
+                                                                            ParentNode.ImageIndex = DFM_Item.Warning
+                                                                            ParentNode.SelectedImageIndex = DFM_Item.Warning
                                                                             ' This counts rules, not quantities. Two Error rules
                                                                             ' with ErrorQty 5 and 3 give a total of 2 here, but
                                                                             ' 8 in the EZPCBQuote branch.
                                                                             intTotalWarnings += 1
                                                                             cstrDFMRules_Warnings.Add(ParentNode)
                                                                         Case "Error"
-                                                                            ParentNode.ImageIndex = 3
-                                                                            ParentNode.SelectedImageIndex = 3
+                                                                            ParentNode.ImageIndex = DFM_Item.Cross_Error
+                                                                            ParentNode.SelectedImageIndex = DFM_Item.Cross_Error
                                                                             intTotalErrors += 1
                                                                             cstrDFMRules_Errors.Add(ParentNode)
                                                                     End Select
@@ -297,27 +297,27 @@ Public Class Summary_DFM_Results
                                     ParentNode.Text = strName
                                     Select Case strStatus
                                         Case "OK"
-                                            ParentNode.ImageIndex = 0
-                                            ParentNode.SelectedImageIndex = 0
+                                            ParentNode.ImageIndex = DFM_Item.Check_OK
+                                            ParentNode.SelectedImageIndex = DFM_Item.Check_OK
                                             cstrDFMRules_OK.Add(ParentNode)
                                         Case "Question"
-                                            ParentNode.ImageIndex = 1
-                                            ParentNode.SelectedImageIndex = 1
+                                            ParentNode.ImageIndex = DFM_Item.Question
+                                            ParentNode.SelectedImageIndex = DFM_Item.Question
                                             ' A Question status ends the whole load. Rules already
                                             ' added stay in the collections, later rules are
                                             ' skipped, and the total labels are not updated.
                                             MessageBox.Show("Please Contact TeldeVan Technical Support", "Fatal Error Encountered", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                             Exit Sub
                                         Case "Warning"
-                                            ParentNode.ImageIndex = 2
-                                            ParentNode.SelectedImageIndex = 2
+                                            ParentNode.ImageIndex = DFM_Item.Warning
+                                            ParentNode.SelectedImageIndex = DFM_Item.Warning
                                             cstrDFMRules_Warnings.Add(ParentNode)
                                             ' CInt throws on an empty or non-numeric quantity, and
                                             ' nothing here catches it.
                                             intTotalWarnings += CInt(strWarningQty)
                                         Case "Error"
-                                            ParentNode.ImageIndex = 3
-                                            ParentNode.SelectedImageIndex = 3
+                                            ParentNode.ImageIndex = DFM_Item.Cross_Error
+                                            ParentNode.SelectedImageIndex = DFM_Item.Cross_Error
                                             cstrDFMRules_Errors.Add(ParentNode)
                                             intTotalErrors += CInt(strErrorQty)
                                     End Select
