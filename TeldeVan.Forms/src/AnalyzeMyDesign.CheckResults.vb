@@ -13,8 +13,8 @@ Partial Public Class AnalyzeMyDesign
 		For Each tvDFMRuleSetNode As TreeNode In tvDFM.Nodes
 			' Icon 1 is the reset state. Clearing old 3s and 2s keeps failures or warnings from an
 			' earlier check out of the searches below.
-			tvDFMRuleSetNode.ImageIndex = 1
-			tvDFMRuleSetNode.SelectedImageIndex = 1
+			tvDFMRuleSetNode.ImageIndex = DFM_Item.Question
+			tvDFMRuleSetNode.SelectedImageIndex = DFM_Item.Question
 		Next
 
 		' Set Filename
@@ -59,7 +59,7 @@ Partial Public Class AnalyzeMyDesign
 
 			' Icon 3 marks a failure. Failures are searched before warnings, so a failure wins
 			' even after an earlier warning.
-			If tvDFMRuleSetNode.ImageIndex = 3 Then
+			If tvDFMRuleSetNode.ImageIndex = DFM_Item.Cross_Error Then
 
 				tvDFM.SelectedNode = tvDFMRuleSetNode
 
@@ -77,7 +77,7 @@ Partial Public Class AnalyzeMyDesign
 		' Find First Warning
 		For Each tvDFMRuleSetNode As TreeNode In tvDFM.Nodes
 
-			If tvDFMRuleSetNode.ImageIndex = 2 Then
+			If tvDFMRuleSetNode.ImageIndex = DFM_Item.Warning Then
 
 				tvDFM.SelectedNode = tvDFMRuleSetNode
 

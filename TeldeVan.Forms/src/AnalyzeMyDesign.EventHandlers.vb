@@ -29,7 +29,7 @@ Partial Public Class AnalyzeMyDesign
             SetTreeViewNodeColors()
             Me.btnRunSelectedDFMRule.Enabled = False
             Select Case tvDFM.SelectedNode.SelectedImageIndex
-                Case 2, 3
+                Case DFM_Item.Warning, DFM_Item.Cross_Error
                     If strDFMRuleSetNameToCheck = m_SelectedDFMRuleSetName Then
                         Me.btnRunSelectedDFMRule.Enabled = True
                     End If
@@ -40,7 +40,7 @@ Partial Public Class AnalyzeMyDesign
             SetTreeViewNodeColors()
             Me.btnRunSelectedDFMRule.Enabled = False
             Select Case tvDFM.SelectedNode.SelectedImageIndex
-                Case 2, 3
+                Case DFM_Item.Warning, DFM_Item.Cross_Error
                     If strDFMRuleSetNameToCheck = m_SelectedDFMRuleSetName Then
                         Me.btnRunSelectedDFMRule.Enabled = True
                     End If
@@ -61,8 +61,8 @@ Partial Public Class AnalyzeMyDesign
                         ' Only the last node is given image 18, which marks the end of the
                         ' collection pass. Image 19 marks the end of the calculation pass.
                         If tvDFM.SelectedNode.NextNode Is Nothing Then
-                            tvDFM.SelectedNode.ImageIndex = 18
-                            tvDFM.SelectedNode.SelectedImageIndex = 18
+                            tvDFM.SelectedNode.ImageIndex = DFM_Item.Analyze
+                            tvDFM.SelectedNode.SelectedImageIndex = DFM_Item.Analyze
                         End If
                     Else
                         ' A failed collection that is not an abort leaves the node as it is, and
@@ -75,8 +75,8 @@ Partial Public Class AnalyzeMyDesign
                 Case "Calculate DFM Results"
                     CalculateDFMResult(Me.tvDFM.SelectedNode.Name)
                     If tvDFM.SelectedNode.NextNode Is Nothing Then
-                        tvDFM.SelectedNode.ImageIndex = 19
-                        tvDFM.SelectedNode.SelectedImageIndex = 19
+                        tvDFM.SelectedNode.ImageIndex = DFM_Item.Calculate
+                        tvDFM.SelectedNode.SelectedImageIndex = DFM_Item.Calculate
                     End If
                 Case "Check DFM Results"
                     ' EvaluateResults returns the image index itself, so its return values must
@@ -86,7 +86,7 @@ Partial Public Class AnalyzeMyDesign
                     tvDFM.SelectedNode.SelectedImageIndex = intStatus
                     Me.btnRunSelectedDFMRule.Enabled = False
                     Select Case tvDFM.SelectedNode.SelectedImageIndex
-                        Case 2, 3
+                        Case DFM_Item.Warning, DFM_Item.Cross_Error
                             If strDFMRuleSetNameToCheck = m_SelectedDFMRuleSetName Then
                                 Me.btnRunSelectedDFMRule.Enabled = True
                             End If
@@ -115,12 +115,12 @@ Partial Public Class AnalyzeMyDesign
         lblWarningCount.Text = "TBD"
         lblErrorCount.Text = "TBD"
         For Each tnInspection As TreeNode In tvDFM.Nodes
-            tnInspection.ImageIndex = 1
-            tnInspection.SelectedImageIndex = 1
+            tnInspection.ImageIndex = DFM_Item.Question
+            tnInspection.SelectedImageIndex = DFM_Item.Question
         Next
-        lblStatus0.ImageIndex = 1
-        lblStatus1.ImageIndex = 1
-        lblStatus2.ImageIndex = 1
+        lblStatus0.ImageIndex = DFM_Item.Question
+        lblStatus1.ImageIndex = DFM_Item.Question
+        lblStatus2.ImageIndex = DFM_Item.Question
         chkShow0.Checked = False
         chkShow1.Checked = False
         chkShow2.Checked = False

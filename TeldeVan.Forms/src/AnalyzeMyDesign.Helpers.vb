@@ -71,11 +71,11 @@ Partial Public Class AnalyzeMyDesign
         intErrorQty = 0
         For Each xml_TreeNode As TreeNode In tvDFM.Nodes
             Select Case xml_TreeNode.ImageIndex
-                Case 0
+                Case DFM_Item.Check_OK
                     intOKQty += 1
-                Case 2
+                Case DFM_Item.Warning
                     intWarningQty += 1
-                Case 3
+                Case DFM_Item.Cross_Error
                     intErrorQty += 1
             End Select
         Next
@@ -193,11 +193,11 @@ Partial Public Class AnalyzeMyDesign
             xml_DFMRule.AppendChild(xml_DFMRuleName)
             Dim xml_Status As XmlElement = Doc.CreateElement("Status")
             Select Case xml_TreeNode.ImageIndex
-                Case 0
+                Case DFM_Item.Check_OK
                     xml_Status.InnerText = "OK"
-                Case 2
+                Case DFM_Item.Warning
                     xml_Status.InnerText = "Warning"
-                Case 3
+                Case DFM_Item.Cross_Error
                     xml_Status.InnerText = "Error"
                 Case Else
                     MessageBox.Show("Additional cases need to be handled in AnalyzeMyDesign; " & _

@@ -475,8 +475,8 @@ Partial Public Class AnalyzeMyDesign
             tn.Text = Me.strNext
             ' The same image index for the normal and selected states keeps the icon unchanged on
             ' selection.
-            tn.ImageIndex = 1
-            tn.SelectedImageIndex = 1
+            tn.ImageIndex = DFM_Item.Question
+            tn.SelectedImageIndex = DFM_Item.Question
             tvDFM.Nodes.Add(tn)
         Next
     End Sub

@@ -477,12 +477,12 @@ Partial Public Class AnalyzeMyDesign
             Case "Collect DFM Info"
                 ' Both image indexes are set so the icon stays the same whether or not the node is
                 ' selected. Any other value of strDFMState leaves the icon as it is.
-                tvDFM.SelectedNode.ImageIndex = 18
-                tvDFM.SelectedNode.SelectedImageIndex = 18
+                tvDFM.SelectedNode.ImageIndex = DFM_Item.Analyze
+                tvDFM.SelectedNode.SelectedImageIndex = DFM_Item.Analyze
 
             Case "Calculate DFM Results"
-                tvDFM.SelectedNode.ImageIndex = 19
-                tvDFM.SelectedNode.SelectedImageIndex = 19
+                tvDFM.SelectedNode.ImageIndex = DFM_Item.Calculate
+                tvDFM.SelectedNode.SelectedImageIndex = DFM_Item.Calculate
 
         End Select
 
