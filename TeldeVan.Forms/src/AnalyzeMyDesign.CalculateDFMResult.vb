@@ -2829,12 +2829,12 @@ Partial Public Class AnalyzeMyDesign
                         If xml_ChildNode.HasChildNodes Then
                             If xml_ChildNode.Name = "DFMValues" Then
                                 If xml_ChildNode.HasChildNodes Then
-                                    For Each xml_Something As Xml.XmlNode In xml_ChildNode.ChildNodes
-                                        If xml_Something.HasChildNodes Then
-                                            For Each xml_SomeThingElse As Xml.XmlNode In xml_Something.ChildNodes
-                                                Select Case xml_SomeThingElse.Name
+                                    For Each xml_Item As Xml.XmlNode In xml_ChildNode.ChildNodes
+                                        If xml_Item.HasChildNodes Then
+                                            For Each xml_SubItem As Xml.XmlNode In xml_Item.ChildNodes
+                                                Select Case xml_SubItem.Name
                                                     Case "LayerName"
-                                                        strRoutLayerName = xml_SomeThingElse.InnerText
+                                                        strRoutLayerName = xml_SubItem.InnerText
                                                         Select Case strRoutLayerName
                                                             Case "PlatedInternalRouts"
                                                                 If blnMarginRtErrorPRL Then
@@ -2856,8 +2856,8 @@ Partial Public Class AnalyzeMyDesign
                                                         End Select
                                                         Continue For
                                                 End Select
-                                                If xml_SomeThingElse.InnerText.Substring(0, 1) = "-" Then
-                                                    cstrStatusMessageLines.Add(xml_SomeThingElse.Name & " = " & xml_SomeThingElse.InnerText)
+                                                If xml_SubItem.InnerText.Substring(0, 1) = "-" Then
+                                                    cstrStatusMessageLines.Add(xml_SubItem.Name & " = " & xml_SubItem.InnerText)
                                                 End If
                                             Next
                                         End If
