@@ -69,8 +69,8 @@ Partial Public Class AnalyzeMyDesign
         intOKQty = 0
         intWarningQty = 0
         intErrorQty = 0
-        For Each xml_TreeNode As TreeNode In tvDFM.Nodes
-            Select Case xml_TreeNode.ImageIndex
+        For Each tvDFMRuleSetNode As TreeNode In tvDFM.Nodes
+            Select Case tvDFMRuleSetNode.ImageIndex
                 Case DFM_Item.Check_OK
                     intOKQty += 1
                 Case DFM_Item.Warning
@@ -186,13 +186,13 @@ Partial Public Class AnalyzeMyDesign
         Dim xml_RuleSetName As XmlElement = Doc.CreateElement("Name")
         xml_RuleSetName.InnerText = strDFMRuleSetName
         xml_DFMRuleSet.AppendChild(xml_RuleSetName)
-        For Each xml_TreeNode As TreeNode In tvDFM.Nodes
+        For Each tvDFMRuleSetNode As TreeNode In tvDFM.Nodes
             Dim xml_DFMRule As XmlElement = Doc.CreateElement("DFMRule")
             Dim xml_DFMRuleName As XmlElement = Doc.CreateElement("Name")
-            xml_DFMRuleName.InnerText = xml_TreeNode.Name
+            xml_DFMRuleName.InnerText = tvDFMRuleSetNode.Name
             xml_DFMRule.AppendChild(xml_DFMRuleName)
             Dim xml_Status As XmlElement = Doc.CreateElement("Status")
-            Select Case xml_TreeNode.ImageIndex
+            Select Case tvDFMRuleSetNode.ImageIndex
                 Case DFM_Item.Check_OK
                     xml_Status.InnerText = "OK"
                 Case DFM_Item.Warning
