@@ -123,18 +123,18 @@ Public Class CYSALIX_Request_Quote
     ''' Case shows an alert and does nothing else.
     ''' </summary>
     Public Overrides Sub ProcessDFMResults(ByVal Status As String, ByVal DoDFM_EventArgument As String, ByVal strReturnedFromVMEZQ As String)
-        Dim inventedmethodname As String = ""
+        Dim strProcessWhat As String = ""
 
         ' Only the first comma-separated token picks the Case, trimmed. For example, "GetUserID,
         ' x" selects "GetUserID".
         If DoDFM_EventArgument.IndexOf(","c) <> -1 Then
-            Dim saveinvented = DoDFM_EventArgument.Split(","c)
-            inventedmethodname = saveinvented(0).Trim
+            Dim strEventArguments = DoDFM_EventArgument.Split(","c)
+            strProcessWhat = strEventArguments(0).Trim
         Else
-            inventedmethodname = DoDFM_EventArgument
+            strProcessWhat = DoDFM_EventArgument
         End If
 
-        Select Case inventedmethodname
+        Select Case strProcessWhat
             Case "GetUserID"
                 If cstrDFMResults.Count <> 0 Then cstrDFMResults.Clear()
                 cstrDFMResults = ReadDFMResultsFile(strReturnedFromVMEZQ)
