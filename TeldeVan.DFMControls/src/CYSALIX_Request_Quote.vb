@@ -374,9 +374,9 @@ Public Class CYSALIX_Request_Quote
                                 End If
                             Case "LowestCost"
                                 If myChildCriteriaNode.HasChildNodes = True Then myChildCriteriaNode.RemoveAll()
-                                Dim xml_TSRequirement_LC = XMLReportFile.GetXMLNode(XMLDocDFMSettings, "DFMRules, Minimum_Spacing, " & myChildCriteriaNode.Name)
-                                If xml_TSRequirement_LC IsNot XMLDocDFMSettings.DocumentElement Then
-                                    myChildCriteriaNode.InnerXml = xml_TSRequirement_LC.InnerXml
+                                Dim xml_MSRequirement_LC = XMLReportFile.GetXMLNode(XMLDocDFMSettings, "DFMRules, Minimum_Spacing, " & myChildCriteriaNode.Name)
+                                If xml_MSRequirement_LC IsNot XMLDocDFMSettings.DocumentElement Then
+                                    myChildCriteriaNode.InnerXml = xml_MSRequirement_LC.InnerXml
                                 Else
                                     MessageBox.Show("Could not retrieve the xml_MSRequirement_LC node." & ControlChars.CrLf & ControlChars.CrLf & "This is a fatal error.  Please contact TeldeVan Technical Support.", "Node Not Found", MessageBoxButtons.OK, MessageBoxIcon.Error)
                                     Exit Sub
