@@ -56,7 +56,7 @@ Public Class LOCM_Request_Quote
         RequestQuote()
     End Sub
 
-    Private Sub PPST_Request_Quote_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub LOCM_Request_Quote_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 

@@ -359,7 +359,7 @@ Public Class LOST_Identify_Layers
     End Sub
 
 
-    Private Sub SCQT_Identify_Board_Layers_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LOST_Identify_Layers_Load(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
     Public Overrides Sub LoadDFMControlFromFormReport(ByVal tnSelectedChildText As String)

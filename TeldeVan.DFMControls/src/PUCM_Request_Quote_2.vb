@@ -92,7 +92,7 @@ Public Class PUCM_Request_Quote_2
 
     End Sub
 
-    Private Sub PUCM_Request_Quote_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PUCM_Request_Quote_2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     ''' <summary>

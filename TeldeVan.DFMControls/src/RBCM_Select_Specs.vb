@@ -143,7 +143,7 @@ Public Class RBCM_Select_Specs
 
 #Region " Public Methods "
 
-  Private Sub PUCM_Select_Specs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+  Private Sub RBCM_Select_Specs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
   End Sub
 
   Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)

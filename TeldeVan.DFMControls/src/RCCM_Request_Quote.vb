@@ -42,7 +42,7 @@ Public Class RCCM_Request_Quote
         RequestQuote()
     End Sub
 
-    Private Sub PPST_Request_Quote_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub RCCM_Request_Quote_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
     End Sub
 

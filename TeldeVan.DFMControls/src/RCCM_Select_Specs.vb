@@ -51,7 +51,7 @@ Public Class RCCM_Select_Specs
 
     '===============================================================================
     '**** Class Subs ****
-    Private Sub CYSALIX_Select_Specs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RCCM_Select_Specs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
 
