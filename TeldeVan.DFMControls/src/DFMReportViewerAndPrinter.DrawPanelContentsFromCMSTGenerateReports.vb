@@ -631,7 +631,7 @@ Partial Public Class DFMReportViewerAndPrinter
                             BitmapOriginalHeight = imgImage.Height
                             '            '  ----- Scale image to fit in the box
                             ScaleFactor = CType(ScaledWidth, Double) / CType(BitmapOriginalWidth, Double)
-                            BitmapNewPixelHeight = CInt(CType(ScaleFactor, Double) * CType(BitmapOriginalHeight, Double))
+                            BitmapNewPixelHeight = CInt(ScaleFactor * CType(BitmapOriginalHeight, Double))
                             If BitmapNewPixelHeight > BitmapNewWidth Then
                                 BitmapNewWidth = BitmapNewPixelHeight
                             End If

@@ -292,8 +292,8 @@ Partial Public Class GALBEVIK_Review_Results
             ' Part 0 is the name and part 1 the status, both trimmed of the space left after the
             ' comma.
             astrNextParts = strNext.Split(CType(",", Char))
-            strRuleName = CStr(astrNextParts(0)).Trim
-            strRuleStatus = CStr(astrNextParts(1)).Trim
+            strRuleName = astrNextParts(0).Trim
+            strRuleStatus = astrNextParts(1).Trim
 
             ' Status must match exactly, case included; any other value shows the alert and the
             ' rule goes into no list.

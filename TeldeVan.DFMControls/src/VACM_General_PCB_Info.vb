@@ -59,7 +59,7 @@ Public Class VACM_General_PCB_Info
                                 cboSelectBoardThickness.Items.Add("0,8 mm")
                                 cboSelectBoardThickness.Items.Add("1,6 mm")
                                 If cboSelectBoardThickness.Items.IndexOf(strBoardThickness) <> -1 Then
-                                    cboSelectBoardThickness.SelectedItem = CStr(strBoardThickness)
+                                    cboSelectBoardThickness.SelectedItem = strBoardThickness
                                 Else
                                     ' This selection fires the handler again for the thickness
                                     ' combo, and that call is what updates m_BoardThickness.
@@ -83,7 +83,7 @@ Public Class VACM_General_PCB_Info
                                 cboSelectBoardThickness.Items.Add("1,6 mm")
                                 cboSelectBoardThickness.Items.Add("2,0 mm")
                                 If cboSelectBoardThickness.Items.IndexOf(strBoardThickness) <> -1 Then
-                                    cboSelectBoardThickness.SelectedItem = CStr(strBoardThickness)
+                                    cboSelectBoardThickness.SelectedItem = strBoardThickness
                                 Else
                                     cboSelectBoardThickness.SelectedIndex = 0
                                 End If
@@ -240,21 +240,21 @@ Public Class VACM_General_PCB_Info
                     Case "BoardThickness"
                         If child.InnerText <> "" Then strSavedBoardThickness = child.InnerText
                     Case "CopperWeight"
-                        If child.InnerText <> "" Then cboSelectCopperWeight.SelectedItem = CStr(child.InnerText)
+                        If child.InnerText <> "" Then cboSelectCopperWeight.SelectedItem = child.InnerText
                     Case "NumberOfBoardLayers"
                         ' Only the label is updated here; intNumberOfBoardLayers keeps the value
                         ' parsed from the spec.
                         If child.InnerText <> "" Then lblNumberOfBoardLayers.Text = child.InnerText
                     Case "SurfaceFinish"
-                        If child.InnerText <> "" Then cboSelectSurfaceFinish.SelectedItem = CStr(child.InnerText)
+                        If child.InnerText <> "" Then cboSelectSurfaceFinish.SelectedItem = child.InnerText
                     Case "SilkScreenColorTop"
-                        If child.InnerText <> "" Then cboSilkScreenColorTop.SelectedItem = CStr(child.InnerText)
+                        If child.InnerText <> "" Then cboSilkScreenColorTop.SelectedItem = child.InnerText
                     Case "SilkScreenColorBottom"
-                        If child.InnerText <> "" Then cboSilkScreenColorBottom.SelectedItem = CStr(child.InnerText)
+                        If child.InnerText <> "" Then cboSilkScreenColorBottom.SelectedItem = child.InnerText
                     Case "SolderMaskTop"
-                        If child.InnerText <> "" Then cboSolderMaskTop.SelectedItem = CStr(child.InnerText)
+                        If child.InnerText <> "" Then cboSolderMaskTop.SelectedItem = child.InnerText
                     Case "SolderMaskBottom"
-                        If child.InnerText <> "" Then cboSolderMaskBottom.SelectedItem = CStr(child.InnerText)
+                        If child.InnerText <> "" Then cboSolderMaskBottom.SelectedItem = child.InnerText
                     Case Else
                         ' Any unrecognised element in the saved node raises this message once per
                         ' element.
