@@ -380,20 +380,20 @@ Public Class PRIROVEX_General_PCB_Info
                 Me.cboSelectSurfaceFinish.Items.Add(SurfaceFinishes(Me.intLoop))
             Next
         End If
-        Dim strLC As String
-        Dim strII As Integer
+        Dim strSpec As String
+        Dim intLocation As Integer
         Dim E As Exception
 
         'Number Of Board Layers is the same as the number of copper layers
         'Get the number of board layers from the spec due to potential/definite mismatch between
         'the number of layers and number of layers specified in the quote spec
-        strLC = GetSelectedSpec
+        strSpec = GetSelectedSpec
         ' The layer count is the text before the first "L": "1LayerCopperOnTop" gives "1", "4L..."
         ' gives 4. If "L" is the first character the text is empty and CInt fails into the Catch,
         ' leaving intNumberOfBoardLayers unchanged.
-        strII = strLC.IndexOf("L"c)
-        If strII <> -1 Then
-            Me.lblNumberOfBoardLayers.Text = strLC.Substring(0, strII)
+        intLocation = strSpec.IndexOf("L"c)
+        If intLocation <> -1 Then
+            Me.lblNumberOfBoardLayers.Text = strSpec.Substring(0, intLocation)
             Try
                 intNumberOfBoardLayers = CInt(Me.lblNumberOfBoardLayers.Text)
             Catch E
@@ -434,7 +434,7 @@ Public Class PRIROVEX_General_PCB_Info
 
 
                 'Copper Layers Rules for Silk Screen and Solder Mask
-                Select Case strLC
+                Select Case strSpec
                     Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         ' Index 1 is the first entry from SolderMaskProcesses, because "None" sits
                         ' at index 0.
@@ -491,7 +491,7 @@ Public Class PRIROVEX_General_PCB_Info
                 End If
 
                 'Copper Layers Rules for Silk Screen and Solder Mask
-                Select Case strLC
+                Select Case strSpec
                     Case "1LayerCopperOnTopWithoutMask", "1LayerCopperOnTopWithMask"
                         Me.cboSolderMaskTop.SelectedIndex = 1
                         Me.cboSolderMaskTop.Enabled = False
