@@ -616,12 +616,12 @@ Public Class ACCM_Select_Specs
                         ' exits after it.
                         Case "NumberOfBoardLayers"
                             ' Set global member variable
-                            Dim intPosLeadingSpace As Integer = m_SelectedSpec.IndexOf("L"c)
+                            Dim intPositionOfL As Integer = m_SelectedSpec.IndexOf("L"c)
                             strNewText = ""
 
-                            If intPosLeadingSpace <> -1 Then
+                            If intPositionOfL <> -1 Then
 
-                                strNewText = m_SelectedSpec.Substring(0, intPosLeadingSpace)
+                                strNewText = m_SelectedSpec.Substring(0, intPositionOfL)
 
 
                                 ' If the conversion throws, intNumberOfBoardLayers keeps its

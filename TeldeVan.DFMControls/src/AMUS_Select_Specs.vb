@@ -442,10 +442,10 @@ Public Class AMUS_Select_Specs
                             ' The layer count is the text before the first "L". For example,
                             ' "4LayerWithMask" gives "4", and "12 Layer" gives "12 ", which CInt
                             ' reads as 12.
-                            Dim intBlue As Integer = m_SelectedSpec.IndexOf("L"c)
+                            Dim intIndexOfL As Integer = m_SelectedSpec.IndexOf("L"c)
                             Dim strNumLayers As String = ""
-                            If intBlue <> -1 Then
-                                strNumLayers = m_SelectedSpec.Substring(0, intBlue)
+                            If intIndexOfL <> -1 Then
+                                strNumLayers = m_SelectedSpec.Substring(0, intIndexOfL)
                                 Try
                                     ' If parsing fails, intNumberOfBoardLayers keeps its previous
                                     ' value, and that value is still written below.

@@ -374,7 +374,7 @@ Public Class MFGD_General_PCB_Info
     ''' and locks for the rule set and board spec.
     ''' </summary>
     Private Sub PopulateControls()
-        Dim lastIndex As Integer
+        Dim intIndexOfL As Integer
 
         Dim strSpec As String
 
@@ -446,11 +446,11 @@ Public Class MFGD_General_PCB_Info
         ' The characters before the first "L" are the layer count, so "1LayerCopperOnTop" gives
         ' "1". A spec starting with "L" gives "", CInt throws, and intNumberOfBoardLayers keeps
         ' its earlier value.
-        lastIndex = strSpec.IndexOf("L"c)
+        intIndexOfL = strSpec.IndexOf("L"c)
 
-        If lastIndex <> -1 Then
+        If intIndexOfL <> -1 Then
 
-            lblNumberOfBoardLayers.Text = strSpec.Substring(0, lastIndex)
+            lblNumberOfBoardLayers.Text = strSpec.Substring(0, intIndexOfL)
             Try
                 intNumberOfBoardLayers = CInt(lblNumberOfBoardLayers.Text)
             Catch ex As Exception

@@ -364,16 +364,16 @@ PostLoad:
         End If
 
         'Set number of board layers
-        Dim intThisLength As Integer
+        Dim intIndexOfL As Integer
         strSelectedSpec = GetSelectedSpec()
 
 
         ' The layer count is the text before the first "L" of the spec name. For example,
         ' "1LayerCopperOnTop" gives "1". If "L" comes first, the empty text fails CInt and only
         ' the message is shown, leaving intNumberOfBoardLayers unchanged.
-        intThisLength = strSelectedSpec.IndexOf("L"c)
-        If intThisLength <> -1 Then
-            lblNumberOfBoardLayers.Text = strSelectedSpec.Substring(0, intThisLength)
+        intIndexOfL = strSelectedSpec.IndexOf("L"c)
+        If intIndexOfL <> -1 Then
+            lblNumberOfBoardLayers.Text = strSelectedSpec.Substring(0, intIndexOfL)
             Try
                 intNumberOfBoardLayers = CInt(lblNumberOfBoardLayers.Text)
 
