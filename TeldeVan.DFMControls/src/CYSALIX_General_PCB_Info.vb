@@ -657,17 +657,17 @@ Public Class CYSALIX_General_PCB_Info
     ''' </summary>
     Public Overrides Sub ProcessDFMResults(ByVal Status As String, ByVal DoDFM_EventArgument As String, ByVal strReturnedFromVMEZQ As String)
 
-        Dim controlToAnnotate As String = ""
+        Dim strProcessWhat As String = ""
 
         If DoDFM_EventArgument.IndexOf(","c) <> -1 Then
             Dim delim(0) As Char
             delim(0) = ","c
 
             Dim strArgs() As String = DoDFM_EventArgument.Split(delim)
-            controlToAnnotate = strArgs(0).Trim
+            strProcessWhat = strArgs(0).Trim
 
         Else
-            controlToAnnotate = DoDFM_EventArgument
+            strProcessWhat = DoDFM_EventArgument
         End If
 
     End Sub

@@ -431,14 +431,14 @@ Public Class DRANERIO_General_PCB_Info
     End Sub
 
     Overrides Sub ProcessDFMResults(ByVal Status As String, ByVal DoDFM_EventArgument As String, ByVal strReturnedFromVMEZQ As String)
-        Dim strProcessStartLine As String = ""
+        Dim strProcessWhat As String = ""
         If DoDFM_EventArgument.IndexOf(","c) <> -1 Then
             Dim strTempArray() As String = DoDFM_EventArgument.Split(","c)
             ' Only the text before the first comma is kept, trimmed, e.g. "Start , x" gives
             ' "Start".
-            strProcessStartLine = strTempArray(0).Trim
+            strProcessWhat = strTempArray(0).Trim
         Else
-            strProcessStartLine = DoDFM_EventArgument
+            strProcessWhat = DoDFM_EventArgument
         End If
     End Sub
 

@@ -551,13 +551,13 @@ Public Class LOCM_General_PCB_Info
     Public Overrides Sub ProcessDFMResults(ByVal Status As String, _
                                            ByVal DoDFM_EventArgument As String, ByVal strReturnedFromVMEZQ As String)
 
-        Dim strRuleName As String = ""
+        Dim strProcessWhat As String = ""
 
         If DoDFM_EventArgument.IndexOf(","c) <> -1 Then
             Dim sa() As String = DoDFM_EventArgument.Split(","c)
-            strRuleName = sa(0).Trim
+            strProcessWhat = sa(0).Trim
         Else
-            strRuleName = DoDFM_EventArgument
+            strProcessWhat = DoDFM_EventArgument
         End If
 
     End Sub

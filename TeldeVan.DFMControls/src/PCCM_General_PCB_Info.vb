@@ -488,16 +488,16 @@ Public Class PCCM_General_PCB_Info
 
     Public Overrides Sub ProcessDFMResults(ByVal Status As String, ByVal DoDFM_EventArgument As String, ByVal strReturnedFromVMEZQ As String)
 
-        Dim strButtonPressed, strOldValue As String
-        strButtonPressed = ""
+        Dim strProcessWhat, strOldValue As String
+        strProcessWhat = ""
         ' The first comma-separated token, trimmed, is taken as the button name; without a comma
         ' the whole argument is used.
         If DoDFM_EventArgument.IndexOf(","c) <> -1 Then
             Dim strItemArray() As String
             strItemArray = DoDFM_EventArgument.Split(","c)
-            strButtonPressed = strItemArray(0).Trim
+            strProcessWhat = strItemArray(0).Trim
         Else
-            strButtonPressed = DoDFM_EventArgument
+            strProcessWhat = DoDFM_EventArgument
         End If
     End Sub
 

@@ -533,16 +533,16 @@ Public Class PLCM_General_PCB_Info
 #Region "Process Results"
 
     Public Overrides Sub ProcessDFMResults(ByVal Status As String, ByVal DoDFM_EventArgument As String, ByVal strReturnedFromVMEZQ As String)
-        Dim strAddText As String = ""
+        Dim strProcessWhat As String = ""
 
         ' The first comma-separated field is trimmed; for example, "Done , 3" gives "Done".
         ' Without a comma, the argument is taken as is.
         If DoDFM_EventArgument.IndexOf(","c) <> -1 Then
             Dim strArguments As String()
             strArguments = DoDFM_EventArgument.Split(","c)
-            strAddText = strArguments(0).Trim
+            strProcessWhat = strArguments(0).Trim
         Else
-            strAddText = DoDFM_EventArgument
+            strProcessWhat = DoDFM_EventArgument
         End If
 
     End Sub

@@ -514,8 +514,8 @@ PostLoad:
         Dim strEventName As String = ""
         If DoDFM_EventArgument.IndexOf(","c) <> -1 Then
             ' Only the text before the first comma is taken as the event name, trimmed.
-            Dim arrVB6String() As String = DoDFM_EventArgument.Split(","c)
-            strEventName = arrVB6String(0).Trim
+            Dim strEventArguments() As String = DoDFM_EventArgument.Split(","c)
+            strEventName = strEventArguments(0).Trim
         Else
             strEventName = DoDFM_EventArgument
         End If

@@ -504,8 +504,8 @@ Public Class SOLTAVIK_General_PCB_Info
         ' argument is used.
         If DoDFM_EventArgument.IndexOf(","c) <> -1 Then
             ' Parse the DFMCategoryStepName from the rest
-            Dim strarrStuff() As String = DoDFM_EventArgument.Split(","c)
-            strDFMCategoryStepName = strarrStuff(0).Trim
+            Dim strEventArguments() As String = DoDFM_EventArgument.Split(","c)
+            strDFMCategoryStepName = strEventArguments(0).Trim
         Else
             strDFMCategoryStepName = DoDFM_EventArgument
         End If

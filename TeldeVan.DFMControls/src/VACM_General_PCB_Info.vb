@@ -510,14 +510,14 @@ Public Class VACM_General_PCB_Info
                              ByVal DoDFM_EventArgument As String, _
                              ByVal strReturnedFromVMEZQ As String)
         'Use DoDFM() passed in.
-        Dim strBoardNumber As String = ""
+        Dim strProcessWhat As String = ""
         ' The board number is the text before the first comma, trimmed. Example: "12 ,A" gives
         ' "12". Without a comma the whole argument is used.
         If DoDFM_EventArgument.IndexOf(","c) <> -1 Then
             Dim strArray() As String = DoDFM_EventArgument.Split(","c)
-            strBoardNumber = strArray(0).Trim()
+            strProcessWhat = strArray(0).Trim()
         Else
-            strBoardNumber = DoDFM_EventArgument
+            strProcessWhat = DoDFM_EventArgument
 
         End If
     End Sub
