@@ -32,9 +32,9 @@ Public Class PCCM_General_PCB_Info
         If blnDontRespond = True Then Return
         Dim cbo As ComboBox
         cbo = CType(sender, ComboBox)
-        Dim strMethodName As String = cbo.Name
+        Dim strControlName As String = cbo.Name
 
-        Select Case strMethodName
+        Select Case strControlName
             Case "cboSelectBoardThickness"
                 m_BoardThickness = cbo.SelectedItem.ToString
                 Select Case Me.RuleSetName
