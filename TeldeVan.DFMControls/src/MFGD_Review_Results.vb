@@ -175,14 +175,14 @@ Public Class MFGD_Review_Results
 
         Dim nodeStatus_DFMRules As Xml.XmlNode = XMLReportFile.GetXMLNode(doc, "DFMRules, Run_DFM_Review")
         For Each level1 As Xml.XmlNode In nodeStatus_DFMRules.ChildNodes
-            For Each leve12 As Xml.XmlNode In level1.ChildNodes
-                Select Case leve12.Name
+            For Each level2 As Xml.XmlNode In level1.ChildNodes
+                Select Case level2.Name
                     Case "Name"
-                        strDFMRuleNameAndStatus = leve12.InnerText
+                        strDFMRuleNameAndStatus = level2.InnerText
                     Case "Status"
                         ' The Status is appended to whatever Name was read last, so within each
                         ' rule node the Name element must come before the Status element.
-                        strDFMRuleNameAndStatus += ", " + leve12.InnerText
+                        strDFMRuleNameAndStatus += ", " + level2.InnerText
                         cstrDFMRuleNameAndStatus.Add(strDFMRuleNameAndStatus)
                 End Select
             Next

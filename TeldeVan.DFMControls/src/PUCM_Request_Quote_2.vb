@@ -1006,9 +1006,9 @@ Public Class PUCM_Request_Quote_2
 
         Try
 
-            Dim strUnlimitedFolder As String = IO.Path.GetDirectoryName(EZPCBQuoteFileName)
+            Dim strBinFileName As String = IO.Path.GetDirectoryName(EZPCBQuoteFileName)
             ' Example: a job file C:\Jobs\MainBoard with job number 12345 gives C:\Jobs\12345.ezj.
-            strUnlimitedFolder = strUnlimitedFolder & "\" & MyWebJobData.JobNumber.ToString & ".ezj"
+            strBinFileName = strBinFileName & "\" & MyWebJobData.JobNumber.ToString & ".ezj"
 
             Dim strUploadMessage As String = ""
             ' The non-board-shop category always uploads. Board shop customers move the file into
@@ -1023,7 +1023,7 @@ Public Class PUCM_Request_Quote_2
                     MyFileTransferForm.Top = 200
 
                     Dim xfer As New WebFileTransfer(MyFileTransferForm, True)
-                    xfer.UploadFile(strUnlimitedFolder, "")
+                    xfer.UploadFile(strBinFileName, "")
 
                     strUploadMessage = "Job details successfully submitted to TeldeVan."
 
@@ -1066,7 +1066,7 @@ Public Class PUCM_Request_Quote_2
                     Try
                         ' File.Move fails when a file for this job number is already in the
                         ' folder. The Catch shows the message and the job file stays where it was.
-                        IO.File.Move(strUnlimitedFolder, DirectToFloor_LockedFilesDirectoryName & "\" & MyWebJobData.JobNumber.ToString & ".ezj")
+                        IO.File.Move(strBinFileName, DirectToFloor_LockedFilesDirectoryName & "\" & MyWebJobData.JobNumber.ToString & ".ezj")
                         MessageBox.Show("Job successfully moved to ""DirectToFloor"" LockedFiles directory." & vbNewLine & _
                                         vbNewLine & _
                                         "You can unlock the job using the ""DirectToFloor"" program.", _
@@ -1085,7 +1085,7 @@ Public Class PUCM_Request_Quote_2
                     MyFileTransferForm.Top = 200
 
                     Dim MyFileTransfer As New WebFileTransfer(MyFileTransferForm, True)
-                    MyFileTransfer.UploadFile(strUnlimitedFolder, "")
+                    MyFileTransfer.UploadFile(strBinFileName, "")
                     strUploadMessage = "Job details successfully submitted to TeldeVan." & vbNewLine & _
                                        vbNewLine & _
                                        "You can retrieve and unlock the job files using ""DirectToFloor""."

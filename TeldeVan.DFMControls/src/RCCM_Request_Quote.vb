@@ -190,8 +190,8 @@ Public Class RCCM_Request_Quote
         Dim xmlDecl As XmlDeclaration = xmlQuoteParameters.CreateXmlDeclaration("1.0", "UTF-8", "yes")
         xmlQuoteParameters.AppendChild(xmlDecl)
 
-        Dim xmlBEB As XmlElement
-        xmlBEB = xmlQuoteParameters.CreateElement("QuoteParameters")
+        Dim xmlRoot As XmlElement
+        xmlRoot = xmlQuoteParameters.CreateElement("QuoteParameters")
 
         ' Cleared so that running the step again does not add each name twice.
         If cstrQuoteParameters.Count <> 0 Then
@@ -226,10 +226,10 @@ Public Class RCCM_Request_Quote
                 xmlNext.AppendChild(xmlChild)
             Next
 
-            xmlBEB.AppendChild(xmlNext)
+            xmlRoot.AppendChild(xmlNext)
         Next
 
-        xmlQuoteParameters.AppendChild(xmlBEB)
+        xmlQuoteParameters.AppendChild(xmlRoot)
 
         'Save the quote parameters file
         SetEZPCBQuoteProperty("SaveXMZFile", strQuoteParametersFileName & "|" & xmlQuoteParameters.InnerXml)
