@@ -25,7 +25,7 @@ Public Class EZPCBQuote_SQLConnectionManager
     ''' Built the same way as the other connections to the quote server, with
     ''' DatabaseNameToConnectTo as the catalog.
     ''' </summary>
-    Public ReadOnly Property MySQLConnection() As String
+    Public ReadOnly Property MySQLConnectionString() As String
         Get
             Dim builder As New SqlClient.SqlConnectionStringBuilder
             builder.DataSource = "sql.quotes.example"

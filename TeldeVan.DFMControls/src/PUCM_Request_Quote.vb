@@ -60,7 +60,7 @@ Public Class PUCM_Request_Quote
                 Dim clsMySQLConnectionManager As New EZPCBQuote_SQLConnectionManager()
                 ' Identify the database to connect to.
                 clsMySQLConnectionManager.DatabaseNameToConnectTo = "database"
-                Dim MySqlConnection As String = clsMySQLConnectionManager.MySQLConnection
+                Dim MySqlConnectionString As String = clsMySQLConnectionManager.MySQLConnectionString
 
                 Me.RequestQuote()
         End Select
