@@ -1336,17 +1336,17 @@ Partial Class DFMReportViewerAndPrinter
                         End If
 
                         'Now Draw the Data
-                        Dim strMinRoutICN As String = ""
                         Dim strMinMTW As String = ""
+                        Dim strMinMS As String = ""
                         For Each strMTW_Data As String In lstMTW_Label_Text
                             ' Split on "|", then Trim removes the spaces written around the
                             ' separator. Example: "Top | 0.1" gives "Top" and "0.1".
                             Dim strTemp As String() = strMTW_Data.Split("|")
                             strLayerName = strTemp(0).Trim
-                            ' strMinRoutICN holds the MTW value and strMinMTW the MS value of the
+                            ' strMinMTW holds the MTW value and strMinMS the MS value of the
                             ' current layer. They feed the " MTW=" and " MS=" labels below.
-                            strMinRoutICN = strTemp(1).Trim
-                            strMinMTW = ""
+                            strMinMTW = strTemp(1).Trim
+                            strMinMS = ""
 
                             For Each strMS_Data As String In lstMS_Label_Text
                                 Dim strTemp2 As String() = strMS_Data.Split("|")
@@ -1354,9 +1354,9 @@ Partial Class DFMReportViewerAndPrinter
                                 ' MS is matched to MTW by the trimmed layer name. Both labels are
                                 ' drawn at the first match that has non-empty MS text. A layer
                                 ' with an MTW entry but no MS entry gets no labels at all.
-                                If strTemp2(0).Trim = strLayerName Then strMinMTW = strTemp2(1).Trim
+                                If strTemp2(0).Trim = strLayerName Then strMinMS = strTemp2(1).Trim
 
-                                If strMinMTW <> "" Then
+                                If strMinMS <> "" Then
                                     'Find the layer copper label of the above found LayerName
                                     For Each lblLayerSummaryControl As Control In pnlContents.Controls
                                         If lblLayerSummaryControl.GetType.Name = "Label" Then
@@ -1372,7 +1372,7 @@ Partial Class DFMReportViewerAndPrinter
                                     'Now Draw the Data
                                     Dim lblMTW As New Label
                                     lblMTW.TextAlign = ContentAlignment.MiddleLeft
-                                    lblMTW.Text = " MTW=" & strMinRoutICN
+                                    lblMTW.Text = " MTW=" & strMinMTW
                                     lblMTW.Left = lblLayerSummary.Left + lblLayerSummary.Width + 2
                                     lblMTW.Width = intLayerDetailsLabelWidth
                                     lblMTW.Top = lblLayerSummary.Top
@@ -1382,7 +1382,7 @@ Partial Class DFMReportViewerAndPrinter
 
                                     Dim lblMS As New Label
                                     lblMS.TextAlign = ContentAlignment.MiddleLeft
-                                    lblMS.Text = " MS=" & strMinMTW
+                                    lblMS.Text = " MS=" & strMinMS
                                     lblMS.Left = lblMTW.Left + lblMTW.Width
                                     lblMS.Width = intLayerDetailsLabelWidth
                                     lblMS.Top = lblLayerSummary.Top
