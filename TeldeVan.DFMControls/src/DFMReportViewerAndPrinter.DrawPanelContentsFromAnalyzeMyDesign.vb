@@ -528,13 +528,13 @@ Partial Class DFMReportViewerAndPrinter
                         Dim intMaxPictureBoxesPerRow As Integer = 4
                         Dim intContentsWidth As Integer = pnlContents.Width - intContentsLeft   'Hold the width of the contents panel
                         Dim intContentsHeight As Integer = pnlContents.Height  'Hold the height of the contents panel
-                        Dim strJunk As String = "" 'Holds path and path file
+                        Dim strBitmapFileFullPath As String = "" 'Holds path and path file
                         Dim intMaxHeight As Integer = 0
                         Dim intWidth As Integer = 0
                         Dim intHeight As Integer = 0
                         Dim decRatio As Double = 0
                         Dim intCurrentPicBoxIndex As Integer = 0
-                        Dim intMaxfilesInOneRow As Integer = -1
+                        Dim intCurrentRow As Integer = -1
                         Dim intMaxRows As Integer = 0
 
                         'Find the maximum number of pictureboxes for in a row
@@ -557,13 +557,13 @@ Partial Class DFMReportViewerAndPrinter
                         ' scaled to that width, and the tallest scaled height becomes the height
                         ' of every box.
                         For intFileIndex = 0 To BitmapFileNames.Count - 1
-                            strJunk = BitmapFileNames.Item(intFileIndex)
+                            strBitmapFileFullPath = BitmapFileNames.Item(intFileIndex)
                             ' This FileStream constructor asks for read and write access, so each
                             ' bitmap file must be writable as well as readable. A path that does
                             ' not exist throws FileNotFoundException, which this method does not
                             ' catch.
                             Dim fsImage As System.IO.FileStream = _
-                                New System.IO.FileStream(strJunk, System.IO.FileMode.Open) 'Dim a FileStream object
+                                New System.IO.FileStream(strBitmapFileFullPath, System.IO.FileMode.Open) 'Dim a FileStream object
 
                             imgImage = System.Drawing.Image.FromStream(fsImage) 'Copy the stream into imgImage
                             fsImage.Close()
@@ -585,11 +585,11 @@ Partial Class DFMReportViewerAndPrinter
                         For intFileIndex = 0 To BitmapFileNames.Count - 1
                             ' The second pass opens every file again to build the boxes, so the
                             ' files must still be readable at this point.
-                            strJunk = BitmapFileNames.Item(intFileIndex) 'Load the GS Bitmap file path and name
+                            strBitmapFileFullPath = BitmapFileNames.Item(intFileIndex) 'Load the GS Bitmap file path and name
 
                             'Now copy the Bitmap into the PictureBox
                             Dim fsImage As System.IO.FileStream = _
-                                New System.IO.FileStream(strJunk, System.IO.FileMode.Open) 'This is a FileStream object, defined in System.IO namespace
+                                New System.IO.FileStream(strBitmapFileFullPath, System.IO.FileMode.Open) 'This is a FileStream object, defined in System.IO namespace
 
                             imgImage = System.Drawing.Image.FromStream(fsImage) 'Copy the stream into imgImage
                             fsImage.Close()
@@ -604,15 +604,15 @@ Partial Class DFMReportViewerAndPrinter
                             pbImage.SizeMode = PictureBoxSizeMode.Zoom
                             pbImage.BorderStyle = BorderStyle.None
 
-                            ' intMaxfilesInOneRow holds the index of the row being filled. Its
+                            ' intCurrentRow holds the index of the row being filled. Its
                             ' start value of -1 makes the first file open row 0. Example with two
                             ' per row: files 0, 1 and 2 go to row 0 column 0, row 0 column 1 and
                             ' row 1 column 0.
                             Dim intRow As Integer = intFileIndex \ intMaxPictureBoxesPerRow
-                            If intRow > intMaxfilesInOneRow Then
+                            If intRow > intCurrentRow Then
                                 'This is a new row so reset picture box index.
                                 intCurrentPicBoxIndex = 0
-                                intMaxfilesInOneRow = intRow
+                                intCurrentRow = intRow
                             Else
                                 'Still on the same row.
                                 intCurrentPicBoxIndex = intCurrentPicBoxIndex + 1
@@ -621,7 +621,7 @@ Partial Class DFMReportViewerAndPrinter
                             Dim lblBitmapName As Label = New Label
                             ' The caption is the file name without folder or extension, so
                             ' "Top.bmp" shows as "Top".
-                            lblBitmapName.Text = System.IO.Path.GetFileNameWithoutExtension(strJunk)
+                            lblBitmapName.Text = System.IO.Path.GetFileNameWithoutExtension(strBitmapFileFullPath)
                             lblBitmapName.TextAlign = ContentAlignment.MiddleCenter
                             lblBitmapName.BackColor = Color.Black
                             lblBitmapName.ForeColor = Color.White
@@ -633,7 +633,7 @@ Partial Class DFMReportViewerAndPrinter
                             ' Each row takes the box height, the caption height and 10 pixels,
                             ' below a 5 pixel top margin. Example: intMaxHeight 237 and
                             ' intLabelHeight 20 put row 1 at 267 + 5 = 272.
-                            lblBitmapName.Top = intMaxfilesInOneRow * (intMaxHeight + intLabelHeight + 10) + 5
+                            lblBitmapName.Top = intCurrentRow * (intMaxHeight + intLabelHeight + 10) + 5
                             lblBitmapName.Parent = pnlContents
 
                             ' set the location of the picturebox on the contents panel.
@@ -644,7 +644,7 @@ Partial Class DFMReportViewerAndPrinter
 
                         ' Example: three bitmaps, two per row, give two rows, so 2 * (237 + 20 +
                         ' 10) = 534.
-                        pnlContents.Height = (intMaxfilesInOneRow + 1) * (intMaxHeight + intLabelHeight + 10)
+                        pnlContents.Height = (intCurrentRow + 1) * (intMaxHeight + intLabelHeight + 10)
 
                     End If
 
