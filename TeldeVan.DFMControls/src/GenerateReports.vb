@@ -377,29 +377,29 @@ Public Class GenerateReports
     ''' the loop.
     ''' </summary>
     Friend Function GetDrillRoutSpecs() As Collection(Of String)
-        Dim [cstr] As New Collection(Of String)
+        Dim cstrDrillRoutSpecs As New Collection(Of String)
         Dim n As XmlNode = XMLReportFile.GetXMLNode(Doc, "DFMRules, Select_Specs")
         If Not n Is Doc.DocumentElement Then
             If n.HasChildNodes Then
-                For Each direferencetoC As XmlNode In n.ChildNodes
-                    Select Case direferencetoC.Name
+                For Each xmlChildNode As XmlNode In n.ChildNodes
+                    Select Case xmlChildNode.Name
                         ' SelectedSpec is expected and is listed only to keep it out of the alert.
                         Case Is = "SelectedSpec" 'Ignore
-                        Case Is = "ContainsPlatedThroughHoles" : [cstr].Add("ContainsPlatedThroughHoles = " & direferencetoC.InnerText)
-                        Case Is = "ContainsNonPlatedThroughHoles" : [cstr].Add("ContainsNonPlatedThroughHoles = " & direferencetoC.InnerText)
-                        Case Is = "ContainsPlatedInternalRouts" : [cstr].Add("ContainsPlatedInternalRouts = " & direferencetoC.InnerText)
-                        Case Is = "ContainsNonPlatedInternalRouts" : [cstr].Add("ContainsNonPlatedInternalRouts = " & direferencetoC.InnerText)
+                        Case Is = "ContainsPlatedThroughHoles" : cstrDrillRoutSpecs.Add("ContainsPlatedThroughHoles = " & xmlChildNode.InnerText)
+                        Case Is = "ContainsNonPlatedThroughHoles" : cstrDrillRoutSpecs.Add("ContainsNonPlatedThroughHoles = " & xmlChildNode.InnerText)
+                        Case Is = "ContainsPlatedInternalRouts" : cstrDrillRoutSpecs.Add("ContainsPlatedInternalRouts = " & xmlChildNode.InnerText)
+                        Case Is = "ContainsNonPlatedInternalRouts" : cstrDrillRoutSpecs.Add("ContainsNonPlatedInternalRouts = " & xmlChildNode.InnerText)
                         Case Else
                             MessageBox.Show("Additional cases need to be handled in GenerateReports; GetDrillRoutSpecs;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                     End Select
                 Next
             Else
-                [cstr].Add("Error") : Return [cstr]
+                cstrDrillRoutSpecs.Add("Error") : Return cstrDrillRoutSpecs
             End If
         Else
-            [cstr].Add("Error") : Return [cstr]
+            cstrDrillRoutSpecs.Add("Error") : Return cstrDrillRoutSpecs
         End If
-        Return [cstr]
+        Return cstrDrillRoutSpecs
     End Function
     ''' <summary>
     ''' Writes TempDirectory\XMLParameters.xml as a QuoteParameters root with ten empty sections and
@@ -955,8 +955,8 @@ Public Class GenerateReports
     Private Sub ViewDFMReportFile()
         '   Get a collection of the bitmap file names, which are being
         '   used by the View DFM Report Form.
-        Dim [cstr] As New Collection(Of String)
-        [cstr] = GetBitmapFileNames()
+        Dim cstrBitmapFileNames As New Collection(Of String)
+        cstrBitmapFileNames = GetBitmapFileNames()
         WF_DFMResults("", "RestoreEZPCBQuote") 'Return EZPCBQuote to its original state.
         Dim frmDFMReportViewerAndPrinter As New DFMReportViewerAndPrinter
         frmDFMReportViewerAndPrinter.TempDirectory = Me.TempDirectory
@@ -965,7 +965,7 @@ Public Class GenerateReports
         frmDFMReportViewerAndPrinter.DFMRuleSetCultureName = DFMRuleSetCultureName
         frmDFMReportViewerAndPrinter.XMZFormName = Me.m_strXMLFormName
         frmDFMReportViewerAndPrinter.XMLString = Me.m_XMLString
-        frmDFMReportViewerAndPrinter.BitmapFileNames = [cstr]
+        frmDFMReportViewerAndPrinter.BitmapFileNames = cstrBitmapFileNames
         frmDFMReportViewerAndPrinter.ContainsPlatedThroughHoles = Me.blnContainsPlatedThroughHoles
         frmDFMReportViewerAndPrinter.ContainsNonPlatedThroughHoles = Me.blnContainsNonPlatedThroughHoles
         frmDFMReportViewerAndPrinter.ContainsNonPlatedInternalRouts = Me.blnContainsNonPlatedInternalRouts
