@@ -362,7 +362,7 @@ Public Class LOST_Identify_Layers
     Private Sub LOST_Identify_Layers_Load(ByVal sender As Object, ByVal e As System.EventArgs)
     End Sub
 
-    Public Overrides Sub LoadDFMControlFromFormReport(ByVal tnSelectedChildText As String)
+    Public Overrides Sub LoadDFMControlFromFormReport(ByVal strControlText As String)
 
         ' Handlers are attached once. A second attach would run every handler twice per click.
         If Not blnMeLoadedAlready Then
