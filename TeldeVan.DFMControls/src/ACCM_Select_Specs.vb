@@ -381,10 +381,9 @@ Public Class ACCM_Select_Specs
 
         ' RuleSetName decides which options are visible. Only the visibility changes, so a hidden
         ' control keeps its Checked state.
-        Dim strRulesetName As String = RuleSetName
 
         ' Show correct group for the selected service type
-        Select Case strRulesetName
+        Select Case RuleSetName
             Case "Standard"
 
                 ' only show 1, 2, 4, 6, and 8 layer, i.e. sans 10 layer option and sans advanced layer count

@@ -294,10 +294,9 @@ Public Class AMUS_Select_Specs
         SetEZPCBQuoteProperty("FloatButtonStatus", "Disabled")
     End Sub
     Private Sub PopulateControls()
-        Dim str As String = RuleSetName
         ' Only these three rule set names change the controls. Any other name leaves every option
         ' as designed. "Advanced" hides nothing and leaves the without-mask group enabled.
-        Select Case str
+        Select Case RuleSetName
             Case "Standard"
                 Me.grpPCBWithoutMask.Enabled = False
                 Me.opt8LayerWithMask.Visible = False

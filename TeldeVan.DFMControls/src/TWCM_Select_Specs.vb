@@ -311,11 +311,10 @@ Public Class TWCM_Select_Specs
         '            AS REQUIRED BY THE RULE SET                                              ------
         '--------------------------------------------------------------------------------------------
 
-        Dim strMFG As String = RuleSetName
         '-------------------------------------------------------------------------------------
         'For the standard spec; only show a few groups of controls; disable some others
         '-------------------------------------------------------------------------------------
-        Select Case strMFG
+        Select Case RuleSetName
             ' Standard disables the whole "without mask" box and hides 8 and 10 layer and both
             ' internal rout options.
             Case "Standard"
