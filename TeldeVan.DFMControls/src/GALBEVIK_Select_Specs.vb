@@ -84,8 +84,7 @@ Public Class GALBEVIK_Select_Specs
                     m_ContainsNonPlatedInternalRouts = False
                 End If
             Case Else
-                Dim myMessage As String = "Additional cases need to be handled in LOST_Select_Specs; chkCheckBox_CheckedChanged;"
-                MessageBox.Show(myMessage, "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; chkCheckBox_CheckedChanged;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
     End Sub
 
@@ -186,8 +185,7 @@ Public Class GALBEVIK_Select_Specs
                                 Case "10LayerWithMask"
                                     opt10LayerWithMask.Checked = True
                                 Case Else
-                                    Dim myMessage As String = "Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;"
-                                    MessageBox.Show(myMessage, "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End Select
                         Case "ContainsPlatedThroughHoles"
                             strValue = curChildNode.InnerText
@@ -202,8 +200,7 @@ Public Class GALBEVIK_Select_Specs
                                     m_ContainsPlatedThroughHoles = False
                                     chkPlatedThroughHoles.Checked = False
                                 Case Else
-                                    Dim myMessage As String = "Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;"
-                                    MessageBox.Show(myMessage, "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End Select
                         Case "ContainsNonPlatedThroughHoles"
                             strValue = curChildNode.InnerText
@@ -215,8 +212,7 @@ Public Class GALBEVIK_Select_Specs
                                     m_ContainsNonPlatedThroughHoles = False
                                     chkNonPlatedThroughHoles.Checked = False
                                 Case Else
-                                    Dim myMessage As String = "Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;"
-                                    MessageBox.Show(myMessage, "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End Select
                         Case "ContainsPlatedInternalRouts"
                             strValue = curChildNode.InnerText
@@ -228,8 +224,7 @@ Public Class GALBEVIK_Select_Specs
                                     m_ContainsPlatedInternalRouts = False
                                     chkPlatedInternalRouts.Checked = False
                                 Case Else
-                                    Dim myMessage As String = "Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;"
-                                    MessageBox.Show(myMessage, "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End Select
                         Case "ContainsNonPlatedInternalRouts"
                             strValue = curChildNode.InnerText
@@ -241,8 +236,7 @@ Public Class GALBEVIK_Select_Specs
                                     m_ContainsNonPlatedInternalRouts = False
                                     chkNonPlatedInternalRouts.Checked = False
                                 Case Else
-                                    Dim myMessage As String = "Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;"
-                                    MessageBox.Show(myMessage, "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                    MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; LoadDFMControlFromFormReport;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             End Select
                     End Select
 
@@ -278,8 +272,7 @@ Public Class GALBEVIK_Select_Specs
                 chkPlatedInternalRouts.Visible = True
             Case "BralaRel"
             Case Else
-                Dim myMessage As String = "Additional cases need to be handled in LOST_Select_Specs; PopulateControls;"
-                MessageBox.Show(myMessage, "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Additional cases need to be handled in LOST_Select_Specs; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
     End Sub
 
