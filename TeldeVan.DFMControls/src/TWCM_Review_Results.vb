@@ -32,10 +32,9 @@ Public Class TWCM_Review_Results
 
         Select Case btn.Name
             Case "btnOK"
-                ' This holds the result of the last PerformCheck. Before any check it is "" and
-                ' matches no case, so strWhatToDoNext keeps the radio button choice.
-                Dim DFMResults As String = strWorstCaseStatus
-                Select Case DFMResults
+                ' strWorstCaseStatus holds the result of the last PerformCheck. Before any check it
+                ' is "" and matches no case, so strWhatToDoNext keeps the radio button choice.
+                Select Case strWorstCaseStatus
                     ' For OK and Warning, strWhatToDoNext keeps whatever option the user selected.
                     Case "OK", "Warning"
           'If DFM is OK, allow user to continue on to report; noting that there might be "Warnings"
