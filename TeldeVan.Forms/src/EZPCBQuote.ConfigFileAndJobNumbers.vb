@@ -450,7 +450,7 @@ Partial Public Class EZPCBQuote
         Dim strJobNumber As String = ""
 
         Dim cnGetNewJobNumber As New SqlConnection
-        cnGetNewJobNumber = GetSmartDFMConnectionString()
+        cnGetNewJobNumber = GetSmartDFMConnection()
 
         Dim sdrGetNewJobNumber As SqlDataReader
         Dim cmdAddQuoteParametersToServer As New SqlCommand
@@ -544,7 +544,7 @@ Partial Public Class EZPCBQuote
         Dim strFunctionReturnValue As String = "OK"
 
         Dim cnStoreHashCodeOnServer As New SqlConnection
-        cnStoreHashCodeOnServer = GetSmartDFMConnectionString()
+        cnStoreHashCodeOnServer = GetSmartDFMConnection()
 
         Dim cmdStoreHashCodeOnServer As New SqlCommand
         cmdStoreHashCodeOnServer.CommandText = "UPDATE dbo.NewJobs SET JobHashCode=@JobHashCode"
@@ -588,7 +588,7 @@ Partial Public Class EZPCBQuote
         strEncryptedQuoteParameters = Convert.ToBase64String(abytQuoteParameters)
 
         Dim cnStoreQuoteParametersOnServer As New SqlConnection
-        cnStoreQuoteParametersOnServer = GetSmartDFMConnectionString()
+        cnStoreQuoteParametersOnServer = GetSmartDFMConnection()
 
         Dim cmdStoreQuoteParametersOnServer As New SqlCommand
         cmdStoreQuoteParametersOnServer.CommandText = "UPDATE dbo.NewJobs SET QuoteParameters=@QuoteParameters"

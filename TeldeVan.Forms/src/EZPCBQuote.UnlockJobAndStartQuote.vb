@@ -269,7 +269,7 @@ Partial Public Class EZPCBQuote
             strFusedJobNumber = ""
 
             Dim sqlCNN As New SqlClient.SqlConnection
-            sqlCNN = GetSmartDFMConnectionString()
+            sqlCNN = GetSmartDFMConnection()
             Dim sqlCMD As New SqlClient.SqlCommand
             sqlCMD.Connection = sqlCNN
             sqlCMD.CommandText = "SELECT [JobNumber], [JobHashCode] FROM dbo.NewJobs"
@@ -408,7 +408,7 @@ Partial Public Class EZPCBQuote
         strDateAndTimeUnlocked = ndtDateAndTime.Year & "-" & ndtDateAndTime.Month & "-" & ndtDateAndTime.Day & " " & ndtDateAndTime.TimeOfDay.ToString
 
         Dim sqlCNN As New SqlClient.SqlConnection
-        sqlCNN = GetSmartDFMConnectionString()
+        sqlCNN = GetSmartDFMConnection()
         Dim sqlCMD As New SqlClient.SqlCommand
         sqlCMD.Connection = sqlCNN
         sqlCMD.CommandText = "INSERT dbo.UnlockedJobs (JobNumber, UnlockedByUserID, UnlockedByLockingCode, DateAndTimeUnlocked)"
@@ -441,8 +441,8 @@ Partial Public Class EZPCBQuote
     ''' <summary>
     ''' Each call returns a new connection that is not yet open; the caller opens and closes it.
     ''' </summary>
-    Private Function GetSmartDFMConnectionString() As SqlClient.SqlConnection
-        Const cstrThisProcedureName As String = "GetSmartDFMConnectionString"
+    Private Function GetSmartDFMConnection() As SqlClient.SqlConnection
+        Const cstrThisProcedureName As String = "GetSmartDFMConnection"
 
         Dim sqlCNSB As New SqlClient.SqlConnectionStringBuilder
         sqlCNSB.DataSource = "sql.example"
@@ -458,8 +458,8 @@ Partial Public Class EZPCBQuote
     ''' <summary>
     ''' This overload uses the same server and catalog, but logs in as strUserID.
     ''' </summary>
-    Private Function GetSmartDFMConnectionString(strUserID As String) As SqlClient.SqlConnection
-        Const cstrThisProcedureName As String = "GetSmartDFMConnectionString"
+    Private Function GetSmartDFMConnection(strUserID As String) As SqlClient.SqlConnection
+        Const cstrThisProcedureName As String = "GetSmartDFMConnection"
 
         Dim sqlCNSB As New SqlClient.SqlConnectionStringBuilder
         sqlCNSB.DataSource = "sql.example"
