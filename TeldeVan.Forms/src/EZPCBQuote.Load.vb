@@ -19,10 +19,10 @@ Partial Public Class EZPCBQuote
         SelectedDFMRuleSetName = NewDFMRuleSet.RuleSetName
         strSelectedDFMRuleSetID = NewDFMRuleSet.RuleSetID
 
-        ' CheckIfVersionIsOK returns True when the running assembly is older than the rule set's
+        ' CheckIfVersionIsIncorrect returns True when the running assembly is older than the rule set's
         ' MinimumDLLVersion, so True here means "stop". The user has already been told inside that
         ' call, and no rule controls, file or promotion content are loaded.
-        blnIncorrectEZPCBQuoteVersionNumber = CheckIfVersionIsOK()
+        blnIncorrectEZPCBQuoteVersionNumber = CheckIfVersionIsIncorrect()
         If blnIncorrectEZPCBQuoteVersionNumber Then
             Exit Sub
         End If
@@ -155,7 +155,7 @@ Partial Public Class EZPCBQuote
 
 #Region "LogIn to SmartDFM"
 
-    Private Function CheckIfVersionIsOK() As Boolean
+    Private Function CheckIfVersionIsIncorrect() As Boolean
 
         'This sub routine reads the Assembly information from the executing assembly, and the requested DFM Rule Set
         'it then compares the current executing assembly number of the minimum DLL version of the selected DFM Rule Set.
