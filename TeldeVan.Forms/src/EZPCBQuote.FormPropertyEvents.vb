@@ -254,15 +254,15 @@ Partial Public Class EZPCBQuote
             Case "MyQuoteReturnEmailAddresses"
                 MyQuoteReturnEmailAddresses = strPropertyValue
             Case "SaveXMZFile"
-                ' The value must have the form content|file name. The text before the first pipe
-                ' is what gets written, and everything after it is the file name. For
-                ' "abc|job.xmz" the content is "abc" and the file is "job.xmz". Without a pipe,
+                ' The value must have the form file name|content. The text before the first pipe
+                ' is the file name, and everything after it is what gets written. For
+                ' "job.xmz|abc" the file is "job.xmz" and the content is "abc". Without a pipe,
                 ' IndexOf gives -1 and Substring throws before the Try below is reached.
                 Dim index As Integer = strPropertyValue.IndexOf("|"c)
-                Dim cmpString As String = strPropertyValue.Substring(0, index)
-                Dim strFileName As String = strPropertyValue.Substring(index + 1)
+                Dim strXMZFileName As String = strPropertyValue.Substring(0, index)
+                Dim strXMLString As String = strPropertyValue.Substring(index + 1)
                 Try
-                    EncryptXMLString(strFileName, cmpString)
+                    EncryptXMLString(strXMLString, strXMZFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try
@@ -353,13 +353,13 @@ Partial Public Class EZPCBQuote
                     MessageBox.Show(ex.Message)
                 End Try
             Case "SaveXMZFile"
-                ' This uses the same content|file name split as the AnalyzeMyDesign handler. A
+                ' This uses the same file name|content split as the AnalyzeMyDesign handler. A
                 ' value without a pipe throws here, outside the Try.
                 Dim index As Integer = strPropertyValue.IndexOf("|"c)
-                Dim cmpString As String = strPropertyValue.Substring(0, index)
-                Dim strFileName As String = strPropertyValue.Substring(index + 1)
+                Dim strXMZFileName As String = strPropertyValue.Substring(0, index)
+                Dim strXMLString As String = strPropertyValue.Substring(index + 1)
                 Try
-                    EncryptXMLString(strFileName, cmpString)
+                    EncryptXMLString(strXMLString, strXMZFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try
