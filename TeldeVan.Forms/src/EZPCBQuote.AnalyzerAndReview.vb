@@ -98,7 +98,7 @@ Partial Public Class EZPCBQuote
         ' This code section is to prevent the culture names of the rule sets unknown to the Dev and Qa teams
         ' from being added to the rule set collection, possibly messing up their translations.
         ' Get culture name of active rule set
-        Dim clstStringsAlreadyDeclared As New Collections.ObjectModel.Collection(Of String)
+        Dim clstSameCultureRuleSetNames As New Collections.ObjectModel.Collection(Of String)
         ' If no rule set is selected, the list stays empty, and so does the rule-set name list
         ' given to the analyzer.
         If Not SelectedDFMRuleSet Is Nothing Then
@@ -109,7 +109,7 @@ Partial Public Class EZPCBQuote
                 If SelectedPCBVendor.RuleSetCollection.Count <> 0 Then
                     For Each objDFMRuleSet As DFMRuleSet In SelectedPCBVendor.RuleSetCollection
                         strRuleSetName = objDFMRuleSet.RuleSetName
-                        If objDFMRuleSet.DFMRuleSetCultureName = strRuleSetCultureName Then clstStringsAlreadyDeclared.Add(strRuleSetName)
+                        If objDFMRuleSet.DFMRuleSetCultureName = strRuleSetCultureName Then clstSameCultureRuleSetNames.Add(strRuleSetName)
                     Next
                 End If
             End If
@@ -121,7 +121,7 @@ Partial Public Class EZPCBQuote
         Dim clstDFMRuleSetNames As New Collections.ObjectModel.Collection(Of String)
         For Each objDFMRuleSet As DFMRuleSet In m_SelectedPCBVendor.RuleSetCollection
             Dim strRuleSetName As String = objDFMRuleSet.RuleSetName
-            Dim intIndex As Integer = clstStringsAlreadyDeclared.IndexOf(strRuleSetName)
+            Dim intIndex As Integer = clstSameCultureRuleSetNames.IndexOf(strRuleSetName)
             If intIndex = -1 Then Continue For
             clstDFMRuleSetNames.Add(strRuleSetName)
         Next
@@ -188,7 +188,7 @@ Partial Public Class EZPCBQuote
             ' name.
             Dim ruleFound As Boolean = False
             Dim ruleStatusFilename As String = ""
-            Dim [cstr] As New Collections.ObjectModel.Collection(Of String)
+            Dim cstrReviewResult As New Collections.ObjectModel.Collection(Of String)
             Dim strDFMReviewName As String = strDFMRuleName.Replace(" "c, "_"c)
             If strDFMReviewName <> "" Then
                 For Each controlRule As DFMUserControl In DFMRuleControls
@@ -322,15 +322,15 @@ Partial Public Class EZPCBQuote
                         DFMUserControlThatRaisedDoDFM_Event.RunningDFMReview = True
 
                         controlRule.RunningDFMReview = True
-                        [cstr] = controlRule.RunDFMReview()
+                        cstrReviewResult = controlRule.RunDFMReview()
 
                         ' The result must hold at least three items: status at 0, message at 1,
                         ' error code at 2. One or two items throw ArgumentOutOfRangeException.
                         ' None shows the programmer alert and leaves the row unchanged.
-                        If [cstr].Count <> 0 Then
-                            Dim strErrorMsg As String = [cstr].Item(1).Trim
-                            Dim strErrorCode As String = [cstr].Item(2).Trim()
-                            RunDFMReview_UC.SetDFMProperty = "SetDFMRuleStatus, " & strIndex & ", " & [cstr].Item(0).Trim() & ", " & strErrorMsg & ", " & strErrorCode
+                        If cstrReviewResult.Count <> 0 Then
+                            Dim strErrorMsg As String = cstrReviewResult.Item(1).Trim
+                            Dim strErrorCode As String = cstrReviewResult.Item(2).Trim()
+                            RunDFMReview_UC.SetDFMProperty = "SetDFMRuleStatus, " & strIndex & ", " & cstrReviewResult.Item(0).Trim() & ", " & strErrorMsg & ", " & strErrorCode
                         Else
                             MessageBox.Show("The DFM User Control:" & ControlChars.NewLine & ControlChars.NewLine & "   " & strDFMRuleName & ControlChars.NewLine & ControlChars.NewLine & "does not return a value from ""RunDFMReview.""" & ControlChars.NewLine & ControlChars.NewLine & "Please contact TeldeVan Technical Support", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                         End If
@@ -492,14 +492,14 @@ Partial Public Class EZPCBQuote
         Try
             ' Code to read in location structure.
             astrNextParts = strLayerReviewLocation.Split(New Char() {","c})
-            Dim intX As String = astrNextParts(0).Trim()
-            Dim intY As String = astrNextParts(1).Trim()
+            Dim strX As String = astrNextParts(0).Trim()
+            Dim strY As String = astrNextParts(1).Trim()
 
-            Dim IU As New Point
-            IU.X = CInt(intX)
-            IU.Y = CInt(intY)
+            Dim ptLocation As New Point
+            ptLocation.X = CInt(strX)
+            ptLocation.Y = CInt(strY)
 
-            frmLayerReview.Location = IU
+            frmLayerReview.Location = ptLocation
 
         Catch objException As Exception
             MessageBox.Show(objException.Message)
