@@ -93,9 +93,9 @@ Partial Public Class EZPCBQuote
                 ' '|' but the file name may not. For example, "rules.xmz|<Rules/>" gives file
                 ' "rules.xmz" and XML "<Rules/>". Without a '|', IndexOf gives -1 and Substring(0,
                 ' -1) throws before the Try below is reached.
-                Dim intCommaPos As Integer = strPropertyValue.IndexOf("|"c)
-                Dim xmzFileName As String = strPropertyValue.Substring(0, intCommaPos)
-                Dim XML_String As String = strPropertyValue.Substring(intCommaPos + 1)
+                Dim intBarPos As Integer = strPropertyValue.IndexOf("|"c)
+                Dim xmzFileName As String = strPropertyValue.Substring(0, intBarPos)
+                Dim XML_String As String = strPropertyValue.Substring(intBarPos + 1)
                 Try
                     EncryptXMLString(XML_String, xmzFileName)
                 Catch ex As Exception
@@ -225,13 +225,13 @@ Partial Public Class EZPCBQuote
                 DoDFM("DeleteData, All")
                 ' The rule set path is built as directory, vendor, set name, ".xmz". For example,
                 ' "C:\Rules" + "VendorA" + "Std" gives "C:\Rules\VendorA\Std.xmz".
-                Dim SelectedDFMRuleSet As String = strDFMRulesDirectory & "\" & SelectedPCBVendor.Name & "\" & m_SelectedDFMRuleSetName & ".xmz"
+                Dim strSelectedDFMRuleSetFileName As String = strDFMRulesDirectory & "\" & SelectedPCBVendor.Name & "\" & m_SelectedDFMRuleSetName & ".xmz"
                 Dim SelectedDFMRuleSetXML As String = ""
                 ' If decryption fails, the tree is not rebuilt, but InitializeQuote and NewQuote
                 ' still run.
                 Try
-                    SelectedDFMRuleSetXML = DecryptXMZFile(SelectedDFMRuleSet)
-                    BuildDFMTreeView(SelectedDFMRuleSetXML, SelectedDFMRuleSet)
+                    SelectedDFMRuleSetXML = DecryptXMZFile(strSelectedDFMRuleSetFileName)
+                    BuildDFMTreeView(SelectedDFMRuleSetXML, strSelectedDFMRuleSetFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try
