@@ -33,7 +33,7 @@ Partial Public Class EZPCBQuote
 
         Dim strDFMCommonSubFolderPath As String
         Dim strXMZFileToOpenName As String
-        Dim strFileToOpen As String
+        Dim strDFMRuleSetXML As String
 
         ' Builds the list of folders handed to ReturnDFMRuleControls. The "All MFG" vendors
         ' contribute a folder only for Standard and Extended. Any other vendor name V with rule
@@ -88,9 +88,9 @@ Partial Public Class EZPCBQuote
         ' Both places must be changed together.
         strXMZFileToOpenName = strDFMRulesDirectory & "\" & SelectedPCBVendor.Name & "\" & m_SelectedDFMRuleSetName & ".xmz"
 
-        strFileToOpen = DecryptXMZFile(strXMZFileToOpenName)
+        strDFMRuleSetXML = DecryptXMZFile(strXMZFileToOpenName)
 
-        Dim strHeaderAssembly As String = AssignHeaderInfo(strFileToOpen)
+        Dim strHeaderAssembly As String = AssignHeaderInfo(strDFMRuleSetXML)
 
         ' Only the exact string "OK" continues. Any other result restores factory defaults and
         ' skips parameters, the tree view and the promotion panel.
@@ -99,9 +99,9 @@ Partial Public Class EZPCBQuote
             Exit Sub
         End If
 
-        AssignDFMParameters(strFileToOpen)
+        AssignDFMParameters(strDFMRuleSetXML)
 
-        Dim strBuildTreeView As String = BuildDFMTreeView(strFileToOpen, strXMZFileToOpenName)
+        Dim strBuildTreeView As String = BuildDFMTreeView(strDFMRuleSetXML, strXMZFileToOpenName)
         ' A tree-view failure cancels through DoDFM, but execution still falls through to the
         ' promotion panel below.
         If strBuildTreeView <> "OK" Then
@@ -451,12 +451,12 @@ Partial Public Class EZPCBQuote
 
         Dim strXMZFileToOpen As String = strDFMRulesDirectory & "\" & SelectedPCBVendor.Name & "\" & m_SelectedDFMRuleSetName & _
                                          ".xmz"
-        Dim strNewXMZFileToOpen As String = ""
+        Dim strDFMRuleSetXML As String = ""
         ' Decrypt and tree-view errors are only shown. InitializeQuote and NewQuote still run
         ' afterward.
         Try
-            strNewXMZFileToOpen = DecryptXMZFile(strXMZFileToOpen)
-            BuildDFMTreeView(strNewXMZFileToOpen, strXMZFileToOpen)
+            strDFMRuleSetXML = DecryptXMZFile(strXMZFileToOpen)
+            BuildDFMTreeView(strDFMRuleSetXML, strXMZFileToOpen)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message)

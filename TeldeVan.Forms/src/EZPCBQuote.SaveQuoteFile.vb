@@ -362,11 +362,11 @@ Partial Public Class EZPCBQuote
   Private Sub SaveMainFormToXMLFormFile()
 
     Dim XmlDocOfForm As New XmlDocument
-    Dim strXMLFormName As String
+    Dim strXMLForm As String
 
     Try
-      strXMLFormName = DecryptXMZFile(strXMZFormFileName)
-      XmlDocOfForm.LoadXml(strXMLFormName)
+      strXMLForm = DecryptXMZFile(strXMZFormFileName)
+      XmlDocOfForm.LoadXml(strXMLForm)
     Catch xmlex As XmlException
       MessageBox.Show(xmlex.Message)
       Exit Sub
