@@ -223,7 +223,7 @@ Partial Public Class EZPCBQuote
         Dim nodeIndex As Integer
         Dim newTreeNode As TreeNode
         Dim treeNode As TreeNode
-        Dim strMsgBoxMessage As String
+        Dim strRuleSetVersion As String
         Dim dlgResult As DialogResult
         Dim blnStatus As Boolean
 
@@ -263,17 +263,17 @@ Partial Public Class EZPCBQuote
                 Select Case strNodeName
                     Case "DFMHeader"
                         blnStatus = False
-                        strMsgBoxMessage = ""
+                        strRuleSetVersion = ""
                         For Each ChildNode As Xml.XmlNode In xmlNode.ChildNodes
                             If ChildNode.Name = "DFMRuleSetVersion" Then
                                 blnStatus = True
-                                strMsgBoxMessage = ChildNode.InnerText
+                                strRuleSetVersion = ChildNode.InnerText
                                 ' Check to see if this is the version number required to run with this version of DFM.DLL
-                                If strMsgBoxMessage <> Me.strDFMRuleSetVersionNumber Then
+                                If strRuleSetVersion <> Me.strDFMRuleSetVersionNumber Then
                                     ' This is not the required version number so ask the user if they want to try to find the right version
                                     dlgResult = MessageBox.Show("The DFMRuleSet File:" & vbCrLf & vbCrLf & _
                                                                 "    " & strXMZFileName & vbCrLf & vbCrLf & _
-                                        "is a version " & strMsgBoxMessage & " file. " & _
+                                        "is a version " & strRuleSetVersion & " file. " & _
                                         "Smart DFM requires a version " & Me.strDFMRuleSetVersionNumber & " file." & vbCrLf & vbCrLf & _
                                         "Do you wish to search for the correct file?", _
                                         "Incorrect Version Number", MessageBoxButtons.YesNo, MessageBoxIcon.Error)
