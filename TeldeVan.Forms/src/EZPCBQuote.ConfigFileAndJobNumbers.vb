@@ -453,7 +453,7 @@ Partial Public Class EZPCBQuote
         cnGetNewJobNumber = GetSmartDFMConnection()
 
         Dim sdrGetNewJobNumber As SqlDataReader
-        Dim cmdAddQuoteParametersToServer As New SqlCommand
+        Dim cmdGetNewJobNumber As New SqlCommand
 
         Dim strDateTimeCreated As String = ""
         Dim dtCreated As Date = Now
@@ -465,30 +465,30 @@ Partial Public Class EZPCBQuote
 
         Try
             cnGetNewJobNumber.Open()
-            cmdAddQuoteParametersToServer.Connection = cnGetNewJobNumber
-            cmdAddQuoteParametersToServer.CommandText = "INSERT dbo.NewJobs"
-            cmdAddQuoteParametersToServer.CommandText &= " (CreatedByUserID, CreatedByDongleLockingCode, DateAndTimeCreated)"
-            cmdAddQuoteParametersToServer.CommandText &= " VALUES ("
-            cmdAddQuoteParametersToServer.CommandText &= "@CreatedByUserID"
-            cmdAddQuoteParametersToServer.CommandText &= ", @CreatedByDongleLockingCode"
-            cmdAddQuoteParametersToServer.CommandText &= ", @DateAndTimeCreated)"
+            cmdGetNewJobNumber.Connection = cnGetNewJobNumber
+            cmdGetNewJobNumber.CommandText = "INSERT dbo.NewJobs"
+            cmdGetNewJobNumber.CommandText &= " (CreatedByUserID, CreatedByDongleLockingCode, DateAndTimeCreated)"
+            cmdGetNewJobNumber.CommandText &= " VALUES ("
+            cmdGetNewJobNumber.CommandText &= "@CreatedByUserID"
+            cmdGetNewJobNumber.CommandText &= ", @CreatedByDongleLockingCode"
+            cmdGetNewJobNumber.CommandText &= ", @DateAndTimeCreated)"
             ' As in the updates, Nothing is replaced by an empty string so the parameter always
             ' carries a value.
-            cmdAddQuoteParametersToServer.Parameters.AddWithValue("@CreatedByUserID", If(strMyUserID, ""))
-            cmdAddQuoteParametersToServer.Parameters.AddWithValue("@CreatedByDongleLockingCode", If(strMyLockingCode, ""))
-            cmdAddQuoteParametersToServer.Parameters.AddWithValue("@DateAndTimeCreated", strDateTimeCreated)
+            cmdGetNewJobNumber.Parameters.AddWithValue("@CreatedByUserID", If(strMyUserID, ""))
+            cmdGetNewJobNumber.Parameters.AddWithValue("@CreatedByDongleLockingCode", If(strMyLockingCode, ""))
+            cmdGetNewJobNumber.Parameters.AddWithValue("@DateAndTimeCreated", strDateTimeCreated)
 
 
-            cmdAddQuoteParametersToServer.ExecuteNonQuery()
+            cmdGetNewJobNumber.ExecuteNonQuery()
 
             ' This SELECT reuses the command from the INSERT, so the @DateAndTimeCreated parameter
             ' added above is still attached and matches the timestamp string just inserted.
             ' Clearing Parameters or building a new command here would need that parameter added
             ' again.
-            cmdAddQuoteParametersToServer.CommandText = "SELECT [JobNumber] FROM dbo.NewJobs"
-            cmdAddQuoteParametersToServer.CommandText &= " WHERE DateAndTimeCreated = @DateAndTimeCreated"
+            cmdGetNewJobNumber.CommandText = "SELECT [JobNumber] FROM dbo.NewJobs"
+            cmdGetNewJobNumber.CommandText &= " WHERE DateAndTimeCreated = @DateAndTimeCreated"
 
-            sdrGetNewJobNumber = cmdAddQuoteParametersToServer.ExecuteReader()
+            sdrGetNewJobNumber = cmdGetNewJobNumber.ExecuteReader()
 
             Dim intJobNumber As Integer = -1
             ' If more than one row has the same DateAndTimeCreated, each Read overwrites
