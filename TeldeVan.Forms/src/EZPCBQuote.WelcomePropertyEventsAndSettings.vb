@@ -34,14 +34,14 @@ Partial Public Class EZPCBQuote
     Private Sub SetEZPCBQuoteProperty_EventRaised_From_Welcome(sender As Object, e As Welcome.SetEZPCBQuoteProperty_EventArgs)
         ' PropertyToSet selects the case below, and PropertyValue is always carried as a string,
         ' even for flags.
-        Dim strPrimaryValue As String = e.PropertyToSet
-        Dim strSecondaryValue As String = e.PropertyValue
+        Dim strPropertyToSet As String = e.PropertyToSet
+        Dim strPropertyValue As String = e.PropertyValue
 
-        Select Case strPrimaryValue
+        Select Case strPropertyToSet
             Case "LaunchBeta"
                 ' Only the exact strings "True" and "False" change the flag; any other value
                 ' leaves it as it was.
-                If strSecondaryValue = "True" Then
+                If strPropertyValue = "True" Then
                     blnBetaMode = True
 
                     Try
@@ -70,23 +70,23 @@ Partial Public Class EZPCBQuote
                         Me.Cursor = Cursors.Default
                         ctsmiLogOut.Enabled = True
                     End Try
-                ElseIf strSecondaryValue = "False" Then
+                ElseIf strPropertyValue = "False" Then
                     blnBetaMode = False
                 End If
 
             Case "DisplayHelp"
-                strHelpTopic = strSecondaryValue
+                strHelpTopic = strPropertyValue
                 DisplayHelp()
             Case "AutoOrManual"
-                AutoOrManual = strSecondaryValue
+                AutoOrManual = strPropertyValue
                 ' Each setting change is written to the configuration file at once, so the file
                 ' follows the panel state. SaveConfigFile is always called with False here.
                 SaveConfigFile(strSavedSettingsFileName, False)
 
             Case "AnalyzeMyDesign"
-                If strSecondaryValue = "True" Then
+                If strPropertyValue = "True" Then
                     blnAnalyzeMyDesign = True
-                ElseIf strSecondaryValue = "False" Then
+                ElseIf strPropertyValue = "False" Then
                     blnAnalyzeMyDesign = False
                 End If
                 ' The file is saved even when the value was neither "True" nor "False" and the
@@ -94,11 +94,11 @@ Partial Public Class EZPCBQuote
                 SaveConfigFile(strSavedSettingsFileName, False)
 
             Case "StopAfter"
-                strStopAfter = strSecondaryValue
+                strStopAfter = strPropertyValue
                 SaveConfigFile(strSavedSettingsFileName, False)
 
             Case "SelectedPCBVendorName"
-                SetSelectedVendorName = strSecondaryValue
+                SetSelectedVendorName = strPropertyValue
 
             Case "SelectedDFMRuleSetName"
                 Dim blnFoundIt As Boolean = False
@@ -109,7 +109,7 @@ Partial Public Class EZPCBQuote
                     Dim oDFMRuleSet As DFMRuleSet = Nothing
                     If m_SelectedPCBVendor.RuleSetCollection.Count <> 0 Then
                         For Each oDFMRuleSet In m_SelectedPCBVendor.RuleSetCollection
-                            If oDFMRuleSet.RuleSetName = strSecondaryValue Then
+                            If oDFMRuleSet.RuleSetName = strPropertyValue Then
                                 SelectedDFMRuleSet = oDFMRuleSet
                                 blnFoundIt = True
                                 Exit For
@@ -148,32 +148,32 @@ Partial Public Class EZPCBQuote
     '================================================================================
 
     Private Sub SetEZPCBQuoteProperty_EventRaised_From_Welcome_Beta(sender As Object, e As Welcome_Beta.SetEZPCBQuoteProperty_EventArgs)
-        Dim strPrimaryValue As String = e.PropertyToSet
-        Dim strSecondaryValue As String = e.PropertyValue
+        Dim strPropertyToSet As String = e.PropertyToSet
+        Dim strPropertyValue As String = e.PropertyValue
 
         ' There is no "LaunchBeta" case here, so that property falls through to Case Else.
-        Select Case strPrimaryValue
+        Select Case strPropertyToSet
             Case "DisplayHelp"
-                strHelpTopic = strSecondaryValue
+                strHelpTopic = strPropertyValue
                 DisplayHelp()
             Case "AutoOrManual"
-                AutoOrManual = strSecondaryValue
+                AutoOrManual = strPropertyValue
                 SaveConfigFile(strSavedSettingsFileName, False)
 
             Case "AnalyzeMyDesign"
-                If strSecondaryValue = "True" Then
+                If strPropertyValue = "True" Then
                     blnAnalyzeMyDesign = True
-                ElseIf strSecondaryValue = "False" Then
+                ElseIf strPropertyValue = "False" Then
                     blnAnalyzeMyDesign = False
                 End If
                 SaveConfigFile(strSavedSettingsFileName, False)
 
             Case "StopAfter"
-                strStopAfter = strSecondaryValue
+                strStopAfter = strPropertyValue
                 SaveConfigFile(strSavedSettingsFileName, False)
 
             Case "SelectedPCBVendorName"
-                SetSelectedVendorName = strSecondaryValue
+                SetSelectedVendorName = strPropertyValue
 
             Case "SelectedDFMRuleSetName"
                 Dim blnFoundIt As Boolean = False
@@ -181,7 +181,7 @@ Partial Public Class EZPCBQuote
                     Dim oDFMRuleSet As DFMRuleSet = Nothing
                     If m_SelectedPCBVendor.RuleSetCollection.Count <> 0 Then
                         For Each oDFMRuleSet In m_SelectedPCBVendor.RuleSetCollection
-                            If oDFMRuleSet.RuleSetName = strSecondaryValue Then
+                            If oDFMRuleSet.RuleSetName = strPropertyValue Then
                                 SelectedDFMRuleSet = oDFMRuleSet
                                 blnFoundIt = True
                                 Exit For
@@ -222,17 +222,17 @@ Partial Public Class EZPCBQuote
     '================================================================================
 
     Private Sub SetEZPCBQuoteProperty_EventRaised_From_DFMReviewCompleted(sender As Object, e As DFMReviewCompleted.SetEZPCBQuoteProperty_EventArgs)
-        Dim strPrimaryValue As String = e.PropertyToSet
-        Dim strSecondaryValue As String = e.PropertyValue
+        Dim strPropertyToSet As String = e.PropertyToSet
+        Dim strPropertyValue As String = e.PropertyValue
 
-        Select Case strPrimaryValue
+        Select Case strPropertyToSet
             Case "DisplayHelp"
-                strHelpTopic = strSecondaryValue
+                strHelpTopic = strPropertyValue
                 DisplayHelp()
             Case "OKToUploadFilesToTeldeVan"
-                If strSecondaryValue = "True" Then
+                If strPropertyValue = "True" Then
                     blnOKToUploadFilesToTeldeVan = True
-                ElseIf strSecondaryValue = "False" Then
+                ElseIf strPropertyValue = "False" Then
                     blnOKToUploadFilesToTeldeVan = False
                 End If
                 ' The file is saved even when the value was neither "True" nor "False" and the
@@ -261,16 +261,16 @@ Partial Public Class EZPCBQuote
     '================================================================================
 
     Private Sub SetEZPCBQuoteProperty_EventRaised_From_SendMyFileToTeldeVan(sender As Object, e As SendMyFileToTeldeVan.SetEZPCBQuoteProperty_EventArgs)
-        Dim strPrimaryValue As String = e.PropertyToSet
-        Dim strSecondaryValue As String = e.PropertyValue
+        Dim strPropertyToSet As String = e.PropertyToSet
+        Dim strPropertyValue As String = e.PropertyValue
 
-        Select Case strPrimaryValue
+        Select Case strPropertyToSet
             Case "Email Address"
-                strSmartDFMEmailAddress = strSecondaryValue
+                strSmartDFMEmailAddress = strPropertyValue
                 SaveConfigFile(strSavedSettingsFileName, False)
             Case "SaveEZQFile"
                 ' QuoteFileName must be set before SaveEZQFile, which takes no arguments.
-                QuoteFileName = strSecondaryValue
+                QuoteFileName = strPropertyValue
                 SaveEZQFile()
             Case Else
                 MessageBox.Show("Additional cases need to be handled in frmMain; SetDirectToFloorProperty_EventRaised_From_Welcome;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -295,12 +295,12 @@ Partial Public Class EZPCBQuote
     '================================================================================
 
     Private Sub SetEZPCBQuoteProperty_EventRaised_From_BudgetaryQuoteOnly(sender As Object, e As BudgetaryQuoteOnly.SetEZPCBQuoteProperty_EventArgs)
-        Dim strPrimaryValue As String = e.PropertyToSet
-        Dim strSecondaryValue As String = e.PropertyValue
+        Dim strPropertyToSet As String = e.PropertyToSet
+        Dim strPropertyValue As String = e.PropertyValue
 
-        Select Case strPrimaryValue
+        Select Case strPropertyToSet
             Case "DontShowBudgetaryQuoteOnly"
-                strDontShowBudgetaryQuoteOnly = strSecondaryValue
+                strDontShowBudgetaryQuoteOnly = strPropertyValue
                 SaveConfigFile(strSavedSettingsFileName, False)
             Case "SendMyFileToTeldeVan"
                 ' The property value is ignored for this case.
