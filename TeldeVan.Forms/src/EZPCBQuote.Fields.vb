@@ -48,7 +48,7 @@ Partial Public Class EZPCBQuote
 
 
 
-    Dim strPromotionURL As Uri = New Uri("http://www.promotions.example/main/PCBU%20Pages/Promotional.aspx")
+    Dim myPromotionURL As Uri = New Uri("http://www.promotions.example/main/PCBU%20Pages/Promotional.aspx")
 
     Dim blnRunningDFMReview As Boolean = False
     Dim strVMEZUnits As String = ""

@@ -580,7 +580,7 @@ Partial Public Class EZPCBQuote
         wbPromotion = New WebBrowser
         wbPromotion.Parent = Me.pnlPromotion
         wbPromotion.Dock = DockStyle.Fill
-        wbPromotion.Navigate(strPromotionURL)
+        wbPromotion.Navigate(myPromotionURL)
     End Sub
 #End Region
 
