@@ -8,7 +8,7 @@ Partial Public Class EZPCBQuote
     ''' vendor is selected.
     ''' </summary>
     Private Function PopulateDFMRuleSetComboBox() As String
-        Dim strSelPCBVendor As String = "OK"
+        Dim strResult As String = "OK"
         If Not m_SelectedPCBVendor Is Nothing Then
             ' A nonzero Count converts to True. A vendor with no rule sets leaves the welcome
             ' page's list unchanged.
@@ -33,7 +33,7 @@ Partial Public Class EZPCBQuote
             End If
         End If
 
-        Return strSelPCBVendor
+        Return strResult
     End Function
 
     ''' <summary>
