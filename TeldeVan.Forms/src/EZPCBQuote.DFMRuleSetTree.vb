@@ -575,8 +575,8 @@ Partial Public Class EZPCBQuote
     ''' </summary>
     Private Sub WF_DFMResults_EventRaised(ByVal sender As Object, ByVal e As DFMUserControl.WF_DFMResults_EventArgs)
         ' Get the values passed back in the Event Arguments
-        Dim strEnableInterface As String = CType(e.EnableInterface, String)
-        Dim strDFMRule As String = CType(e.DFMRule, String)
+        Dim strEnableInterface As String = e.EnableInterface
+        Dim strDFMRule As String = e.DFMRule
 
         ' A Nothing EnableInterface compares equal to "" in Visual Basic and takes the "" branch.
         ' Any value other than "Yes", "No" or "" does nothing.
@@ -627,8 +627,8 @@ Partial Public Class EZPCBQuote
     ''' </summary>
     Private Sub WF_DFMResults_EventRaised_FromfrmShowNextError(ByVal sender As Object, ByVal e As frmShowNextError.WF_DFMResults_EventArgs)
         ' Get the values passed back in the Event Arguments
-        Dim strEnableInterface As String = CType(e.EnableInterface, String)
-        Dim strDFMRule As String = CType(e.DFMRule, String)
+        Dim strEnableInterface As String = e.EnableInterface
+        Dim strDFMRule As String = e.DFMRule
 
         Select Case strEnableInterface
             Case "Yes"

@@ -203,7 +203,7 @@ Partial Public Class EZPCBQuote
 
     'Generic Methods
     Private Sub DisplayHelp()
-        Help.ShowHelp(CType(Me, Control), Application.StartupPath & "\" & strHelpFileName, HelpNavigator.[Topic], strHelpTopic)
+        Help.ShowHelp(Me, Application.StartupPath & "\" & strHelpFileName, HelpNavigator.[Topic], strHelpTopic)
     End Sub
 
 #End Region 'Help File

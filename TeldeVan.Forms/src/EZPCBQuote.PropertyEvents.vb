@@ -155,7 +155,7 @@ Partial Public Class EZPCBQuote
                     ' Errors can be ignored for every rule control except the one in UC named
                     ' CMST_Outline_Is_Unbroken_Path. Any nonzero count for that rule keeps both
                     ' ignore buttons disabled.
-                    Dim strControlName As String = CType(UC, Control).Name
+                    Dim strControlName As String = UC.Name
                     Select Case strControlName
                         Case "CMST_Outline_Is_Unbroken_Path"
                             tsbDFMCheckList_IgnoreDFMErrors.Enabled = False

@@ -184,10 +184,10 @@ Partial Public Class EZPCBQuote
         intLineNumberRead = intLineNumberRead + 1
         If intLineNumberRead < 16 Then
           ' The first 15 lines are the RGB color palette.
-          cstrColorPaletteToRestore.Add(CType(fs.ReadLine(), String))
+          cstrColorPaletteToRestore.Add(fs.ReadLine())
         Else
           ' The rest are the layer colors for the PCB.
-          cstrLayerColors.Add(CType(fs.ReadLine(), String))
+          cstrLayerColors.Add(fs.ReadLine())
         End If
       Loop
       fs.Close()
