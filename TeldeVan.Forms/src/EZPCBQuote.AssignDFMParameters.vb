@@ -44,9 +44,7 @@ Partial Public Class EZPCBQuote
             ' Only direct children of DFMRuleSet are visited. An XML comment here is a node named
             ' "#comment", so it takes the Case Else alert.
             For Each xNode In xDocXMLData.Item("DFMRuleSet")
-                ' Despite its name, this holds the element name, not its text.
-                Dim innerText As String = xNode.Name
-                Select Case innerText
+                Select Case xNode.Name
                     Case "DFMHeader"
                     Case "DFMRules"
                     Case "DFMParameters"

@@ -271,9 +271,7 @@ Partial Public Class EZPCBQuote
 
                 Dim strExtension As String = Path.GetExtension(strEZQFileName)
                 ' The extension is lowered so ".EZQ" and ".Ezq" match the same cases.
-                Dim strCaseLowered As String = strExtension.ToLower
-
-                Select Case strCaseLowered
+                Select Case strExtension.ToLower
                     Case ".ezq"
                         Try
                             QuoteFileName = strEZQFileName

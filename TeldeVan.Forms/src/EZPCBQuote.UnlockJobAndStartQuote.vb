@@ -950,8 +950,7 @@ Partial Public Class EZPCBQuote
     '''
     Private Sub StartQuote()
         ' Only the "Initialize" status does the setup. Any other status just moves to "Start".
-        Dim strStartQuote As String = Me.QuotePlayerStatus
-        Select Case strStartQuote
+        Select Case Me.QuotePlayerStatus
             Case "Initialize"
                 'Before I start the Quote, execution must go to the first DFM item
                 'on the TreeView.

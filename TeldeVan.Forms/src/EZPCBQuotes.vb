@@ -91,25 +91,15 @@ Partial Public Class EZPCBQuote
                         ' missing resource makes the Bitmap constructor throw.
                         Select Case strEditorName
                             Case "ViewMate"
-                                Dim phypict As System.Drawing.Image
-                                phypict = New Bitmap(Me.GetType, "viewmate_logo.gif")
-                                pboxEditorName.Image = phypict
+                                pboxEditorName.Image = New Bitmap(Me.GetType, "viewmate_logo.gif")
                             Case "ViewMate Deluxe"
-                                Dim phypict As System.Drawing.Image
-                                phypict = New Bitmap(Me.GetType, "viewmate_deluxe_logo.gif")
-                                pboxEditorName.Image = phypict
+                                pboxEditorName.Image = New Bitmap(Me.GetType, "viewmate_deluxe_logo.gif")
                             Case "ViewMate Essentials"
-                                Dim phypict As System.Drawing.Image
-                                phypict = New Bitmap(Me.GetType, "viewmate_essentials_logo.gif")
-                                pboxEditorName.Image = phypict
+                                pboxEditorName.Image = New Bitmap(Me.GetType, "viewmate_essentials_logo.gif")
                             Case "ViewMate Pro"
-                                Dim phypict As System.Drawing.Image
-                                phypict = New Bitmap(Me.GetType, "viewmate_professional_logo.gif")
-                                pboxEditorName.Image = phypict
+                                pboxEditorName.Image = New Bitmap(Me.GetType, "viewmate_professional_logo.gif")
                             Case "CAMMaster Designer"
-                                Dim phypict As System.Drawing.Image
-                                phypict = New Bitmap(Me.GetType, "cammasterdesigner.jpg")
-                                pboxEditorName.Image = phypict
+                                pboxEditorName.Image = New Bitmap(Me.GetType, "cammasterdesigner.jpg")
                             Case Else
                                 MessageBox.Show("Additional cases need to be handled in EZPCBQuote; DFMDone.", _
                                                 "Alert to programmer", MessageBoxButtons.OK, MessageBoxIcon.Error)
