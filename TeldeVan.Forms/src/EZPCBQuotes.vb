@@ -319,9 +319,8 @@ Partial Public Class EZPCBQuote
     End Sub
 
     Private Sub tsbRunDFMAnalyzer_Click(ByVal sender As System.Object, ByVal ea As EventArgs)
-        ' This handler always runs the analyzer with debugging off.
-        Dim blnDebug As Boolean = False
-        RunDFMAnalyzer(blnDebug)
+        ' This handler always runs the analyzer with AutoStart off.
+        RunDFMAnalyzer(False)
     End Sub
 
 End Class
