@@ -103,8 +103,6 @@ Partial Public Class EZPCBQuote
         End Get
         Set(ByVal value As PCBVendor)
 
-            Dim blnTrue As Boolean = True
-
             m_SelectedPCBVendor = value
 
             If m_SelectedPCBVendor Is Nothing Then Exit Property
@@ -117,13 +115,12 @@ Partial Public Class EZPCBQuote
             ' the welcome control are left alone.
             If blnInitilizeInProgress = False Then
                 PopulateDFMRuleSetComboBox()
-                ' blnTrue holds True, so the second Case matches when blnBetaMode is True. Exactly
-                ' one of the two welcome controls is updated.
+                ' Exactly one of the two welcome controls is updated.
                 Select Case blnBetaMode
                 Case False
                     ' A newly selected maker always starts on its first rule set.
                     DFMWelcomeControl.SelectedDFMRuleSetName = m_SelectedPCBVendor.RuleSetCollection(0).RuleSetName
-                Case blnTrue
+                Case True
                     DFMWelcomeControl_Beta.SelectedDFMRuleSetName = m_SelectedPCBVendor.RuleSetCollection(0).RuleSetName
                 End Select
             End If

@@ -162,7 +162,6 @@ Partial Public Class EZPCBQuote
     Private Function GetPCBVendorCollectionFromSQLServer() As String
         ' For each active PCB Vendor that is Elite or IsEZQMFG (including those in Beta),
         ' update or insert into the PCBVendor collection.
-        Dim booContinue As Boolean = True
 
         ' The list is emptied before connecting, so a failed query leaves it empty or holding only
         ' the vendors read before the failure.
@@ -328,8 +327,7 @@ Partial Public Class EZPCBQuote
 
                 ' In Beta Mode, also add the vendors that are in Beta.
                 Select Case blnBetaMode
-                    ' booContinue stays True, so this case matches only when blnBetaMode is True.
-                    Case booContinue
+                    Case True
                         If aPCBVendor.IsBeta AndAlso Not m_PCBVendors.Contains(aPCBVendor) Then
                             ' A Beta vendor whose ID is also in the fixed list above was already
                             ' added there and is not added again.
