@@ -371,33 +371,33 @@ Partial Public Class EZPCBQuote
                 ' "TopCopper, 200, 100, 0" becomes "7, 200, 100, 0".
                 Select Case strLayerType
                     Case "PlatedDrills"
-                        strColorIndex = CStr(1) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.PlatedDrills) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "NonPlatedDrills"
-                        strColorIndex = CStr(2) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.NonPlatedDrills) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "InternalRouts"
-                        strColorIndex = CStr(3) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.InternalRouts) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "BoardOutline"
-                        strColorIndex = CStr(4) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.BoardOutline) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "TopSilkScreen"
-                        strColorIndex = CStr(5) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.TopSilkScreen) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "TopSolderMask"
-                        strColorIndex = CStr(6) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.TopSolderMask) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "TopCopper"
-                        strColorIndex = CStr(7) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.TopCopper) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "2"
-                        strColorIndex = CStr(8) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.Layer2) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "3"
-                        strColorIndex = CStr(9) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.Layer3) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "4"
-                        strColorIndex = CStr(10) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.Layer4) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "5"
-                        strColorIndex = CStr(11) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.Layer5) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "BottomCopper"
-                        strColorIndex = CStr(12) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.BottomCopper) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "BottomSolderMask"
-                        strColorIndex = CStr(13) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.BottomSolderMask) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case "BottomSilkScreen"
-                        strColorIndex = CStr(14) & ", " & strRed & ", " & strGreen & ", " & strBlue
+                        strColorIndex = CStr(intColorIndex.BottomSilkScreen) & ", " & strRed & ", " & strGreen & ", " & strBlue
                     Case Else
                         MessageBox.Show("Additional cases need to be handled in EZPCBQuote; SetLayerColors;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Hand)
                 End Select
@@ -434,33 +434,33 @@ Partial Public Class EZPCBQuote
 
             Select Case strLayerType
                 Case "PlatedDrills"
-                    cstrLayerColorIndexes.Add(CStr(1) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.PlatedDrills) & ", " & strLayerName)
                 Case "NonPlatedDrills"
-                    cstrLayerColorIndexes.Add(CStr(2) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.NonPlatedDrills) & ", " & strLayerName)
                 Case "InternalRouts"
-                    cstrLayerColorIndexes.Add(CStr(3) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.InternalRouts) & ", " & strLayerName)
                 Case "BoardOutline"
-                    cstrLayerColorIndexes.Add(CStr(4) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.BoardOutline) & ", " & strLayerName)
                 Case "TopSilkScreen"
-                    cstrLayerColorIndexes.Add(CStr(5) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.TopSilkScreen) & ", " & strLayerName)
                 Case "TopSolderMask"
-                    cstrLayerColorIndexes.Add(CStr(6) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.TopSolderMask) & ", " & strLayerName)
                 Case "TopCopper"
-                    cstrLayerColorIndexes.Add(CStr(7) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.TopCopper) & ", " & strLayerName)
                 Case "2"
-                    cstrLayerColorIndexes.Add(CStr(8) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.Layer2) & ", " & strLayerName)
                 Case "3"
-                    cstrLayerColorIndexes.Add(CStr(9) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.Layer3) & ", " & strLayerName)
                 Case "4"
-                    cstrLayerColorIndexes.Add(CStr(10) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.Layer4) & ", " & strLayerName)
                 Case "5"
-                    cstrLayerColorIndexes.Add(CStr(11) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.Layer5) & ", " & strLayerName)
                 Case "BottomCopper"
-                    cstrLayerColorIndexes.Add(CStr(12) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.BottomCopper) & ", " & strLayerName)
                 Case "BottomSolderMask"
-                    cstrLayerColorIndexes.Add(CStr(13) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.BottomSolderMask) & ", " & strLayerName)
                 Case "BottomSilkScreen"
-                    cstrLayerColorIndexes.Add(CStr(14) & ", " & strLayerName)
+                    cstrLayerColorIndexes.Add(CStr(intColorIndex.BottomSilkScreen) & ", " & strLayerName)
             End Select
         Next
 
