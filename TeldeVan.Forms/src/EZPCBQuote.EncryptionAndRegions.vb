@@ -166,7 +166,7 @@ Partial Class EZPCBQuote
         If Not strGrapicRegions.IndexOf("|"c) = -1 Then
             'Then there are multiple separate regions
             lblGeographicRegion_Name.Text = "Multiple"
-            lblGeographicRegion_Flag.ImageIndex = 13
+            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Multiple
         Else
             If Not strGrapicRegions.IndexOf(","c) = -1 Then
                 'Then there are multiple Factories in different regions, but this is going to work for the pcb vendor case
@@ -175,22 +175,22 @@ Partial Class EZPCBQuote
                     Select Case astrNextParts(0).Trim()
                         Case "North America"
                             lblGeographicRegion_Name.Text = "North America"
-                            lblGeographicRegion_Flag.ImageIndex = 0
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.North_America
                         Case "South America"
                             lblGeographicRegion_Name.Text = "South America"
-                            lblGeographicRegion_Flag.ImageIndex = 1
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.South_America
                         Case "Europe"
                             lblGeographicRegion_Name.Text = "Europe"
-                            lblGeographicRegion_Flag.ImageIndex = 2
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Europe
                         Case "Africa"
                             lblGeographicRegion_Name.Text = "Africa"
-                            lblGeographicRegion_Flag.ImageIndex = 3
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Africa
                         Case "Asia"
                             lblGeographicRegion_Name.Text = "Asia"
-                            lblGeographicRegion_Flag.ImageIndex = 4
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Asia
                         Case "Australia"
                             lblGeographicRegion_Name.Text = "Australia"
-                            lblGeographicRegion_Flag.ImageIndex = 5
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Australia
                         Case Else
                             System.Windows.Forms.MessageBox.Show("Additional cases need to be handled in EZPCBQuote; UpdateGeographicRegionLabel;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Select
@@ -198,25 +198,25 @@ Partial Class EZPCBQuote
                     Select Case astrNextParts(1).Trim()
                         Case "United States"
                             lblGeographicRegion_Name.Text = "USA"
-                            lblGeographicRegion_Flag.ImageIndex = 6
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.USA
                         Case "Canada"
                             lblGeographicRegion_Name.Text = "Canada"
-                            lblGeographicRegion_Flag.ImageIndex = 7
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Canada
                         Case "Mexico"
                             lblGeographicRegion_Name.Text = "Mexico"
-                            lblGeographicRegion_Flag.ImageIndex = 8
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Mexico
                         Case "Southern Europe"
                             lblGeographicRegion_Name.Text = "Southern Europe"
-                            lblGeographicRegion_Flag.ImageIndex = 9
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Southern_Europe
                         Case "Northern Europe"
                             lblGeographicRegion_Name.Text = "Northern Europe"
-                            lblGeographicRegion_Flag.ImageIndex = 10
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Northern_Europe
                         Case "Eastern Europe"
                             lblGeographicRegion_Name.Text = "Eastern Europe"
-                            lblGeographicRegion_Flag.ImageIndex = 11
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Eastern_Europe
                         Case "Western Europe"
                             lblGeographicRegion_Name.Text = "Western Europe"
-                            lblGeographicRegion_Flag.ImageIndex = 12
+                            lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Western_Europe
                         Case Else
                             System.Windows.Forms.MessageBox.Show("Additional cases need to be handled in EZPCBQuote; UpdateGeographicRegionLabel;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Select
@@ -226,22 +226,22 @@ Partial Class EZPCBQuote
                 Select Case strGrapicRegions.Trim()
                     Case "North America"
                         lblGeographicRegion_Name.Text = "North America"
-                        lblGeographicRegion_Flag.ImageIndex = 0
+                        lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.North_America
                     Case "South America"
                         lblGeographicRegion_Name.Text = "South America"
-                        lblGeographicRegion_Flag.ImageIndex = 1
+                        lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.South_America
                     Case "Europe"
                         lblGeographicRegion_Name.Text = "Europe"
-                        lblGeographicRegion_Flag.ImageIndex = 2
+                        lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Europe
                     Case "Africa"
                         lblGeographicRegion_Name.Text = "Africa"
-                        lblGeographicRegion_Flag.ImageIndex = 3
+                        lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Africa
                     Case "Asia"
                         lblGeographicRegion_Name.Text = "Asia"
-                        lblGeographicRegion_Flag.ImageIndex = 4
+                        lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Asia
                     Case "Australia"
                         lblGeographicRegion_Name.Text = "Australia"
-                        lblGeographicRegion_Flag.ImageIndex = 5
+                        lblGeographicRegion_Flag.ImageIndex = GeographicRegionFlags.Australia
                     Case Else
                         System.Windows.Forms.MessageBox.Show("Additional cases need to be handled in EZPCBQuote; UpdateGeographicRegionLabel;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Select
