@@ -91,18 +91,18 @@ Partial Public Class EZPCBQuote
                             ' that order. Any other status leaves the node image and the Next
                             ' state unchanged.
                             Case "OK"
-                                tvDFM.SelectedNode.ImageIndex = 0
-                                tvDFM.SelectedNode.SelectedImageIndex = 0
+                                tvDFM.SelectedNode.ImageIndex = DFM_Item.Check_OK
+                                tvDFM.SelectedNode.SelectedImageIndex = DFM_Item.Check_OK
                                 Me.NextButtonStatus = "Enabled"
                             Case "Question"
-                                tvDFM.SelectedNode.ImageIndex = 1
-                                tvDFM.SelectedNode.SelectedImageIndex = 1
+                                tvDFM.SelectedNode.ImageIndex = DFM_Item.Question
+                                tvDFM.SelectedNode.SelectedImageIndex = DFM_Item.Question
                                 Me.NextButtonStatus = "Disabled"
                             ' A warning changes the Next state only for the control names listed
                             ' below. Any other warning keeps the Next state as it was.
                             Case "Warning"
-                                tvDFM.SelectedNode.ImageIndex = 2
-                                tvDFM.SelectedNode.SelectedImageIndex = 2
+                                tvDFM.SelectedNode.ImageIndex = DFM_Item.Warning
+                                tvDFM.SelectedNode.SelectedImageIndex = DFM_Item.Warning
 
                                 'Is there a setting to stop processing if warnings are found?
                                 'Are we processing a control set to return warnings?
@@ -115,8 +115,8 @@ Partial Public Class EZPCBQuote
                                         End If
                                 End Select
                             Case "Error"
-                                tvDFM.SelectedNode.ImageIndex = 3
-                                tvDFM.SelectedNode.SelectedImageIndex = 3
+                                tvDFM.SelectedNode.ImageIndex = DFM_Item.Cross_Error
+                                tvDFM.SelectedNode.SelectedImageIndex = DFM_Item.Cross_Error
                                 Me.NextButtonStatus = "Disabled"
                         End Select
                         Me.AddItemToQuoteLog(DFMRuleName & " exited on ")

@@ -329,8 +329,8 @@ Partial Public Class EZPCBQuote
                                                         ' A new category starts with the collapsed Question
                                                         ' folder (5), which matches the Question image (1)
                                                         ' given to each new rule in SetTreeViewFolderImage.
-                                                        newTreeNode.ImageIndex = 5
-                                                        newTreeNode.SelectedImageIndex = 5
+                                                        newTreeNode.ImageIndex = DFM_Item.ClosedFolder_Question
+                                                        newTreeNode.SelectedImageIndex = DFM_Item.ClosedFolder_Question
                                                         Me.tvDFM.Nodes.Add(newTreeNode)
                                                         nodeIndex = Me.tvDFM.Nodes.IndexOf(newTreeNode)
                                                     Case "Rule"
@@ -340,8 +340,8 @@ Partial Public Class EZPCBQuote
                                                                     treeNode = New TreeNode
                                                                     treeNode.Name = ruleNode.InnerText
                                                                     treeNode.Text = ruleNode.InnerText
-                                                                    treeNode.ImageIndex = 1
-                                                                    treeNode.SelectedImageIndex = 1
+                                                                    treeNode.ImageIndex = DFM_Item.Question
+                                                                    treeNode.SelectedImageIndex = DFM_Item.Question
                                                                     Me.tvDFM.Nodes(nodeIndex).Nodes.Add(treeNode)
 
                                                                     ' Tree rule names are kept in load order, in step
@@ -473,13 +473,13 @@ Partial Public Class EZPCBQuote
                 For Each treeNode In nodeFolder.Nodes
                     ' Get the image type for the treeNode
                     Select Case treeNode.ImageIndex
-                        Case 0
+                        Case DFM_Item.Check_OK
                             ' Do nothing if the DFM Rule was not executed
-                        Case 1
+                        Case DFM_Item.Question
                             If strDFMImageType <> "Warning" Then strDFMImageType = "Question"
-                        Case 2
+                        Case DFM_Item.Warning
                             strDFMImageType = "Warning"
-                        Case 3
+                        Case DFM_Item.Cross_Error
                             strDFMImageType = "Error"
                             ' An error child decides the folder, so the remaining children are not
                             ' examined.
@@ -491,38 +491,38 @@ Partial Public Class EZPCBQuote
                     Case "OK"
                         ' All the children have passed so turn the folder green OK
                         If nodeFolder.IsExpanded Then
-                            nodeFolder.ImageIndex = 8
-                            nodeFolder.SelectedImageIndex = 8
+                            nodeFolder.ImageIndex = DFM_Item.OpenFolder_OK
+                            nodeFolder.SelectedImageIndex = DFM_Item.OpenFolder_OK
                         Else
-                            nodeFolder.ImageIndex = 4
-                            nodeFolder.SelectedImageIndex = 4
+                            nodeFolder.ImageIndex = DFM_Item.ClosedFolder_OK
+                            nodeFolder.SelectedImageIndex = DFM_Item.ClosedFolder_OK
                         End If
                     Case "Question"
                         ' Turn the Parent Node folder image a Yellow color to indicate question
                         If nodeFolder.IsExpanded Then
-                            nodeFolder.ImageIndex = 9
-                            nodeFolder.SelectedImageIndex = 9
+                            nodeFolder.ImageIndex = DFM_Item.OpenFolder_Question
+                            nodeFolder.SelectedImageIndex = DFM_Item.OpenFolder_Question
                         Else
-                            nodeFolder.ImageIndex = 5
-                            nodeFolder.SelectedImageIndex = 5
+                            nodeFolder.ImageIndex = DFM_Item.ClosedFolder_Question
+                            nodeFolder.SelectedImageIndex = DFM_Item.ClosedFolder_Question
                         End If
                     Case "Warning"
                         ' Turn the Parent Node folder image a Red color to indicate warning
                         If nodeFolder.IsExpanded Then
-                            nodeFolder.ImageIndex = 10
-                            nodeFolder.SelectedImageIndex = 10
+                            nodeFolder.ImageIndex = DFM_Item.OpenFolder_Warning
+                            nodeFolder.SelectedImageIndex = DFM_Item.OpenFolder_Warning
                         Else
-                            nodeFolder.ImageIndex = 6
-                            nodeFolder.SelectedImageIndex = 6
+                            nodeFolder.ImageIndex = DFM_Item.ClosedFolder_Warning
+                            nodeFolder.SelectedImageIndex = DFM_Item.ClosedFolder_Warning
                         End If
                     Case "Error"
                         ' Turn the Parent Node folder image a Red color to indicate error
                         If nodeFolder.IsExpanded Then
-                            nodeFolder.ImageIndex = 11
-                            nodeFolder.SelectedImageIndex = 11
+                            nodeFolder.ImageIndex = DFM_Item.OpenFolder_Error
+                            nodeFolder.SelectedImageIndex = DFM_Item.OpenFolder_Error
                         Else
-                            nodeFolder.ImageIndex = 7
-                            nodeFolder.SelectedImageIndex = 7
+                            nodeFolder.ImageIndex = DFM_Item.ClosedFolder_Error
+                            nodeFolder.SelectedImageIndex = DFM_Item.ClosedFolder_Error
                         End If
                 End Select
             Next
@@ -546,20 +546,20 @@ Partial Public Class EZPCBQuote
                 ' Get the image type for the treeNode
                 Select Case nodeFolder.ImageIndex
                     ' Folder images outside 4 to 11 match no case and leave the status unchanged.
-                    Case 4, 8 ' These folders do not indicate an error condition so do nothing
-                    Case 5, 9
+                    Case DFM_Item.ClosedFolder_OK, DFM_Item.OpenFolder_OK ' These folders do not indicate an error condition so do nothing
+                    Case DFM_Item.ClosedFolder_Question, DFM_Item.OpenFolder_Question
                         ' Turn the Parent Node folder image a Yellow color to indicate question
                         If strDFMStatus <> "Error" Then
                             If strDFMStatus <> "Warning" Then
                                 strDFMStatus = "Question"
                             End If
                         End If
-                    Case 6, 10
+                    Case DFM_Item.ClosedFolder_Warning, DFM_Item.OpenFolder_Warning
                         ' Turn the Parent Node folder image a Red color to indicate warning
                         If strDFMStatus <> "Error" Then
                             strDFMStatus = "Warning"
                         End If
-                    Case 7, 11
+                    Case DFM_Item.ClosedFolder_Error, DFM_Item.OpenFolder_Error
                         ' Turn the Parent Node folder image a Red color to indicate error
                         strDFMStatus = "Error"
                 End Select

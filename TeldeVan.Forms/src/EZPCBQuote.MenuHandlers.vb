@@ -508,14 +508,14 @@ Partial Public Class EZPCBQuote
                 iMaxSeverity = tn.ImageIndex
             End If
             Select Case iMaxSeverity
-                Case 0
-                    tvea.Node.ImageIndex = 8
-                Case 1
-                    tvea.Node.ImageIndex = 9
-                Case 2
-                    tvea.Node.ImageIndex = 10
-                Case 3
-                    tvea.Node.ImageIndex = 11
+                Case DFM_Item.Check_OK
+                    tvea.Node.ImageIndex = DFM_Item.OpenFolder_OK
+                Case DFM_Item.Question
+                    tvea.Node.ImageIndex = DFM_Item.OpenFolder_Question
+                Case DFM_Item.Warning
+                    tvea.Node.ImageIndex = DFM_Item.OpenFolder_Warning
+                Case DFM_Item.Cross_Error
+                    tvea.Node.ImageIndex = DFM_Item.OpenFolder_Error
             End Select
         Next
         tvDFM.EndUpdate()
@@ -535,14 +535,14 @@ Partial Public Class EZPCBQuote
                 iMaxSeverity = tn.ImageIndex
             End If
             Select Case iMaxSeverity
-                Case 0
-                    tvea.Node.ImageIndex = 4
-                Case 1
-                    tvea.Node.ImageIndex = 5
-                Case 2
-                    tvea.Node.ImageIndex = 6
-                Case 3
-                    tvea.Node.ImageIndex = 7
+                Case DFM_Item.Check_OK
+                    tvea.Node.ImageIndex = DFM_Item.ClosedFolder_OK
+                Case DFM_Item.Question
+                    tvea.Node.ImageIndex = DFM_Item.ClosedFolder_Question
+                Case DFM_Item.Warning
+                    tvea.Node.ImageIndex = DFM_Item.ClosedFolder_Warning
+                Case DFM_Item.Cross_Error
+                    tvea.Node.ImageIndex = DFM_Item.ClosedFolder_Error
             End Select
         Next
         tvDFM.EndUpdate()

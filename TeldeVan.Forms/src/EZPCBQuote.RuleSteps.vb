@@ -439,8 +439,8 @@ Partial Public Class EZPCBQuote
                     If objRuleControl.ControlShouldBeSkipped = True Then ' Skip the current control ( rule )
 
                         lblDFMTitle.Text = strControlName
-                        tnParent.ImageIndex = 0
-                        tnParent.SelectedImageIndex = 0
+                        tnParent.ImageIndex = DFM_Item.Check_OK
+                        tnParent.SelectedImageIndex = DFM_Item.Check_OK
 
                         NextButtonStatus = "Enabled"
                         SetTreeViewFolderImage() ' tnParent.ImageIndex = 1 or 2 depending on previous status of the tree node Forms present or not
@@ -582,8 +582,8 @@ Partial Public Class EZPCBQuote
                     If objRuleControl.ControlShouldBeSkipped = True Then
 
                         lblDFMTitle.Text = strControlName
-                        tnParent.ImageIndex = 0
-                        tnParent.SelectedImageIndex = 0
+                        tnParent.ImageIndex = DFM_Item.Check_OK
+                        tnParent.SelectedImageIndex = DFM_Item.Check_OK
 
                         NextButtonStatus = "Enabled"
                         SetTreeViewFolderImage() ' tnParent.ImageIndex = 1 or 2 depending on previous status of the tree node Forms present or not

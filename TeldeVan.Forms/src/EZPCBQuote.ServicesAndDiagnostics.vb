@@ -80,11 +80,11 @@ Partial Public Class EZPCBQuote
                                         Case "Status"
                                             Select Case DFMResultsSettings.InnerText 'Status can be OK, Warning, or Error
                                                 Case "OK"
-                                                    intDFMStatus = 0
+                                                    intDFMStatus = DFM_Item.Check_OK
                                                 Case "Warning"
-                                                    intDFMStatus = 2
+                                                    intDFMStatus = DFM_Item.Warning
                                                 Case "Error"
-                                                    intDFMStatus = 3
+                                                    intDFMStatus = DFM_Item.Cross_Error
                                             End Select
 
                                             For Each tnCustomer As TreeNode In tvDFM.Nodes
