@@ -73,16 +73,16 @@ Partial Public Class EZPCBQuote
                         ' returns.
                         If Not cstrDFMResults.Count = 0 Then cstrDFMResults.Clear()
                         cstrDFMResults = ReadDFMResultsFile(strReturnedFromVMEZQ)
-                        Dim VMEZErrorVersion() As String
+                        Dim VMEZVersionInfo() As String
                         If cstrDFMResults.Count <> 0 Then
                             ' The first line is expected as "version, editor name". Without a
                             ' comma nothing is set, and strEditorName keeps its earlier value,
                             ' possibly Nothing. That falls to Case Else below.
                             If cstrDFMResults(0).Contains(",") Then
-                                VMEZErrorVersion = cstrDFMResults(0).Split(",")
-                                strVMEZVersionNumber = VMEZErrorVersion(0).Trim
-                                If VMEZErrorVersion.GetUpperBound(0) > 0 Then
-                                    strEditorName = VMEZErrorVersion(1).Trim
+                                VMEZVersionInfo = cstrDFMResults(0).Split(",")
+                                strVMEZVersionNumber = VMEZVersionInfo(0).Trim
+                                If VMEZVersionInfo.GetUpperBound(0) > 0 Then
+                                    strEditorName = VMEZVersionInfo(1).Trim
                                 End If
                             End If
                         End If
