@@ -209,10 +209,10 @@ Partial Public Class EZPCBQuote
                 ' the XML after it may. This parsing sits outside the Try, so a value with no bar
                 ' fails here instead of showing a message.
                 Dim intIndexOfBar As Integer = strValueToSet.IndexOf("|"c)
-                Dim strZipFileName As String = strValueToSet.Substring(0, intIndexOfBar)
+                Dim strXMZFileName As String = strValueToSet.Substring(0, intIndexOfBar)
                 Dim strXMLString As String = strValueToSet.Substring(intIndexOfBar + 1)
                 Try
-                    EncryptXMLString(strXMLString, strZipFileName)
+                    EncryptXMLString(strXMLString, strXMZFileName)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message)
                 End Try

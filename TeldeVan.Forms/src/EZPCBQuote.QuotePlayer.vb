@@ -44,8 +44,8 @@ Partial Public Class EZPCBQuote
         ' If the rule set cannot be decrypted or rebuilt, the message is shown and the stop still
         ' completes: the tree is collapsed and the welcome control is shown.
         Try
-          Dim strSelectedNodeXML As String = DecryptXMZFile(strPreviouslySelectedDFMRuleSetFileName)
-          BuildDFMTreeView(strSelectedNodeXML, strPreviouslySelectedDFMRuleSetFileName)
+          Dim strDFMRuleSetXML As String = DecryptXMZFile(strPreviouslySelectedDFMRuleSetFileName)
+          BuildDFMTreeView(strDFMRuleSetXML, strPreviouslySelectedDFMRuleSetFileName)
         Catch ex As Exception
           MessageBox.Show(ex.Message)
         End Try
