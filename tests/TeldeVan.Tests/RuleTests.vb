@@ -1,5 +1,5 @@
 ''' <summary>
-''' J4: the DFM rule checks, run from the rule tree after Start the way a user steps through them
+''' The DFM rule checks, run from the rule tree after Start the way a user steps through them
 ''' (Next, Ignore Errors, the rules' own buttons), on the host stand-in's sample replies of a 4-layer
 ''' board and on a second replies folder (data/rules/other).
 ''' </summary>
@@ -280,8 +280,7 @@ Public Class RuleTests
                        ' The outline's and the internal rout layer's paths each leave an open end.
                        StepTo(host, "Format Rout Data")
                        Assert.Equal("2 Warnings", q.lblWarnings.Text)
-                       Dim format As CMST_Format_Rout_Data = Rule(Of CMST_Format_Rout_Data)(host)
-                       format.btnAcceptResults.PerformClick()
+                       Rule(Of CMST_Format_Rout_Data)(host).btnAcceptResults.PerformClick()
 
                        NextRule(host)
                        Assert.Equal("Hole Density", RuleShown(host))
