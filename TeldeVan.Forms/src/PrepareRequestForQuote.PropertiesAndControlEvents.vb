@@ -323,9 +323,6 @@ Partial Public Class PrepareRequestForQuote
                 rqo.Dispose()
 
             Case "btnSendQuoteRequest"
-                ' This is set before validation runs. Any click of this button, even one that
-                ' fails the checks, stops the unsent-request warning in btnStartNewJob.
-                blnRequestQuoteButtonClicked = True
                 ' Only "OK" and "Missing Fax Info" are acted on. Any other result leaves the form
                 ' as it is.
                 Dim result As String = CheckIfAllInfoSupplied()
@@ -333,6 +330,8 @@ Partial Public Class PrepareRequestForQuote
                     Case "OK"
                         Dim strSaveQuoteInfoResults As String = SaveQuoteInfo()
                         If strSaveQuoteInfoResults = "OK" Then 'strSaveQuoteInfoResults = "OK", meaning no error occurred in saving Quote Info to layout.
+                            ' Once the request goes out, btnStartNewJob no longer warns of an unsent request.
+                            blnRequestQuoteButtonClicked = True
                             Dim strFailedEmailAttempts As New Collection(Of String)
                             tsslMain.Text = "Sending Request for Quote via email."
                             ' Refresh paints the status text before the e-mail loop blocks the UI
@@ -571,7 +570,7 @@ Partial Public Class PrepareRequestForQuote
 
             Case "btnStartNewJob"
 
-                ' The confirmation appears only if Send has never been clicked while this form was
+                ' The confirmation appears only if no request has been sent while this form was
                 ' open.
                 If Not blnRequestQuoteButtonClicked Then
                     Dim result As DialogResult = MessageBox.Show("You have not yet sent the Quote Request for the current job." & vbCrLf & vbCrLf & _

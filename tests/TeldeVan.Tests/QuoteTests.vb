@@ -250,6 +250,9 @@ Public Class QuoteTests
                        actions(GetType(PrepareRequestForQuote)) =
                            Sub(frm)
                                Dim prepare As PrepareRequestForQuote = DirectCast(frm, PrepareRequestForQuote)
+                               ' Refused for the missing details: nothing is sent, so a new job asks first (answered No).
+                               prepare.btnSendQuoteRequest.PerformClick()
+                               prepare.btnStartNewJob.PerformClick()
                                prepare.txtFirstName_Germany.Text = "Dana"
                                prepare.txtLastName_Germany.Text = "Designer"
                                prepare.txtStreetAddress_Germany.Text = "Hauptstrasse 1"
@@ -285,12 +288,14 @@ Public Class QuoteTests
                                DirectCast(frm, SaveJobNumberAndPassword).OK_Button.PerformClick()
                            End Sub
                        actions(FileDialogForm) = Sub(frm) AcceptFileDialog(frm, Nothing)
-                       dialogs.Answer = Acting(actions)
+                       Dim answerActing As Func(Of Form, String, DialogResult?) = Acting(actions)
+                       dialogs.Answer = Function(frm, strText) If(strText.StartsWith("Quote Request not sent."), DialogResult.No, answerActing(frm, strText))
 
                        AnalyzeAndGetAQuote(Program.Start(), Function(welcome) welcome.optEurope, actions)
 
                        ' No relay dropped a setting on its way to the host.
                        Assert.False(dialogs.SeenText("SetEZPCBQuoteProperty_EventRaised_From_AnalyzeMyDesign"))
+                       Assert.True(dialogs.SeenText("You have not yet sent the Quote Request"))
                        Assert.True(dialogs.SeenText("Job details successfully submitted"))
                        ' An Elite vendor's logo in the list selects it, as its name does.
                        Assert.Equal("LeitOn GmbH", strEliteClicked)
