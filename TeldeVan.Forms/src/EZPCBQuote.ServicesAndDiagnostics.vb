@@ -377,7 +377,7 @@ Partial Public Class EZPCBQuote
                 End If
             Case "790", "820", "850" 'EZPCB Vendors
                 Dim strWebsiteInExcelURL As String = ""
-                strWebsiteInExcelURL = "http://shop.quoteportal.example/pl_quote.php"
+                strWebsiteInExcelURL = "https://shop.quoteportal.example/pl_quote.php"
                 'Add job number as a parameter to the URL for future processing
                 strWebsiteInExcelURL &= "?job="
                 strWebsiteInExcelURL &= Uri.EscapeDataString(m_JobNumber)

@@ -177,7 +177,7 @@ Public Class MyWebBrowser
                 End If
             Case "790", "820", "850"
                 Dim strServer As String = ""
-                strServer = "http://shop.example/pl_quote.php"
+                strServer = "https://shop.example/pl_quote.php"
                 strServer += "?job="
                 strServer += Uri.EscapeDataString(m_JobNumber)
                 strServer += "&PCBSource="
