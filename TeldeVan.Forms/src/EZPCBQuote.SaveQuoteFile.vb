@@ -11,8 +11,8 @@ Imports System.Collections.ObjectModel
 Partial Public Class EZPCBQuote
   Inherits System.Windows.Forms.UserControl
 
-  'Only the types that a master binary file holds may be read from it:
-  Private Class MasterBinFileSerializationBinder
+  'Only the types that a master binary file (and a job's .ezj file) holds may be read from it:
+  Friend Class MasterBinFileSerializationBinder
     Inherits System.Runtime.Serialization.SerializationBinder
 
     ''' <summary>

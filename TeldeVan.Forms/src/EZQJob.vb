@@ -1351,6 +1351,7 @@ Friend Class EZQJob
 
     Dim fs As System.IO.FileStream = Nothing
     Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+    formatter.Binder = New EZPCBQuote.MasterBinFileSerializationBinder()
 
     Try
       fs = New System.IO.FileStream(strTempFileNameAndPath, System.IO.FileMode.Open)
