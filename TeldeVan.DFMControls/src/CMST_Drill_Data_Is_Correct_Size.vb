@@ -659,7 +659,7 @@ Public Class CMST_Drill_Data_Is_Correct_Size
                             lblName.InnerText = lblNext.Name
                             lblControl.AppendChild(lblName)
                             Dim lblImageIndex As XmlElement = xmlReportDOM.CreateElement("ImageIndex")
-                            lblControl.InnerText = lblNext.ImageIndex.ToString
+                            lblImageIndex.InnerText = lblNext.ImageIndex.ToString
                             lblControl.AppendChild(lblImageIndex)
                             'Append this element to the parent node
                             nodeControls.AppendChild(lblControl)

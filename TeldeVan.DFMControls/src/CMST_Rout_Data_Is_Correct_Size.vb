@@ -730,7 +730,7 @@ Public Class CMST_Rout_Data_Is_Correct_Size
                         xmlLabelCourseElement.AppendChild(xmlLabelNameTag)
 
                         Dim xmlImageIndexTag As Xml.XmlElement = xmlDoc.CreateElement("ImageIndex")
-                        xmlLabelCourseElement.InnerText = labNext.ImageIndex.ToString
+                        xmlImageIndexTag.InnerText = labNext.ImageIndex.ToString
                         xmlLabelCourseElement.AppendChild(xmlImageIndexTag)
 
                         'Add new graphics node under the DFMCourse node.
