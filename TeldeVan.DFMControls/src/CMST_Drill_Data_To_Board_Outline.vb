@@ -241,9 +241,9 @@ Public Class CMST_Drill_Data_To_Board_Outline
             Case "mil"
                 strTolerance = "1"
             Case "cm"
-                strTolerance = "0.0004"
+                strTolerance = "0.00254"
             Case "mm"
-                strTolerance = "0.4"
+                strTolerance = "0.0254"
             Case Else
                 MessageBox.Show("Unexpected value encountered in CMST_Drill_Data_To_Board_Outline", "Alert to Programmer!", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Select

@@ -257,6 +257,18 @@ Public Class RuleTests
                        NextRule(host)
                        Assert.Equal("Drill Data To Board Outline", RuleShown(host))
                        Assert.Equal("OK", Rule(Of CMST_Drill_Data_To_Board_Outline)(host).DFMStatus)
+                       ' In a millimetre editor the plated drills reach 0.5 mm past the outline; Auto Align
+                       ' allows them 0.001 in (0.0254 mm).
+                       Dim strMillimetres As String = Replies()
+                       File.WriteAllText(Path.Combine(strMillimetres, "GetUnits.txt"), "mm")
+                       File.WriteAllText(Path.Combine(strMillimetres, "GetDimensions.2.txt"), "2, -0.5000, 0.5000, 3.5000, 2.5000")
+                       host.RepliesDirectory = strMillimetres
+                       Dim drills As CMST_Drill_Data_To_Board_Outline = Rule(Of CMST_Drill_Data_To_Board_Outline)(host)
+                       drills.btnReCheck.PerformClick()
+                       drills.btnAutoAlignDrillData.PerformClick()
+                       Assert.Equal(1, Sent(host, "AlignDrillLayer, 2, 6, 0.0254"))
+                       host.RepliesDirectory = Program.SampleReplies
+                       drills.btnReCheck.PerformClick()
 
                        ' The rout layer's slots become drill hits; Do Now moves them to the plated drill layer.
                        NextRule(host)
