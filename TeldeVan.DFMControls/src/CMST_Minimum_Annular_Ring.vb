@@ -312,7 +312,7 @@ Public Class CMST_Minimum_Annular_Ring
                          "1LayerCopperOnBottomWithMask"
                         strLayerName = "BottomCopper"
                         strLayerNumber = GetLayerNumberOf(strLayerName, cstrLayerNames)
-                        DetermineLayersToCheck &= ", " & strLayerNumber
+                        DetermineLayersToCheck = strLayerNumber
 
                     Case "2LayerWithoutMask",
                          "2LayerWithMask"

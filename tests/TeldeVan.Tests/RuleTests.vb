@@ -547,6 +547,21 @@ Public Class RuleTests
                End Sub)
     End Sub
 
+    ''' <summary>On a one-sided board with copper on the bottom, the annular rings are checked on bottom copper alone.</summary>
+    <Fact>
+    Public Sub OneLayerBoardOnBottomChecksRingsOnBottomCopper()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim host As HostWindow = StartQuote(dialogs)
+                       Rule(Of PUCM_Select_Specs)(host).opt1LayerCopperOnBottomWithMask.Checked = True
+
+                       StepTo(host, "Minimum Annular Ring")
+                       Assert.Equal("MinimumDrillRegions, 2, 0.008, 0.005, 9", host.Requests.Last(Function(r) r.StartsWith("MinimumDrillRegions")))
+                   End Using
+               End Sub)
+    End Sub
+
     ''' <summary>The inner rows are chosen from their combos; the rows Auto Load filled keep their layers.</summary>
     <Fact>
     Public Sub InnerLayersChosenFromTheirCombos()
