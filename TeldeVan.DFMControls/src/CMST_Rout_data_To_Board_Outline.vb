@@ -862,7 +862,7 @@ Public Class CMST_Rout_Data_To_Board_Outline   '3-14-13
                     For Each ctlAny In grpLayerType.Controls
                         If ctlAny.GetType.Name = "Label" Then
                             lblStatus = DirectCast(ctlAny, Label)
-                            If lblStatus.Name = "lblStatus" & strLayerType Then
+                            If lblStatus.Name = "lblStatusPlatedRouts" Then
                                 If strCheckResults = "Error" Then
                                     lblStatus.ImageIndex = 1
                                 Else
@@ -899,7 +899,7 @@ Public Class CMST_Rout_Data_To_Board_Outline   '3-14-13
                     For Each ctlAny In grpLayerType.Controls
                         If ctlAny.GetType.Name = "Label" Then
                             lblStatus = DirectCast(ctlAny, Label)
-                            If lblStatus.Name = "lblStatus" & strLayerType Then
+                            If lblStatus.Name = "lblStatusNonPlatedRouts" Then
                                 If strCheckResults = "Error" Then
                                     lblStatus.ImageIndex = 1
                                 Else

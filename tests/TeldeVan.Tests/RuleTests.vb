@@ -289,6 +289,17 @@ Public Class RuleTests
                        Assert.Equal("Only Preset Sizes", RuleShown(host))
                        Assert.Equal("Error", Rule(Of CMST_Only_Preset_Sizes)(host).DFMStatus)
 
+                       ' The plated rout layer reaches 0.010 in past the outline's left edge: its status shows the error.
+                       StepTo(host, "Rout Data To Board Outline")
+                       Dim routs As CMST_Rout_Data_To_Board_Outline = Rule(Of CMST_Rout_Data_To_Board_Outline)(host)
+                       host.RepliesDirectory = Replies()
+                       File.WriteAllText(Path.Combine(host.RepliesDirectory, "GetDimensions.12.txt"), "12, -0.0100, 0.5000, 3.5000, 2.5000")
+                       routs.btnReCheck.PerformClick()
+                       Assert.Equal("Error", routs.DFMStatus)
+                       Assert.Equal(1, Program.Find(Of Label)(routs.grpLayerType).Single(Function(lbl) lbl.Name = "lblStatusPlatedRouts").ImageIndex)
+                       host.RepliesDirectory = Program.SampleReplies
+                       routs.btnReCheck.PerformClick()
+
                        ' The outline's and the internal rout layer's paths each leave an open end.
                        StepTo(host, "Format Rout Data")
                        Assert.Equal("2 Warnings", q.lblWarnings.Text)
