@@ -552,7 +552,11 @@ Public Class frmShowNextError
                 pnlMinimumTraceWidth.SelectedCostType = m_SelectedCostType
                 pnlMinimumTraceWidth.Parent = pnlDetails_Top
                 pnlMinimumTraceWidth.Dock = DockStyle.Fill
+                ' ActivatePanel runs again each time the details open, so each handler is
+                ' removed before it is added and stays attached once.
+                RemoveHandler pnlMinimumTraceWidth.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
                 AddHandler pnlMinimumTraceWidth.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
+                RemoveHandler pnlMinimumTraceWidth.SetMainFormProperty_Event, AddressOf SetMainFormProperty_EventRaised_FromShowNextError
                 AddHandler pnlMinimumTraceWidth.SetMainFormProperty_Event, AddressOf SetMainFormProperty_EventRaised_FromShowNextError
 
                 pnlMinimumTraceWidth.BringToFront()
@@ -665,7 +669,9 @@ Public Class frmShowNextError
                 pnlMinimumSpacing.SelectedCostType = m_SelectedCostType
                 pnlMinimumSpacing.Parent = pnlDetails_Top
                 pnlMinimumSpacing.Dock = DockStyle.Fill
+                RemoveHandler pnlMinimumSpacing.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
                 AddHandler pnlMinimumSpacing.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
+                RemoveHandler pnlMinimumSpacing.SetMainFormProperty_Event, AddressOf SetMainFormProperty_EventRaised_FromShowNextError
                 AddHandler pnlMinimumSpacing.SetMainFormProperty_Event, AddressOf SetMainFormProperty_EventRaised_FromShowNextError
 
                 pnlMinimumSpacing.BringToFront()
@@ -760,6 +766,7 @@ Public Class frmShowNextError
             Case "DFM Errors - Minimum Character Thickness"
                 pnlMinimumCharacterThickness.Parent = pnlDetails_Top
                 pnlMinimumCharacterThickness.Dock = DockStyle.Fill
+                RemoveHandler pnlMinimumCharacterThickness.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
                 AddHandler pnlMinimumCharacterThickness.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
 
                 pnlMinimumCharacterThickness.BringToFront()
@@ -800,6 +807,7 @@ Public Class frmShowNextError
             Case "DFM Errors - Minimum Character Spacing", "DFM Errors - Minimum Web"
                 pnlMinimumCharacterSpacing.Parent = pnlDetails_Top
                 pnlMinimumCharacterSpacing.Dock = DockStyle.Fill
+                RemoveHandler pnlMinimumCharacterSpacing.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
                 AddHandler pnlMinimumCharacterSpacing.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
 
                 pnlMinimumCharacterSpacing.BringToFront()
@@ -840,6 +848,7 @@ Public Class frmShowNextError
             Case "DFM Errors - Drill Voids"
                 pnlDrillVoids.Parent = pnlDetails_Top
                 pnlDrillVoids.Dock = DockStyle.Fill
+                RemoveHandler pnlDrillVoids.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
                 AddHandler pnlDrillVoids.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
 
                 pnlDrillVoids.BringToFront()
@@ -853,6 +862,7 @@ Public Class frmShowNextError
             Case "DFM Errors - Minimum Drill Clearance"
                 pnlMinimumDrillClearance.Parent = pnlDetails_Top
                 pnlMinimumDrillClearance.Dock = DockStyle.Fill
+                RemoveHandler pnlMinimumDrillClearance.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
                 AddHandler pnlMinimumDrillClearance.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
 
                 pnlMinimumDrillClearance.BringToFront()
@@ -866,6 +876,7 @@ Public Class frmShowNextError
             Case "DFM Errors - Minimum Annular Ring"
                 pnlMinimumDrillPad.Parent = pnlDetails_Top
                 pnlMinimumDrillPad.Dock = DockStyle.Fill
+                RemoveHandler pnlMinimumDrillPad.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
                 AddHandler pnlMinimumDrillPad.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
 
                 pnlMinimumDrillPad.BringToFront()
@@ -880,6 +891,7 @@ Public Class frmShowNextError
             Case "DFM Errors - Minimum Edge Clearance"
                 pnlMinimumEdgeClearance.Parent = pnlDetails_Top
                 pnlMinimumEdgeClearance.Dock = DockStyle.Fill
+                RemoveHandler pnlMinimumEdgeClearance.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
                 AddHandler pnlMinimumEdgeClearance.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
 
                 pnlMinimumEdgeClearance.BringToFront()

@@ -175,7 +175,7 @@ Public Class ReviewTests
                        panel.chkShowErrors.CheckState = CheckState.Unchecked
                        Assert.Equal({"3 Error Markers", "6, Arrow, 1.0000, 0.5000, 1.0035, 0.5000"},
                                     File.ReadAllLines(strMarkerFile).Take(2).Select(Function(s) If(s.Contains(" created"), s.Remove(s.IndexOf(" created")), s)))
-                       Assert.Equal("ShowErrors, True, ErrorMarkers.txt", host.Requests.Distinct().Single())
+                       Assert.Equal("ShowErrors, True, ErrorMarkers.txt", host.Requests.Single())
 
                        Dim steps As New List(Of String)
                        For intStep As Integer = 1 To 2
