@@ -86,7 +86,9 @@ Public Class ShowNextError_MinimumCharacterSpacing
         strErrorsOrWarningsOrBoth = GetErrorMarkerString()
         ' The marker file has to be written before the refresh request below, because that request
         ' names the file.
-        CreateErrorMarkerFile(ErrorMarkersCollection, 0, ErrorMarkersCollection.Count - 1, strErrorMarkerFileName)
+        ' Errors come first in the collection and warnings after them, so the choice picks the
+        ' range written: errors alone, warnings alone, or the whole collection for both.
+        CreateErrorMarkerFile(ErrorMarkersCollection, If(strErrorsOrWarningsOrBoth = "Warnings", ErrorCount, 0), If(strErrorsOrWarningsOrBoth = "Errors", ErrorCount, ErrorMarkersCollection.Count) - 1, strErrorMarkerFileName)
         WaitFor_DFMResults("No", "ShowErrors, True, " & strErrorMarkerFileName)
     End Sub
 

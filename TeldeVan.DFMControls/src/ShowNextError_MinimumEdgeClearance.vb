@@ -100,8 +100,9 @@ Public Class ShowNextError_MinimumEdgeClearance
         'This variable will be written into the "ErrorMarkers.txt" file.
         strErrorsOrWarningsOrBoth = GetErrorMarkerString()
 
-        'Create the Marker file based on the new check box selections
-        CreateErrorMarkerFile(ErrorMarkersCollection, 0, ErrorMarkersCollection.Count - 1, strErrorMarkerFileName)
+        'Create the Marker file based on the new check box selections: errors come first in the
+        'collection and warnings after them.
+        CreateErrorMarkerFile(ErrorMarkersCollection, If(strErrorsOrWarningsOrBoth = "Warnings", ErrorCount, 0), If(strErrorsOrWarningsOrBoth = "Errors", ErrorCount, ErrorMarkersCollection.Count) - 1, strErrorMarkerFileName)
 
         'With the new marker file, we now need to "Display only the selected results" for the given error
         'Call the DFM DLL.

@@ -173,8 +173,8 @@ Public Class ReviewTests
                        File.Delete(strMarkerFile)
                        host.Requests.Clear()
                        panel.chkShowErrors.CheckState = CheckState.Unchecked
-                       Assert.Equal({"3 Error Markers", "6, Arrow, 1.0000, 0.5000, 1.0035, 0.5000"},
-                                    File.ReadAllLines(strMarkerFile).Take(2).Select(Function(s) If(s.Contains(" created"), s.Remove(s.IndexOf(" created")), s)))
+                       Assert.Equal({"3 Error Markers", "7, Arrow, 2.0000, 1.0000, 2.0055, 1.0000"},
+                                    File.ReadAllLines(strMarkerFile).Select(Function(s) If(s.Contains(" created"), s.Remove(s.IndexOf(" created")), s)))
                        Assert.Equal("ShowErrors, True, ErrorMarkers.txt", host.Requests.Single())
 
                        Dim steps As New List(Of String)
