@@ -85,9 +85,9 @@ Public Class ShowNextError_HoleSpacing
         'Only errors checkbox checked = show errors only.
         strErrorsOrWarningsOrBoth = GetErrorMarkerString()
 
-        ' The marker file is rewritten from every marker, index 0 to Count - 1, before the next
-        ' call names that file.
-        Call CreateErrorMarkerFile(ErrorMarkersCollection, 0, ErrorMarkersCollection.Count - 1, strErrorMarkerFileName)
+        ' The marker file is rewritten before the next call names that file. Errors come first in
+        ' the collection and warnings after them, so the choice picks the range written.
+        Call CreateErrorMarkerFile(ErrorMarkersCollection, If(strErrorsOrWarningsOrBoth = "Warnings", ErrorCount, 0), If(strErrorsOrWarningsOrBoth = "Errors", ErrorCount, ErrorMarkersCollection.Count) - 1, strErrorMarkerFileName)
 
         Call WaitFor_DFMResults("No", "ShowErrors, True, " & strErrorMarkerFileName)
     End Sub
@@ -108,5 +108,14 @@ Public Class ShowNextError_HoleSpacing
         End If
 
     End Function
+
+    ''' <summary>
+    ''' Handlers are attached only after the designer has set both boxes to Checked, so loading does
+    ''' not rewrite the marker file.
+    ''' </summary>
+    Private Sub ShowNextError_HoleSpacing_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        AddHandler chkShowErrors.CheckStateChanged, AddressOf chkCB_CheckStateChanged
+        AddHandler chkShowWarnings.CheckStateChanged, AddressOf chkCB_CheckStateChanged
+    End Sub
 
 End Class

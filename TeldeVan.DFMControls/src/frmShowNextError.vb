@@ -517,10 +517,14 @@ Public Class frmShowNextError
             Case "DFM Errors - Hole Spacing"
                 pnlHoleSpacing.Parent = pnlDetails_Top
                 pnlHoleSpacing.Dock = DockStyle.Fill
+                RemoveHandler pnlHoleSpacing.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
+                AddHandler pnlHoleSpacing.WaitFor_DFMResults_Event, AddressOf ShowNextError_EventRaised
                 pnlHoleSpacing.BringToFront()
 
                 pnlHoleSpacing.ErrorCount = ErrorCount
                 pnlHoleSpacing.WarningCount = WarningCount
+                pnlHoleSpacing.ErrorMarkersCollection = ErrorMarkersCollection
+                pnlHoleSpacing.TempDirectory = TempDirectory
                 If ErrorCount = 0 And WarningCount = 0 Then
                     pnlHoleSpacing.UpdateLabels("No Errors or Warnings")
                 End If

@@ -190,6 +190,39 @@ Public Class ReviewTests
     End Sub
 
     ''' <summary>
+    ''' On Hole Spacing, showing errors only writes the marker file with the errors alone and asks
+    ''' the host to show it.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowNextErrorShowsHoleSpacingErrorsOnly()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim driver As New DialogDriver(dialogs)
+                       driver.On(Of AnalyzeMyDesign)(Sub(analyzer) RunRuleFromAnalyzer(analyzer, "Hole Spacing"))
+                       Dim host As HostWindow = StartToBoardDimensions(Replies(), True)
+                       Assert.Null(driver.Failure)
+                       Dim quote As EZPCBQuote = host.EZPCBQuote
+                       Assert.Equal({"Hole Spacing", "2 Errors", "3 Warnings"}, {quote.lblDFMTitle.Text, quote.lblErrors.Text, quote.lblWarnings.Text})
+
+                       quote.btnFloat.PerformClick()
+                       Dim review As frmShowNextError = Application.OpenForms.OfType(Of frmShowNextError)().Single()
+                       Dim panel As ShowNextError_HoleSpacing = Program.Find(Of ShowNextError_HoleSpacing)(review).Single()
+                       review.tsbShowHideDetails.PerformClick()
+                       UI.Pump()
+                       Dim strMarkerFile As String = Path.Combine(Program.LocalDirectory, "Temp", "ErrorMarkers.txt")
+                       File.Delete(strMarkerFile)
+                       host.Requests.Clear()
+                       panel.chkShowWarnings.CheckState = CheckState.Unchecked
+                       Assert.Equal({"5 Error Markers", "2, Arrow, 1.000 in, 1.000 in, 1.033 in, 1.000 in", "2, Arrow, 2.000 in, 1.000 in, 2.036 in, 1.000 in"},
+                                    File.ReadAllLines(strMarkerFile).Select(Function(s) If(s.Contains(" created"), s.Remove(s.IndexOf(" created")), s)))
+                       Assert.Equal("ShowErrors, True, \ErrorMarkers.txt", host.Requests.Single())
+                       Assert.Empty(dialogs.Seen)
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>
     ''' On the sample board, Next from the last rule runs the DFM review of every checked rule;
     ''' its page marks each rule, the form report keeps status and counts, and Review DFM Results
     ''' shows the outcome and its report, and reruns the first rule in error; the review that
