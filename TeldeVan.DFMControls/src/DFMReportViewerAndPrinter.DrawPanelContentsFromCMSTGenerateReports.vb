@@ -643,7 +643,9 @@ Partial Public Class DFMReportViewerAndPrinter
                             BitmapFileName = BitmapFileNames.Item(iBitmap)
                             '            '  ----- Load current image
                             imgFileStream = New FileStream(BitmapFileName, FileMode.Open)
-                            imgImage = Image.FromStream(imgFileStream)
+                            Using imgLoaded As Image = Image.FromStream(imgFileStream)
+                                imgImage = New Bitmap(imgLoaded)
+                            End Using
                             imgFileStream.Close()
                             Dim MyPicture As New PictureBox
                             '            '  ----- With the picture control, you set the width and let
