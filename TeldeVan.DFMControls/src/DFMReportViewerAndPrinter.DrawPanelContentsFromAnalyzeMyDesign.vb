@@ -591,7 +591,9 @@ Partial Class DFMReportViewerAndPrinter
                             Dim fsImage As System.IO.FileStream = _
                                 New System.IO.FileStream(strBitmapFileFullPath, System.IO.FileMode.Open) 'This is a FileStream object, defined in System.IO namespace
 
-                            imgImage = System.Drawing.Image.FromStream(fsImage) 'Copy the stream into imgImage
+                            Using imgLoaded As Image = System.Drawing.Image.FromStream(fsImage)
+                                imgImage = New Bitmap(imgLoaded) 'Copy the stream into imgImage
+                            End Using
                             fsImage.Close()
 
                             'Now make the PictureBox
