@@ -194,6 +194,19 @@ Public Class VendorPageTests
                        Assert.False(dialogs.SeenText("Root element"), String.Join(vbLf, dialogs.Seen))
                        Assert.False(dialogs.SeenText("User ID"), String.Join(vbLf, dialogs.Seen))
 
+                       ' A job-number call that fails (the service's counter unreadable) stops the request: nothing is saved or sent.
+                       Dim strCounter As String = Path.Combine(strCommDirectory, "LastJobNumber.txt")
+                       Dim strLastJob As String = File.ReadAllText(strCounter)
+                       File.WriteAllText(strCounter, "")
+                       host.Requests.Clear()
+                       Try
+                           Child(Of Button)(page, "btnRequestQuote").PerformClick()
+                           UI.Pump()
+                       Finally
+                           File.WriteAllText(strCounter, strLastJob)
+                       End Try
+                       Assert.DoesNotContain(host.Requests, Function(r) r.StartsWith("SaveBinFile, "))
+
                        ' A host with no user ID installed answers "???": the page then requests no job.
                        Dim strReplies As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "no-user-id")
                        Directory.CreateDirectory(strReplies)
