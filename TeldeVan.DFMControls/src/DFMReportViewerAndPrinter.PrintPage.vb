@@ -1804,7 +1804,9 @@ Partial Public Class DFMReportViewerAndPrinter
                                             ' exist.
                                             Dim fsImageStream As New IO.FileStream(strBitmapFileFullPath, IO.FileMode.Open)
 
-                                            imgImage = Drawing.Image.FromStream(fsImageStream)
+                                            Using imgLoaded As Drawing.Image = Drawing.Image.FromStream(fsImageStream)
+                                                imgImage = New Drawing.Bitmap(imgLoaded)
+                                            End Using
 
                                             fsImageStream.Close()
 
@@ -1938,7 +1940,9 @@ Partial Public Class DFMReportViewerAndPrinter
 
                                 Dim fsImageStream As New IO.FileStream(strBitmapFileFullPath, IO.FileMode.Open)
 
-                                imgImage = Drawing.Image.FromStream(fsImageStream)
+                                Using imgLoaded As Drawing.Image = Drawing.Image.FromStream(fsImageStream)
+                                    imgImage = New Drawing.Bitmap(imgLoaded)
+                                End Using
 
                                 fsImageStream.Close()
 
