@@ -173,9 +173,9 @@ Public Class ReviewTests
                        File.Delete(strMarkerFile)
                        host.Requests.Clear()
                        panel.chkShowErrors.CheckState = CheckState.Unchecked
-                       Assert.Equal({"3 Error Markers", "6, Arrow, 1.0000, 0.5000, 1.0035, 0.5000"},
-                                    File.ReadAllLines(strMarkerFile).Take(2).Select(Function(s) If(s.Contains(" created"), s.Remove(s.IndexOf(" created")), s)))
-                       Assert.Equal("ShowErrors, True, ErrorMarkers.txt", host.Requests.Distinct().Single())
+                       Assert.Equal({"3 Error Markers", "7, Arrow, 2.0000, 1.0000, 2.0055, 1.0000"},
+                                    File.ReadAllLines(strMarkerFile).Select(Function(s) If(s.Contains(" created"), s.Remove(s.IndexOf(" created")), s)))
+                       Assert.Equal("ShowErrors, True, ErrorMarkers.txt", host.Requests.Single())
 
                        Dim steps As New List(Of String)
                        For intStep As Integer = 1 To 2
@@ -184,6 +184,39 @@ Public Class ReviewTests
                        Next
                        Assert.Equal({"1 of 1 Warnings", "1 of 1 Warnings"}, steps)
                        Assert.Equal("0.005500 in", panel.lblMS.Text)
+                       Assert.Empty(dialogs.Seen)
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' On Hole Spacing, showing errors only writes the marker file with the errors alone and asks
+    ''' the host to show it.
+    ''' </summary>
+    <Fact>
+    Public Sub ShowNextErrorShowsHoleSpacingErrorsOnly()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim driver As New DialogDriver(dialogs)
+                       driver.On(Of AnalyzeMyDesign)(Sub(analyzer) RunRuleFromAnalyzer(analyzer, "Hole Spacing"))
+                       Dim host As HostWindow = StartToBoardDimensions(Replies(), True)
+                       Assert.Null(driver.Failure)
+                       Dim quote As EZPCBQuote = host.EZPCBQuote
+                       Assert.Equal({"Hole Spacing", "2 Errors", "3 Warnings"}, {quote.lblDFMTitle.Text, quote.lblErrors.Text, quote.lblWarnings.Text})
+
+                       quote.btnFloat.PerformClick()
+                       Dim review As frmShowNextError = Application.OpenForms.OfType(Of frmShowNextError)().Single()
+                       Dim panel As ShowNextError_HoleSpacing = Program.Find(Of ShowNextError_HoleSpacing)(review).Single()
+                       review.tsbShowHideDetails.PerformClick()
+                       UI.Pump()
+                       Dim strMarkerFile As String = Path.Combine(Program.LocalDirectory, "Temp", "ErrorMarkers.txt")
+                       File.Delete(strMarkerFile)
+                       host.Requests.Clear()
+                       panel.chkShowWarnings.CheckState = CheckState.Unchecked
+                       Assert.Equal({"5 Error Markers", "2, Arrow, 1.000 in, 1.000 in, 1.033 in, 1.000 in", "2, Arrow, 2.000 in, 1.000 in, 2.036 in, 1.000 in"},
+                                    File.ReadAllLines(strMarkerFile).Select(Function(s) If(s.Contains(" created"), s.Remove(s.IndexOf(" created")), s)))
+                       Assert.Equal("ShowErrors, True, \ErrorMarkers.txt", host.Requests.Single())
                        Assert.Empty(dialogs.Seen)
                    End Using
                End Sub)

@@ -257,6 +257,18 @@ Public Class RuleTests
                        NextRule(host)
                        Assert.Equal("Drill Data To Board Outline", RuleShown(host))
                        Assert.Equal("OK", Rule(Of CMST_Drill_Data_To_Board_Outline)(host).DFMStatus)
+                       ' In a millimetre editor the plated drills reach 0.5 mm past the outline; Auto Align
+                       ' allows them 0.001 in (0.0254 mm).
+                       Dim strMillimetres As String = Replies()
+                       File.WriteAllText(Path.Combine(strMillimetres, "GetUnits.txt"), "mm")
+                       File.WriteAllText(Path.Combine(strMillimetres, "GetDimensions.2.txt"), "2, -0.5000, 0.5000, 3.5000, 2.5000")
+                       host.RepliesDirectory = strMillimetres
+                       Dim drills As CMST_Drill_Data_To_Board_Outline = Rule(Of CMST_Drill_Data_To_Board_Outline)(host)
+                       drills.btnReCheck.PerformClick()
+                       drills.btnAutoAlignDrillData.PerformClick()
+                       Assert.Equal(1, Sent(host, "AlignDrillLayer, 2, 6, 0.0254"))
+                       host.RepliesDirectory = Program.SampleReplies
+                       drills.btnReCheck.PerformClick()
 
                        ' The rout layer's slots become drill hits; Do Now moves them to the plated drill layer.
                        NextRule(host)
@@ -276,6 +288,17 @@ Public Class RuleTests
                        NextRule(host)
                        Assert.Equal("Only Preset Sizes", RuleShown(host))
                        Assert.Equal("Error", Rule(Of CMST_Only_Preset_Sizes)(host).DFMStatus)
+
+                       ' The plated rout layer reaches 0.010 in past the outline's left edge: its status shows the error.
+                       StepTo(host, "Rout Data To Board Outline")
+                       Dim routs As CMST_Rout_Data_To_Board_Outline = Rule(Of CMST_Rout_Data_To_Board_Outline)(host)
+                       host.RepliesDirectory = Replies()
+                       File.WriteAllText(Path.Combine(host.RepliesDirectory, "GetDimensions.12.txt"), "12, -0.0100, 0.5000, 3.5000, 2.5000")
+                       routs.btnReCheck.PerformClick()
+                       Assert.Equal("Error", routs.DFMStatus)
+                       Assert.Equal(1, Program.Find(Of Label)(routs.grpLayerType).Single(Function(lbl) lbl.Name = "lblStatusPlatedRouts").ImageIndex)
+                       host.RepliesDirectory = Program.SampleReplies
+                       routs.btnReCheck.PerformClick()
 
                        ' The outline's and the internal rout layer's paths each leave an open end.
                        StepTo(host, "Format Rout Data")
@@ -531,6 +554,21 @@ Public Class RuleTests
                        Dim rows As List(Of String) = Program.Find(Of Label)(Rule(Of LOST_Identify_Layers)(host).pnlBottom).Select(Function(lbl) lbl.Text).ToList()
                        Assert.Contains("Top Copper", rows)
                        Assert.DoesNotContain("Bottom Copper", rows)
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>On a one-sided board with copper on the bottom, the annular rings are checked on bottom copper alone.</summary>
+    <Fact>
+    Public Sub OneLayerBoardOnBottomChecksRingsOnBottomCopper()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim host As HostWindow = StartQuote(dialogs)
+                       Rule(Of PUCM_Select_Specs)(host).opt1LayerCopperOnBottomWithMask.Checked = True
+
+                       StepTo(host, "Minimum Annular Ring")
+                       Assert.Equal("MinimumDrillRegions, 2, 0.008, 0.005, 9", host.Requests.Last(Function(r) r.StartsWith("MinimumDrillRegions")))
                    End Using
                End Sub)
     End Sub
