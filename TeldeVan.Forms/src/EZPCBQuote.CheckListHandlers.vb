@@ -44,6 +44,8 @@ Partial Public Class EZPCBQuote
                 'Cancel the tvDFM.BeforeSelect and tvDFM.AfterSelect events.
                 tvcea.Cancel = True
             End If
+            ' The selection stays on the current rule, whose handlers, counts and Ignore Errors stay as they are.
+            If tvcea.Cancel Then Exit Sub
         End If
 
         ' In AnalyzeMyDesign mode the previous rule's data is not saved and its node gets no

@@ -197,6 +197,10 @@ Public Class RuleTests
                        Assert.Equal("Bottom Copper", copper.txtSelectedLayer.Text)
                        Assert.Equal("-0.010", copper.txtLeft.Text)
                        Assert.Equal("0.050", copper.txtRight.Text)
+                       ' Arrowing to another rule is refused: the rule shown keeps its count and Ignore Errors.
+                       GetType(TreeView).GetMethod("OnBeforeSelect", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.tvDFM, {New TreeViewCancelEventArgs(Node(host, "Board Dimensions"), False, TreeViewAction.ByKeyboard)})
+                       Assert.Equal("1 Errors", q.lblErrors.Text)
+                       Assert.True(q.btnIgnoreErrors.Enabled)
 
                        ' The top solder mask reaches 0.005 in past it.
                        NextRule(host)
