@@ -458,9 +458,8 @@ Partial Public Class EZPCBQuote
         Dim strDateTimeCreated As String = ""
         Dim dtCreated As Date = Now
 
-        ' This timestamp string is also the only key used below to find the row just inserted.
         ' Months and days are not zero-padded, and TimeOfDay adds a seven-digit fraction of a
-        ' second when it is nonzero. The INSERT and the SELECT must keep using this same string.
+        ' second when it is nonzero.
         strDateTimeCreated = dtCreated.Year & "-" & dtCreated.Month & "-" & dtCreated.Day & " " & dtCreated.TimeOfDay.ToString
 
         Try
@@ -478,22 +477,15 @@ Partial Public Class EZPCBQuote
             cmdGetNewJobNumber.Parameters.AddWithValue("@CreatedByDongleLockingCode", If(strMyLockingCode, ""))
             cmdGetNewJobNumber.Parameters.AddWithValue("@DateAndTimeCreated", strDateTimeCreated)
 
-
-            cmdGetNewJobNumber.ExecuteNonQuery()
-
-            ' This SELECT reuses the command from the INSERT, so the @DateAndTimeCreated parameter
-            ' added above is still attached and matches the timestamp string just inserted.
-            ' Clearing Parameters or building a new command here would need that parameter added
-            ' again.
-            cmdGetNewJobNumber.CommandText = "SELECT [JobNumber] FROM dbo.NewJobs"
-            cmdGetNewJobNumber.CommandText &= " WHERE DateAndTimeCreated = @DateAndTimeCreated"
+            ' The SELECT runs in the INSERT's batch, so SCOPE_IDENTITY() gives the JobNumber of the
+            ' row this client just inserted, even when another client inserts at the same time.
+            cmdGetNewJobNumber.CommandText &= "; SELECT [JobNumber] FROM dbo.NewJobs"
+            cmdGetNewJobNumber.CommandText &= " WHERE JobNumber = SCOPE_IDENTITY()"
 
             sdrGetNewJobNumber = cmdGetNewJobNumber.ExecuteReader()
 
             Dim intJobNumber As Integer = -1
-            ' If more than one row has the same DateAndTimeCreated, each Read overwrites
-            ' strJobNumber, so the last row read wins. If no row matches, the loop never runs and
-            ' an empty string is returned.
+            ' If no row matches, the loop never runs and an empty string is returned.
             While sdrGetNewJobNumber.Read()
                 intJobNumber = sdrGetNewJobNumber.GetOrdinal("JobNumber")
 

@@ -65,15 +65,17 @@ Module Catalogs
     End Sub
 
     ''' <summary>
-    ''' Turns the T-SQL the plug-in sends into SQLite: no dbo. schema, INSERT without INTO, and the
-    ''' literals 'True' and 'False' that SQL Server converts for bit columns. [Brackets] and @parameters
-    ''' are SQLite's too.
+    ''' Turns the T-SQL the plug-in sends into SQLite: no dbo. schema, INSERT without INTO, the
+    ''' literals 'True' and 'False' that SQL Server converts for bit columns, and SCOPE_IDENTITY() (the
+    ''' key the batch's INSERT made; triggers' inserts are not counted). [Brackets] and @parameters are
+    ''' SQLite's too.
     ''' </summary>
     Friend Function Translate(ByVal strSql As String) As String
         strSql = Regex.Replace(strSql, "(\[dbo\]|\bdbo)\s*\.\s*", "", RegexOptions.IgnoreCase)
         strSql = Regex.Replace(strSql, "(^|;)(\s*)INSERT\s+(?!INTO\b)", "$1$2INSERT INTO ", RegexOptions.IgnoreCase)
         strSql = Regex.Replace(strSql, "'True'", "1", RegexOptions.IgnoreCase)
         strSql = Regex.Replace(strSql, "'False'", "0", RegexOptions.IgnoreCase)
+        strSql = Regex.Replace(strSql, "\bSCOPE_IDENTITY\s*\(\s*\)", "last_insert_rowid()", RegexOptions.IgnoreCase)
         Return strSql
     End Function
 

@@ -148,7 +148,14 @@ Public Class QuoteTests
         UI.Run(Sub()
                    Using dialogs As New Dialogs
                        Dim host As HostWindow = StartWithInstantQuotes()
-                       Dim strJobNumber As String = GetInstantQuote(host)
+                       ' Another client creates a job at the same moment: a trigger of the SQL stand-in adds its row.
+                       QueryRow("SmartDFM", "CREATE TRIGGER OtherClient AFTER INSERT ON NewJobs WHEN NEW.CreatedByUserID <> 'OtherClient' BEGIN INSERT INTO NewJobs (CreatedByUserID, DateAndTimeCreated) VALUES ('OtherClient', NEW.DateAndTimeCreated); END", 0)
+                       Dim strJobNumber As String = Nothing
+                       Try
+                           strJobNumber = GetInstantQuote(host)
+                       Finally
+                           QueryRow("SmartDFM", "DROP TRIGGER OtherClient", 0)
+                       End Try
 
                        Assert.True(dialogs.SeenText("was successfully uploaded"))
                        Dim strUploaded As String = Path.Combine(ServicesDirectory, "ftp", strJobNumber & ".zip")
