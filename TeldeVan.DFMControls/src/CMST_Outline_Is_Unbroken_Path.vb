@@ -156,14 +156,15 @@ Public Class CMST_Outline_Is_Unbroken_Path
         ' nothing else on the layer.
         Dim strDFMStatus As String = "OK" ' Always assume it's OK unless we find otherwise.
 
-        ' These are cleared on every run so that markers and details from an earlier check are not
-        ' added to this one's error count.
+        ' These are cleared on every run so that the markers, details and error count of an
+        ' earlier check do not carry over into this one, a review that passes included.
         If (cstrErrorMarkers.Count <> 0) Then
             cstrErrorMarkers.Clear()
         End If
         If (cstrLabelDetails.Count <> 0) Then
             cstrLabelDetails.Clear()
         End If
+        ErrorQty = 0
 
         ' With no result lines at all, nothing is shown or counted and the status stays "OK".
         If (cstrDFMResults.Count <> 0) Then

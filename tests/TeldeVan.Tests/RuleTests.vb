@@ -457,6 +457,10 @@ Public Class RuleTests
 
                        ' The outline is drawn in the host and checked again.
                        host.RepliesDirectory = DataFolder("other")
+                       ' A DFM review passes, with no error left from the page's check.
+                       outline.RunningDFMReview = True
+                       Assert.Equal({"OK", "0", "0"}, outline.RunDFMReview())
+                       outline.RunningDFMReview = False
                        outline.btnReCheck.PerformClick()
                        Assert.Equal("OK", outline.DFMStatus)
                        Assert.True(q.btnNext.Enabled)
