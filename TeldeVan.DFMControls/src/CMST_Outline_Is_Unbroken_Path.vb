@@ -197,9 +197,10 @@ Public Class CMST_Outline_Is_Unbroken_Path
                     lblUnbrokenStatus.ImageIndex = 2
                     lblNoOtherDataStatus.ImageIndex = 2
                     strDFMStatus = "Error"
+                    ErrorQty = 1
 
-                    ' During a DFM review only the status is wanted, so this returns before any
-                    ' markers are built and before ErrorQty or the marker file are updated.
+                    ' During a DFM review only the status and error count are wanted, so this
+                    ' returns before any markers are built or the marker file is updated.
                     If blnRunningDFMReview Then Return "Error"
 
                     cstrLabelDetails.Add("None")
@@ -210,6 +211,7 @@ Public Class CMST_Outline_Is_Unbroken_Path
                     lblUnbrokenStatus.ImageIndex = 1
                     lblNoOtherDataStatus.ImageIndex = 2
                     strDFMStatus = "Error"
+                    ErrorQty = 1
 
                     If blnRunningDFMReview Then Return "Error"
 
@@ -230,6 +232,7 @@ Public Class CMST_Outline_Is_Unbroken_Path
                     lblUnbrokenStatus.ImageIndex = 1
                     lblNoOtherDataStatus.ImageIndex = 2
                     strDFMStatus = "Error"
+                    ErrorQty = 1
 
                     If blnRunningDFMReview Then Return "Error"
 
@@ -252,6 +255,7 @@ Public Class CMST_Outline_Is_Unbroken_Path
 
                         lblNoOtherDataStatus.ImageIndex = 2
                         strDFMStatus = "Error"
+                        ErrorQty = cstrDFMResults.Count - 1
 
                         If blnRunningDFMReview Then Return "Error"
 

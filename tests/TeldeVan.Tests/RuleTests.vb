@@ -438,7 +438,8 @@ Public Class RuleTests
                    Program.Forget()
                    Using dialogs As New Dialogs
                        ' A 15 x 12 in board whose outline layer is empty at first.
-                       Dim host As HostWindow = StartQuote(dialogs, Replies("other", "outline-none"))
+                       Dim strNoOutline As String = Replies("other", "outline-none")
+                       Dim host As HostWindow = StartQuote(dialogs, strNoOutline)
                        Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
 
                        StepTo(host, "Board Dimensions")
@@ -460,6 +461,10 @@ Public Class RuleTests
                        ' A DFM review passes, with no error left from the page's check.
                        outline.RunningDFMReview = True
                        Assert.Equal({"OK", "0", "0"}, outline.RunDFMReview())
+                       ' One on the outline removed again counts its error.
+                       host.RepliesDirectory = strNoOutline
+                       Assert.Equal({"Error", "1", "0"}, outline.RunDFMReview())
+                       host.RepliesDirectory = DataFolder("other")
                        outline.RunningDFMReview = False
                        outline.btnReCheck.PerformClick()
                        Assert.Equal("OK", outline.DFMStatus)
