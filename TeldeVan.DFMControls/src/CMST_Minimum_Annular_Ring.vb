@@ -471,6 +471,8 @@ Public Class CMST_Minimum_Annular_Ring
                 'No Errors
                 'Returned to Quoting.ModifyReportFile
                 DFMStatus = "OK"
+                ErrorQty = 0
+                WarningQty = 0
             End If
 
             WF_DFMResults("Yes", "")

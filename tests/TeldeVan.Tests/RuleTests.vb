@@ -571,7 +571,10 @@ Public Class RuleTests
                End Sub)
     End Sub
 
-    ''' <summary>On a one-sided board with copper on the bottom, the annular rings are checked on bottom copper alone.</summary>
+    ''' <summary>
+    ''' On a one-sided board with copper on the bottom, the annular rings are checked on bottom copper
+    ''' alone; a DFM review then counts its own findings.
+    ''' </summary>
     <Fact>
     Public Sub OneLayerBoardOnBottomChecksRingsOnBottomCopper()
         UI.Run(Sub()
@@ -582,6 +585,13 @@ Public Class RuleTests
 
                        StepTo(host, "Minimum Annular Ring")
                        Assert.Equal("MinimumDrillRegions, 2, 0.008, 0.005, 9", host.Requests.Last(Function(r) r.StartsWith("MinimumDrillRegions")))
+                       ' A DFM review that finds no drill regions passes, with no error left from the page's check.
+                       Dim strNoRegions As String = Replies()
+                       File.WriteAllText(Path.Combine(strNoRegions, "MinimumDrillRegions.txt"), "")
+                       host.RepliesDirectory = strNoRegions
+                       Dim ring As CMST_Minimum_Annular_Ring = Rule(Of CMST_Minimum_Annular_Ring)(host)
+                       ring.RunningDFMReview = True
+                       Assert.Equal({"OK", "0", "0"}, ring.RunDFMReview())
                    End Using
                End Sub)
     End Sub
