@@ -1170,7 +1170,9 @@ Public Class GenerateReports
         If File.Exists(strBitmapFileName) Then
             Try
                 Dim fs As New FileStream(strBitmapFileName, FileMode.Open)
-                imageBitmap = Bitmap.FromStream(fs)
+                Using imgLoaded As Image = Bitmap.FromStream(fs)
+                    imageBitmap = New Bitmap(imgLoaded)
+                End Using
                 'Close the filestream
                 fs.Close()
                 ' The bitmap is removed after loading so each call starts without a stale file.
