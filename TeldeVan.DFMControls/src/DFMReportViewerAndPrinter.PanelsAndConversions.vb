@@ -301,8 +301,7 @@ Partial Public Class DFMReportViewerAndPrinter
     End Function
     ''' <summary>
     ''' A node matches when it has a child named "Name" whose text equals the rule name exactly,
-    ''' including case. When no node matches, the result is the last child examined, or Nothing if
-    ''' there were none.
+    ''' including case. When no node matches, the result is Nothing.
     ''' </summary>
     Private Function GetDFM_RuleNode(ByVal xmlDoc As XmlDocument, ByVal strDFMRuleName As String) As XmlNode
         Dim xnodCurrentNode As XmlNode = XMLReportFile.GetXMLNode(xmlDoc, "AnalyzeMyDesign")
@@ -324,7 +323,7 @@ Partial Public Class DFMReportViewerAndPrinter
             End If
         End If
 
-        Return xnodChildNode
+        Return Nothing
     End Function
 #End Region
 
