@@ -2218,8 +2218,8 @@ Partial Class DFMReportViewerAndPrinter
                             intRowNumber = 1
                         Else
                             intRowNumber += 1
-                            If intRowNumber > intMaxRowNumber Then intMaxRowNumber = intRowNumber
                         End If
+                        If intRowNumber > intMaxRowNumber Then intMaxRowNumber = intRowNumber
 
                         ' The last set is never followed by a name change, so its count is stored
                         ' here. With a single entry, both the new-set branch and this line run,
