@@ -208,8 +208,8 @@ Partial Class DFMReportViewerAndPrinter
                     lblSpecValue.Parent = pnlContents
 
                     Dim lblBoardThickness As Label = New Label
-                    lblBoardThickness.Left = intContentsLeft
-                    lblBoardThickness.Top = lblSpecValue.Top + intVerticalDistance
+                    lblBoardThickness.Left = lblSpec.Left + lblSpec.Width + 2
+                    lblBoardThickness.Top = lblSpec.Top
                     lblBoardThickness.Width = 120
                     lblBoardThickness.Height = intLabelHeight
                     lblBoardThickness.Text = "Board Thickness"

@@ -149,6 +149,9 @@ Public Class ReportTests
                                  Sub(frm)
                                      viewer = DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter)
                                      astrShown = LabelTexts(viewer)
+                                     ' No label of General PCB Info lies over another.
+                                     Dim albGeneral As Label() = Program.Find(Of Label)(viewer).Where(Function(lbl) lbl.Parent.Name = "pnlGeneral_PCB_Info_Contents").ToArray()
+                                     Assert.DoesNotContain(albGeneral, Function(lbl) albGeneral.Any(Function(lblOther) lblOther IsNot lbl AndAlso lblOther.Bounds.IntersectsWith(lbl.Bounds)))
                                  End Sub)
                        steps.Add("DFMSummary",
                                  Sub(frm)
