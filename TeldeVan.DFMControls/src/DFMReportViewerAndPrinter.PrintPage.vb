@@ -1752,8 +1752,8 @@ Partial Public Class DFMReportViewerAndPrinter
                                     End Try
 
                                     'Landscape graphics get another row,
-                                    'portrait graphics get another column.
-                                    If imgImage.Width > imgImage.Height Then
+                                    'portrait graphics, or no graphic, another column.
+                                    If imgImage IsNot Nothing AndAlso imgImage.Width > imgImage.Height Then
 
                                         intRowCount = intRowCount + 1
 
@@ -1891,23 +1891,25 @@ Partial Public Class DFMReportViewerAndPrinter
                                 ' 2-unit gap. The image is then fitted and centered inside it.
                                 r = New Drawing.Rectangle(intNextAvailableLeftMargin, intNextAvailableTopMargin, intPrintWidth, intPrintHeight - (r.Height + 2))
 
-                                intImageWidthInPoints = imgImage.Width
-                                intImageHeightInPoints = imgImage.Height
+                                If Not imgImage Is Nothing Then
+                                    intImageWidthInPoints = imgImage.Width
+                                    intImageHeightInPoints = imgImage.Height
 
-                                dblRatio_Width = 1.0
-                                dblRatio_Height = 1.0
+                                    dblRatio_Width = 1.0
+                                    dblRatio_Height = 1.0
 
-                                dblRatio_Width = CDbl(r.Width) / CDbl(imgImage.Width)
-                                dblRatio_Height = CDbl(r.Height) / CDbl(imgImage.Height)
+                                    dblRatio_Width = CDbl(r.Width) / CDbl(imgImage.Width)
+                                    dblRatio_Height = CDbl(r.Height) / CDbl(imgImage.Height)
 
-                                dblScaleFactor = System.Math.Min(dblRatio_Width, dblRatio_Height)
+                                    dblScaleFactor = System.Math.Min(dblRatio_Width, dblRatio_Height)
 
-                                Dim intImageWidthAfterZoom As Integer = CInt(Int(imgImage.Width * dblScaleFactor))
-                                Dim intImageHeightAfterZoom As Integer = CInt(Int(imgImage.Height * dblScaleFactor))
+                                    Dim intImageWidthAfterZoom As Integer = CInt(Int(imgImage.Width * dblScaleFactor))
+                                    Dim intImageHeightAfterZoom As Integer = CInt(Int(imgImage.Height * dblScaleFactor))
 
-                                Dim rNewSize As New Drawing.Rectangle(intNextAvailableLeftMargin + ((r.Width - intImageWidthAfterZoom) \ 2), intNextAvailableTopMargin + ((r.Height - intImageHeightAfterZoom) \ 2), intImageWidthAfterZoom, intImageHeightAfterZoom)
+                                    Dim rNewSize As New Drawing.Rectangle(intNextAvailableLeftMargin + ((r.Width - intImageWidthAfterZoom) \ 2), intNextAvailableTopMargin + ((r.Height - intImageHeightAfterZoom) \ 2), intImageWidthAfterZoom, intImageHeightAfterZoom)
 
-                                e.Graphics.DrawImage(imgImage, rNewSize)
+                                    e.Graphics.DrawImage(imgImage, rNewSize)
+                                End If
 
                                 e.HasMorePages = False
 
@@ -2009,23 +2011,25 @@ Partial Public Class DFMReportViewerAndPrinter
 
                                 r = New Drawing.Rectangle(intNextAvailableLeftMargin, intNextAvailableTopMargin, intPrintWidth, intPrintHeight - (r.Height + 2))
 
-                                intImageWidthInPoints = imgImage.Width
-                                intImageHeightInPoints = imgImage.Height
+                                If Not imgImage Is Nothing Then
+                                    intImageWidthInPoints = imgImage.Width
+                                    intImageHeightInPoints = imgImage.Height
 
-                                dblRatio_Width = 1.0
-                                dblRatio_Height = 1.0
+                                    dblRatio_Width = 1.0
+                                    dblRatio_Height = 1.0
 
-                                dblRatio_Width = CDbl(r.Width) / CDbl(imgImage.Width)
-                                dblRatio_Height = CDbl(r.Height) / CDbl(imgImage.Height)
+                                    dblRatio_Width = CDbl(r.Width) / CDbl(imgImage.Width)
+                                    dblRatio_Height = CDbl(r.Height) / CDbl(imgImage.Height)
 
-                                dblScaleFactor = System.Math.Min(dblRatio_Width, dblRatio_Height)
+                                    dblScaleFactor = System.Math.Min(dblRatio_Width, dblRatio_Height)
 
-                                Dim intImageWidthAfterZoom As Integer = CInt(Int(imgImage.Width * dblScaleFactor))
-                                Dim intImageHeightAfterZoom As Integer = CInt(Int(imgImage.Height * dblScaleFactor))
+                                    Dim intImageWidthAfterZoom As Integer = CInt(Int(imgImage.Width * dblScaleFactor))
+                                    Dim intImageHeightAfterZoom As Integer = CInt(Int(imgImage.Height * dblScaleFactor))
 
-                                Dim rNewSize As New Drawing.Rectangle(intNextAvailableLeftMargin + ((r.Width - intImageWidthAfterZoom) \ 2), intNextAvailableTopMargin + ((r.Height - intImageHeightAfterZoom) \ 2), intImageWidthAfterZoom, intImageHeightAfterZoom)
+                                    Dim rNewSize As New Drawing.Rectangle(intNextAvailableLeftMargin + ((r.Width - intImageWidthAfterZoom) \ 2), intNextAvailableTopMargin + ((r.Height - intImageHeightAfterZoom) \ 2), intImageWidthAfterZoom, intImageHeightAfterZoom)
 
-                                e.Graphics.DrawImage(imgImage, rNewSize)
+                                    e.Graphics.DrawImage(imgImage, rNewSize)
+                                End If
 
                                 e.HasMorePages = False
 

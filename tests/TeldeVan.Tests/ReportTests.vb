@@ -35,6 +35,7 @@ Public Class ReportTests
                        Dim intPagesPrinted As Integer = 0
                        Dim blnBitmapsWritten As Boolean = False
                        Dim intImagesDrawn As Integer = 0
+                       Dim intImagesPrinted As Integer = 0
                        Dim strSavedFile As String = Path.Combine(Program.DataDirectory, "Report.ezq")
                        steps.Add("DFMReportViewerAndPrinter",
                                  Sub(frm)
@@ -44,6 +45,16 @@ Public Class ReportTests
                                          viewer.tscboReportStyle.SelectedItem = "Enhanced - All Images on One Page"
                                          Preview.Of(steps, viewer.PrintDocument1, viewer.tsmiFile_PrintPreview)
                                          intImagesDrawn = CInt(viewer.GetType().GetField("intImageIndexToPrint", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(viewer))
+                                         ' A top copper image the host writes unreadable: the page still gets both images.
+                                         Dim hostShown As HostWindow = Application.OpenForms.OfType(Of HostWindow)().Single()
+                                         hostShown.RepliesDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "replies-" & Guid.NewGuid().ToString("N"), "files")).Parent.FullName
+                                         For Each strFile As String In Directory.GetFiles(Program.SampleReplies)
+                                             File.Copy(strFile, Path.Combine(hostShown.RepliesDirectory, Path.GetFileName(strFile)))
+                                         Next
+                                         File.WriteAllText(Path.Combine(hostShown.RepliesDirectory, "files", "CreateBitmapFile.bmp"), "")
+                                         Print(steps, viewer.tsmiFile_Print)
+                                         hostShown.RepliesDirectory = Program.SampleReplies
+                                         intImagesPrinted = CInt(viewer.GetType().GetField("intImageIndexToPrint", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(viewer))
                                      End If
                                      If viewers.Count > 1 Then Return
                                      astrShown = LabelTexts(viewer)
@@ -114,6 +125,7 @@ Public Class ReportTests
                        page.btnDFMReportFile_View.PerformClick()
                        steps.Check()
                        Assert.Equal(2, intImagesDrawn)
+                       Assert.Equal(2, intImagesPrinted)
                    End Using
                End Sub)
     End Sub
