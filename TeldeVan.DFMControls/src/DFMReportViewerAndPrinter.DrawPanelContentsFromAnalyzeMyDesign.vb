@@ -767,16 +767,14 @@ Partial Class DFMReportViewerAndPrinter
                         Dim lblLayerSummary As Label = Nothing
                         ' The controls are searched in the order they were added, and only
                         ' controls whose type is exactly Label match. If no label is named
-                        ' lblBoardOutline, the loop runs out with lblLayerSummary on the last
-                        ' Label in the panel, so the outline details go on that row. If the panel
-                        ' holds no Label at all, lblLayerSummary is Nothing and the next lines
-                        ' throw NullReferenceException.
+                        ' lblBoardOutline, the outline details get no parent and are not shown.
                         For Each lblLayerName_Layer As Control In pnlContents.Controls
                             If lblLayerName_Layer.GetType.Name = "Label" Then
                                 lblLayerSummary = lblLayerName_Layer
                                 If lblLayerSummary.Name = "lblBoardOutline" Then Exit For
                             End If
                         Next
+                        If lblLayerSummary Is Nothing OrElse lblLayerSummary.Name <> "lblBoardOutline" Then lblLayerSummary = New Label
 
                         Dim lblBoardOutline_W As New Label
                         lblBoardOutline_W.TextAlign = ContentAlignment.MiddleLeft
@@ -790,7 +788,7 @@ Partial Class DFMReportViewerAndPrinter
                         lblBoardOutline_W.Top = lblLayerSummary.Top
                         lblBoardOutline_W.Height = intLabelHeight
                         lblBoardOutline_W.BackColor = lblLayerSummary.BackColor
-                        lblBoardOutline_W.Parent = pnlContents
+                        lblBoardOutline_W.Parent = lblLayerSummary.Parent
 
                         Dim lblBoardOutline_H As New Label
                         lblBoardOutline_H.TextAlign = ContentAlignment.MiddleLeft
@@ -799,7 +797,7 @@ Partial Class DFMReportViewerAndPrinter
                         lblBoardOutline_H.Top = lblLayerSummary.Top
                         lblBoardOutline_H.Height = intLabelHeight
                         lblBoardOutline_H.BackColor = lblLayerSummary.BackColor
-                        lblBoardOutline_H.Parent = pnlContents
+                        lblBoardOutline_H.Parent = lblLayerSummary.Parent
 
                         Dim lblBoardOutline_A As New Label
                         lblBoardOutline_A.TextAlign = ContentAlignment.MiddleLeft
@@ -808,7 +806,7 @@ Partial Class DFMReportViewerAndPrinter
                         lblBoardOutline_A.Top = lblLayerSummary.Top
                         lblBoardOutline_A.Height = intLabelHeight
                         lblBoardOutline_A.BackColor = lblLayerSummary.BackColor
-                        lblBoardOutline_A.Parent = pnlContents
+                        lblBoardOutline_A.Parent = lblLayerSummary.Parent
 
                         Dim lblBoardOutline_hasRouteData As New Label
                         lblBoardOutline_hasRouteData.TextAlign = ContentAlignment.MiddleLeft
@@ -817,7 +815,7 @@ Partial Class DFMReportViewerAndPrinter
                         lblBoardOutline_hasRouteData.Top = lblLayerSummary.Top
                         lblBoardOutline_hasRouteData.Height = intLabelHeight
                         lblBoardOutline_hasRouteData.BackColor = lblLayerSummary.BackColor
-                        lblBoardOutline_hasRouteData.Parent = pnlContents
+                        lblBoardOutline_hasRouteData.Parent = lblLayerSummary.Parent
 
                         'Board Dimensions for the Layers
                         xmlDFMRuleNode = XMLReportFile.GetDFM_RuleNode(xmlHeaderInfo, "Board Dimensions")

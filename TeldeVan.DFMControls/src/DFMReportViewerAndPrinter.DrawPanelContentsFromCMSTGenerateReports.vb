@@ -814,6 +814,8 @@ Partial Public Class DFMReportViewerAndPrinter
                             End If
                         End If
                     Next iControl
+                    ' Without a Board Outline row the W, H and A labels get no parent and are not shown.
+                    If BoardOutlineLabel Is Nothing OrElse BoardOutlineLabel.Name <> "lblBoardOutline" Then BoardOutlineLabel = New Label
 
                     Dim lblBoardOutlineWidth = New Label
                     With lblBoardOutlineWidth
@@ -826,7 +828,7 @@ Partial Public Class DFMReportViewerAndPrinter
                         .Top = BoardOutlineLabel.Top
                         .Height = intLabelHeight
                         .BackColor = Color.Bisque
-                        .Parent = pnlContents
+                        .Parent = BoardOutlineLabel.Parent
                     End With
 
 
@@ -838,7 +840,7 @@ Partial Public Class DFMReportViewerAndPrinter
                         .Top = BoardOutlineLabel.Top
                         .Height = intLabelHeight
                         .BackColor = Color.Bisque
-                        .Parent = pnlContents
+                        .Parent = BoardOutlineLabel.Parent
                     End With
 
                     Dim lblBoardOutlineArea = New Label
@@ -849,7 +851,7 @@ Partial Public Class DFMReportViewerAndPrinter
                         .Top = BoardOutlineLabel.Top
                         .Height = intLabelHeight
                         .BackColor = Color.Bisque
-                        .Parent = pnlContents
+                        .Parent = BoardOutlineLabel.Parent
                     End With
 
                     '  -----   Get board dimensions from drill report and add to layout

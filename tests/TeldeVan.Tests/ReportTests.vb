@@ -293,6 +293,29 @@ Public Class ReportTests
                End Sub)
     End Sub
 
+    ''' <summary>The Generate Reports page's viewer when no layer has been identified: all its sections still show.</summary>
+    <Fact>
+    Public Sub ReportViewerShowsARunWithoutIdentifiedLayers()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim steps As New Steps(dialogs)
+                       Dim astrShown As String() = Nothing
+                       steps.Add("DFMReportViewerAndPrinter", Sub(frm) astrShown = LabelTexts(frm))
+                       Dim host As HostWindow = Program.Start()
+                       host.EZPCBQuote.btnStart.PerformClick()
+                       UI.Pump()
+                       SelectRule(host, "Generate Reports")
+                       Dim page = Program.Find(Of TeldeVan.DFMControls.CMST_Generate_Reports)(host).Single()
+                       page.optIncludeGraphicSketches_None.Checked = True
+                       page.btnDFMReportFile_View.PerformClick()
+                       steps.Check()
+                       Assert.Contains("RalneRio", astrShown)
+                       Assert.Contains("Plated Internal Routs", astrShown)
+                   End Using
+               End Sub)
+    End Sub
+
 #Region "Helpers"
 
     ''' <summary>Starts the program and runs a few rules of the sample board from the start.</summary>
