@@ -22,8 +22,8 @@ Public Class SCCM_General_PCB_Info
     ''' </summary>
     Private Sub cboCB_SelectedIndexChanged(ByVal sender As Object, ByVal ea As EventArgs)
 
-        ' Set while the code changes selections itself, in PopulateControls and when mirroring
-        ' solder mask, so those changes don't re-run this logic.
+        ' Set while the code changes selections itself, in PopulateControls, when mirroring
+        ' solder mask and when restoring a saved mask, so those changes don't re-run this logic.
         If blnDontRespond Then Exit Sub
 
         Dim c As ComboBox = sender
@@ -234,9 +234,7 @@ Public Class SCCM_General_PCB_Info
             For Each cn As System.Xml.XmlNode In thisNode.ChildNodes
 
                 ' Setting SelectedItem here fires the handlers, so element order matters. A later
-                ' CopperWeight rebuilds the thickness list. Each solder mask value is copied to
-                ' both sides, so the last one read wins. A "None" mask resets the surface finish
-                ' to the first item.
+                ' CopperWeight rebuilds the thickness list.
                 Select Case cn.Name
                     Case "BoardThickness"
                         If cn.InnerText <> "" Then cboSelectBoardThickness.SelectedItem = cn.InnerText
@@ -251,9 +249,22 @@ Public Class SCCM_General_PCB_Info
                     Case "SilkScreenColorBottom"
                         If cn.InnerText <> "" Then cboSilkScreenColorBottom.SelectedItem = cn.InnerText
                     Case "SolderMaskTop"
-                        If cn.InnerText <> "" Then cboSolderMaskTop.SelectedItem = cn.InnerText
+                        ' The handler is muted while each saved mask is restored, so a restored
+                        ' mask does not mirror to the other side or reset the surface finish,
+                        ' and the backing field is set here instead.
+                        If cn.InnerText <> "" Then
+                            blnDontRespond = True
+                            cboSolderMaskTop.SelectedItem = cn.InnerText
+                            m_SolderMaskTop = cboSolderMaskTop.SelectedItem.ToString
+                            blnDontRespond = False
+                        End If
                     Case "SolderMaskBottom"
-                        If cn.InnerText <> "" Then cboSolderMaskBottom.SelectedItem = cn.InnerText
+                        If cn.InnerText <> "" Then
+                            blnDontRespond = True
+                            cboSolderMaskBottom.SelectedItem = cn.InnerText
+                            m_SolderMaskBottom = cboSolderMaskBottom.SelectedItem.ToString
+                            blnDontRespond = False
+                        End If
 
                     Case Else
                         ' Shown once for each unrecognised element name.
