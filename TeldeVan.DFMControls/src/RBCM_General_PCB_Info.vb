@@ -286,7 +286,8 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
         End If
         ' "Standard" offers one fixed value per choice and disables the boxes. "Advanced" offers
         ' ranges and enables them. Any other rule set keeps whatever the thickness and copper
-        ' lists already held.
+        ' lists already held, takes the first thickness and copper weights, and masks both sides
+        ' with the first solder mask process.
         Select Case RuleSetName
             Case "Standard"
                 If cboSelectBoardThickness.Items.Count <> 0 Then cboSelectBoardThickness.Items.Clear()
@@ -429,6 +430,11 @@ Public Class RBCM_General_PCB_Info : Inherits DFMUserControl
 
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight_OuterLayers.SelectedIndex = 0
+                cboSelectCopperWeight_InnerLayers.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
 
         ' SurfaceFinishes must hold at least one entry, since this list is cleared above without

@@ -498,11 +498,17 @@ PostLoad:
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;",
                                 "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
 
         'Match member private variables to form values
         m_SilkScreenColorTop = cboSilkScreenColorTop.SelectedItem.ToString
-        ' Matches the "None" selected for bottom silkscreen in both rule set branches above.
+        ' Matches the "None" selected for bottom silkscreen in every rule set branch above.
         m_SilkScreenColorBottom = "None"
         ' Each combo must have a selection by this point, or SelectedItem.ToString throws.
         m_BoardThickness = cboSelectBoardThickness.SelectedItem.ToString

@@ -135,6 +135,14 @@ Public Class VendorPageTests
                        host.EZPCBQuote.btnBack.PerformClick()
                        UI.Pump()
                        Assert.Equal("0.062 in", ReportValue(Shown(host), "General_PCB_Info/BoardThickness"))
+
+                       ' A rule set name that a page has no case for still gives each box a choice.
+                       For Each strVendor As String In {"RB Design", "EZPCBQuote MFG Default Users", "Albevan Circuits"}
+                           host.Close()
+                           host = StartQuote(strVendor, "QuickTurn")
+                           SelectRule(host, "General PCB Info")
+                           Assert.False(dialogs.SeenText("Object reference"), strVendor & vbLf & String.Join(vbLf, dialogs.Seen))
+                       Next
                    End Using
                End Sub)
     End Sub
