@@ -407,6 +407,12 @@ Public Class DRANERIO_General_PCB_Info
                 cboSolderMaskBottom.Enabled = False
             Case Else
                 MessageBox.Show("Additional cases need to be handled in DRANERIO_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
 
 

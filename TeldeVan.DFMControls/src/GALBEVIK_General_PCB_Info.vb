@@ -611,6 +611,12 @@ Public Class GALBEVIK_General_PCB_Info
 
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
 
         ' The field values must be copied here because the handlers ignored the selections made

@@ -477,6 +477,12 @@ Public Class MMCM_General_PCB_Info
                 cboSolderMaskBottom.SelectedIndex = 1
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
         ' The handler was muted during the selections above, so the chosen items are copied into
         ' the fields here. Each box must have a selected item at this point, or ToString fails.

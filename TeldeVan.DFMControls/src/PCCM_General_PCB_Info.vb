@@ -465,6 +465,12 @@ Public Class PCCM_General_PCB_Info
                 MessageBox.Show( _
                    "Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", _
                    "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.cboSilkScreenColorBottom.SelectedItem = "None"
+                Me.cboSilkScreenColorTop.SelectedIndex = 0
+                Me.cboSelectBoardThickness.SelectedIndex = 0
+                Me.cboSelectCopperWeight.SelectedIndex = 0
+                Me.cboSolderMaskTop.SelectedIndex = 1
+                Me.cboSolderMaskBottom.SelectedIndex = 1
         End Select
 
         ' The handler was muted during population, so the cached fields are filled from the final

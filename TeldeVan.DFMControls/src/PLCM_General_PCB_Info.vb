@@ -420,8 +420,8 @@ Public Class PLCM_General_PCB_Info
 
 
         ' Standard locks thickness and copper to the first entries of their arrays. Extended and
-        ' Advanced replace both lists with fixed values; other rule sets keep whatever selections
-        ' exist, and the reads at the end of this method then need a selection.
+        ' Advanced replace both lists with fixed values; other rule sets keep the lists and take
+        ' their first entries, and mask both sides with the first solder mask process.
         Select Case RuleSetName
             Case "Standard"
                 lblInstruction.Text = ""
@@ -504,6 +504,12 @@ Public Class PLCM_General_PCB_Info
 
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
 
         ' The handler was suppressed during population, so the fields are read from the boxes

@@ -414,7 +414,7 @@ Public Class PRIROVEX_General_PCB_Info
 
         ' "Standard" locks thickness and copper weight to their first entries. "Extended" and
         ' "Advanced" offer fixed thickness and weight choices. Solder mask follows the copper side
-        ' of the spec in every rule set.
+        ' of the spec in both; any other rule set takes the first entries and masks both sides.
         Select Case RuleSetName
 
             Case "Standard"
@@ -510,6 +510,12 @@ Public Class PRIROVEX_General_PCB_Info
                 End Select
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.cboSilkScreenColorBottom.SelectedItem = "None"
+                Me.cboSilkScreenColorTop.SelectedIndex = 0
+                Me.cboSelectBoardThickness.SelectedIndex = 0
+                Me.cboSelectCopperWeight.SelectedIndex = 0
+                Me.cboSolderMaskTop.SelectedIndex = 1
+                Me.cboSolderMaskBottom.SelectedIndex = 1
 
         End Select
 

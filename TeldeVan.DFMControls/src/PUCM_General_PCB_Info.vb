@@ -508,6 +508,11 @@ Public Class PUCM_General_PCB_Info
                 End Select
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight_OuterLayers.SelectedIndex = 0
+                cboSelectCopperWeight_InnerLayers.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
 
         '================================================

@@ -599,6 +599,12 @@ Public Class RCCM_General_PCB_Info
                                 "Alert to programmer!", _
                                 MessageBoxButtons.OK, _
                                 MessageBoxIcon.Error)
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
 
         ' Needed because the handler was suppressed while these selections were made. Bottom silk

@@ -403,6 +403,11 @@ Public Class TPEL_General_PCB_Info
             ' before. The reads of SelectedItem at the end need a selection in each.
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight_OuterLayers.SelectedIndex = 0
+                cboSelectCopperWeight_InnerLayers.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
         cboSelectSurfaceFinish.SelectedIndex = 0
         If cboSelectSurfaceFinish.Items.Count > 1 Then

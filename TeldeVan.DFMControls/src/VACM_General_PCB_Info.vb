@@ -487,6 +487,12 @@ Public Class VACM_General_PCB_Info
             Case Else
                 MessageBox.Show("Additional cases need to be handled in LOST_General_PCB_Info; PopulateControls;", _
                     "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                cboSilkScreenColorBottom.SelectedItem = "None"
+                cboSilkScreenColorTop.SelectedIndex = 0
+                cboSelectBoardThickness.SelectedIndex = 0
+                cboSelectCopperWeight.SelectedIndex = 0
+                cboSolderMaskTop.SelectedIndex = 1
+                cboSolderMaskBottom.SelectedIndex = 1
         End Select
         ' Each combo must have a selection by this point, because SelectedItem is dereferenced.
         ' The fields are set directly because the handler was muted for the whole fill.

@@ -137,7 +137,10 @@ Public Class VendorPageTests
                        Assert.Equal("0.062 in", ReportValue(Shown(host), "General_PCB_Info/BoardThickness"))
 
                        ' A rule set name that a page has no case for still gives each box a choice.
-                       For Each strVendor As String In {"RB Design", "EZPCBQuote MFG Default Users", "Albevan Circuits"}
+                       For Each strVendor As String In {"RB Design", "EZPCBQuote MFG Default Users", "Albevan Circuits", "Advanced Circuits",
+                                                        "Teldavel", "NorteNor", "Renrarex GmbH", "BralaRel GmbH", "Teldavel MFG", "Lorvedex AG",
+                                                        "TeldeVan LLC", "JaldaTor", "RalneRio", "Reliable Circuits", "Quavevik Manufacturing",
+                                                        "TouchPad", "Sample Boards Company", "Example Boards Ltd"}
                            host.Close()
                            host = StartQuote(strVendor, "QuickTurn")
                            SelectRule(host, "General PCB Info")
