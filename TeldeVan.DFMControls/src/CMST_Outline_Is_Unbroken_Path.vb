@@ -156,14 +156,15 @@ Public Class CMST_Outline_Is_Unbroken_Path
         ' nothing else on the layer.
         Dim strDFMStatus As String = "OK" ' Always assume it's OK unless we find otherwise.
 
-        ' These are cleared on every run so that markers and details from an earlier check are not
-        ' added to this one's error count.
+        ' These are cleared on every run so that the markers, details and error count of an
+        ' earlier check do not carry over into this one, a review that passes included.
         If (cstrErrorMarkers.Count <> 0) Then
             cstrErrorMarkers.Clear()
         End If
         If (cstrLabelDetails.Count <> 0) Then
             cstrLabelDetails.Clear()
         End If
+        ErrorQty = 0
 
         ' With no result lines at all, nothing is shown or counted and the status stays "OK".
         If (cstrDFMResults.Count <> 0) Then
@@ -196,9 +197,10 @@ Public Class CMST_Outline_Is_Unbroken_Path
                     lblUnbrokenStatus.ImageIndex = 2
                     lblNoOtherDataStatus.ImageIndex = 2
                     strDFMStatus = "Error"
+                    ErrorQty = 1
 
-                    ' During a DFM review only the status is wanted, so this returns before any
-                    ' markers are built and before ErrorQty or the marker file are updated.
+                    ' During a DFM review only the status and error count are wanted, so this
+                    ' returns before any markers are built or the marker file is updated.
                     If blnRunningDFMReview Then Return "Error"
 
                     cstrLabelDetails.Add("None")
@@ -209,6 +211,7 @@ Public Class CMST_Outline_Is_Unbroken_Path
                     lblUnbrokenStatus.ImageIndex = 1
                     lblNoOtherDataStatus.ImageIndex = 2
                     strDFMStatus = "Error"
+                    ErrorQty = 1
 
                     If blnRunningDFMReview Then Return "Error"
 
@@ -229,6 +232,7 @@ Public Class CMST_Outline_Is_Unbroken_Path
                     lblUnbrokenStatus.ImageIndex = 1
                     lblNoOtherDataStatus.ImageIndex = 2
                     strDFMStatus = "Error"
+                    ErrorQty = 1
 
                     If blnRunningDFMReview Then Return "Error"
 
@@ -251,6 +255,7 @@ Public Class CMST_Outline_Is_Unbroken_Path
 
                         lblNoOtherDataStatus.ImageIndex = 2
                         strDFMStatus = "Error"
+                        ErrorQty = cstrDFMResults.Count - 1
 
                         If blnRunningDFMReview Then Return "Error"
 

@@ -35,6 +35,7 @@ Public Class ReportTests
                        Dim intPagesPrinted As Integer = 0
                        Dim blnBitmapsWritten As Boolean = False
                        Dim intImagesDrawn As Integer = 0
+                       Dim intImagesPrinted As Integer = 0
                        Dim strSavedFile As String = Path.Combine(Program.DataDirectory, "Report.ezq")
                        steps.Add("DFMReportViewerAndPrinter",
                                  Sub(frm)
@@ -44,6 +45,16 @@ Public Class ReportTests
                                          viewer.tscboReportStyle.SelectedItem = "Enhanced - All Images on One Page"
                                          Preview.Of(steps, viewer.PrintDocument1, viewer.tsmiFile_PrintPreview)
                                          intImagesDrawn = CInt(viewer.GetType().GetField("intImageIndexToPrint", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(viewer))
+                                         ' A top copper image the host writes unreadable: the page still gets both images.
+                                         Dim hostShown As HostWindow = Application.OpenForms.OfType(Of HostWindow)().Single()
+                                         hostShown.RepliesDirectory = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "replies-" & Guid.NewGuid().ToString("N"), "files")).Parent.FullName
+                                         For Each strFile As String In Directory.GetFiles(Program.SampleReplies)
+                                             File.Copy(strFile, Path.Combine(hostShown.RepliesDirectory, Path.GetFileName(strFile)))
+                                         Next
+                                         File.WriteAllText(Path.Combine(hostShown.RepliesDirectory, "files", "CreateBitmapFile.bmp"), "")
+                                         Print(steps, viewer.tsmiFile_Print)
+                                         hostShown.RepliesDirectory = Program.SampleReplies
+                                         intImagesPrinted = CInt(viewer.GetType().GetField("intImageIndexToPrint", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(viewer))
                                      End If
                                      If viewers.Count > 1 Then Return
                                      astrShown = LabelTexts(viewer)
@@ -114,6 +125,7 @@ Public Class ReportTests
                        page.btnDFMReportFile_View.PerformClick()
                        steps.Check()
                        Assert.Equal(2, intImagesDrawn)
+                       Assert.Equal(2, intImagesPrinted)
                    End Using
                End Sub)
     End Sub
@@ -149,6 +161,9 @@ Public Class ReportTests
                                  Sub(frm)
                                      viewer = DirectCast(frm, TeldeVan.DFMControls.DFMReportViewerAndPrinter)
                                      astrShown = LabelTexts(viewer)
+                                     ' No label of General PCB Info lies over another.
+                                     Dim albGeneral As Label() = Program.Find(Of Label)(viewer).Where(Function(lbl) lbl.Parent.Name = "pnlGeneral_PCB_Info_Contents").ToArray()
+                                     Assert.DoesNotContain(albGeneral, Function(lbl) albGeneral.Any(Function(lblOther) lblOther IsNot lbl AndAlso lblOther.Bounds.IntersectsWith(lbl.Bounds)))
                                  End Sub)
                        steps.Add("DFMSummary",
                                  Sub(frm)
@@ -274,6 +289,29 @@ Public Class ReportTests
                        Program.Find(Of TeldeVan.DFMControls.CMST_Review_DFM_Results)(host).Single().btnReviewDFMReport.PerformClick()
                        steps.Check()
                        Assert.NotNull(summary)
+                   End Using
+               End Sub)
+    End Sub
+
+    ''' <summary>The Generate Reports page's viewer when no layer has been identified: all its sections still show.</summary>
+    <Fact>
+    Public Sub ReportViewerShowsARunWithoutIdentifiedLayers()
+        UI.Run(Sub()
+                   Program.Forget()
+                   Using dialogs As New Dialogs
+                       Dim steps As New Steps(dialogs)
+                       Dim astrShown As String() = Nothing
+                       steps.Add("DFMReportViewerAndPrinter", Sub(frm) astrShown = LabelTexts(frm))
+                       Dim host As HostWindow = Program.Start()
+                       host.EZPCBQuote.btnStart.PerformClick()
+                       UI.Pump()
+                       SelectRule(host, "Generate Reports")
+                       Dim page = Program.Find(Of TeldeVan.DFMControls.CMST_Generate_Reports)(host).Single()
+                       page.optIncludeGraphicSketches_None.Checked = True
+                       page.btnDFMReportFile_View.PerformClick()
+                       steps.Check()
+                       Assert.Contains("RalneRio", astrShown)
+                       Assert.Contains("Plated Internal Routs", astrShown)
                    End Using
                End Sub)
     End Sub

@@ -197,6 +197,10 @@ Public Class RuleTests
                        Assert.Equal("Bottom Copper", copper.txtSelectedLayer.Text)
                        Assert.Equal("-0.010", copper.txtLeft.Text)
                        Assert.Equal("0.050", copper.txtRight.Text)
+                       ' Arrowing to another rule is refused: the rule shown keeps its count and Ignore Errors.
+                       GetType(TreeView).GetMethod("OnBeforeSelect", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.tvDFM, {New TreeViewCancelEventArgs(Node(host, "Board Dimensions"), False, TreeViewAction.ByKeyboard)})
+                       Assert.Equal("1 Errors", q.lblErrors.Text)
+                       Assert.True(q.btnIgnoreErrors.Enabled)
 
                        ' The top solder mask reaches 0.005 in past it.
                        NextRule(host)
@@ -434,7 +438,8 @@ Public Class RuleTests
                    Program.Forget()
                    Using dialogs As New Dialogs
                        ' A 15 x 12 in board whose outline layer is empty at first.
-                       Dim host As HostWindow = StartQuote(dialogs, Replies("other", "outline-none"))
+                       Dim strNoOutline As String = Replies("other", "outline-none")
+                       Dim host As HostWindow = StartQuote(dialogs, strNoOutline)
                        Dim q As TeldeVan.Forms.EZPCBQuote = host.EZPCBQuote
 
                        StepTo(host, "Board Dimensions")
@@ -453,6 +458,14 @@ Public Class RuleTests
 
                        ' The outline is drawn in the host and checked again.
                        host.RepliesDirectory = DataFolder("other")
+                       ' A DFM review passes, with no error left from the page's check.
+                       outline.RunningDFMReview = True
+                       Assert.Equal({"OK", "0", "0"}, outline.RunDFMReview())
+                       ' One on the outline removed again counts its error.
+                       host.RepliesDirectory = strNoOutline
+                       Assert.Equal({"Error", "1", "0"}, outline.RunDFMReview())
+                       host.RepliesDirectory = DataFolder("other")
+                       outline.RunningDFMReview = False
                        outline.btnReCheck.PerformClick()
                        Assert.Equal("OK", outline.DFMStatus)
                        Assert.True(q.btnNext.Enabled)
@@ -558,7 +571,10 @@ Public Class RuleTests
                End Sub)
     End Sub
 
-    ''' <summary>On a one-sided board with copper on the bottom, the annular rings are checked on bottom copper alone.</summary>
+    ''' <summary>
+    ''' On a one-sided board with copper on the bottom, the annular rings are checked on bottom copper
+    ''' alone; a DFM review then counts its own findings.
+    ''' </summary>
     <Fact>
     Public Sub OneLayerBoardOnBottomChecksRingsOnBottomCopper()
         UI.Run(Sub()
@@ -569,6 +585,13 @@ Public Class RuleTests
 
                        StepTo(host, "Minimum Annular Ring")
                        Assert.Equal("MinimumDrillRegions, 2, 0.008, 0.005, 9", host.Requests.Last(Function(r) r.StartsWith("MinimumDrillRegions")))
+                       ' A DFM review that finds no drill regions passes, with no error left from the page's check.
+                       Dim strNoRegions As String = Replies()
+                       File.WriteAllText(Path.Combine(strNoRegions, "MinimumDrillRegions.txt"), "")
+                       host.RepliesDirectory = strNoRegions
+                       Dim ring As CMST_Minimum_Annular_Ring = Rule(Of CMST_Minimum_Annular_Ring)(host)
+                       ring.RunningDFMReview = True
+                       Assert.Equal({"OK", "0", "0"}, ring.RunDFMReview())
                    End Using
                End Sub)
     End Sub
