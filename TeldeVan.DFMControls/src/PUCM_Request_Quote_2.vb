@@ -462,7 +462,7 @@ Public Class PUCM_Request_Quote_2
                                     End If
                                     Dim mtwRequirement_MC As XmlNode = _
                                     XMLReportFile.GetXMLNode(xmlNewQuoteParameters, "DFMRules, Minimum_Trace_Width, " & xmlNextQuoteNode.Name)
-                                    If mtwRequirement_MC Is xmlQuoteParameters.DocumentElement Then
+                                    If mtwRequirement_MC Is xmlNewQuoteParameters.DocumentElement Then
                                         MessageBox.Show("Could not retrieve the xml_MTWRequirement_MC node." & vbNewLine & _
                                                         vbNewLine & _
                                                         "This is a fatal error.  Please contact TeldeVan Technical Support.", _
@@ -480,7 +480,7 @@ Public Class PUCM_Request_Quote_2
                                     End If
                                     Dim mtwRequirement_LC As XmlNode = _
                                     XMLReportFile.GetXMLNode(xmlNewQuoteParameters, "DFMRules, Minimum_Trace_Width, " & xmlNextQuoteNode.Name)
-                                    If mtwRequirement_LC Is xmlQuoteParameters.DocumentElement Then
+                                    If mtwRequirement_LC Is xmlNewQuoteParameters.DocumentElement Then
                                         MessageBox.Show("Could not retrieve the xml_MTWRequirement_LC node." & vbNewLine & _
                                                         vbNewLine & _
                                                         "This is a fatal error.  Please contact TeldeVan Technical Support.", _

@@ -231,6 +231,19 @@ Public Class VendorPageTests
                        Child(Of Button)(page, "btnRequestQuote").PerformClick()
                        UI.Pump()
                        Assert.Equal(astrJobsBefore.Length + 1, Directory.GetFiles(strCommDirectory, "*.job.xml").Length)
+
+                       ' A rule set without a MediumCost trace-width tier (the page is left through Minimum Spacing,
+                       ' which rewrites only its own tiers): that quote tier stays empty, not filled with the whole report.
+                       For Each astrTier As String() In {({"Minimum_Trace_Width", "Minimum Spacing"})}
+                           Dim report As XmlDocument = page.GetXMLDocument(page.XMZFormName)
+                           Dim tier As XmlNode = report.SelectSingleNode("/PCBData/DFMRules/" & astrTier(0) & "/MediumCost")
+                           tier.ParentNode.RemoveChild(tier)
+                           page.SetEZPCBQuoteProperty("SaveXMZFile", page.XMZFormName & "|" & report.InnerXml)
+                           SelectRule(host, astrTier(1))
+                           SelectRule(host, strRule)
+                           Dim quote As XmlDocument = page.GetXMLDocument(page.TempDirectory & "\QuoteParameters.xmz")
+                           Assert.Equal("", quote.SelectSingleNode("/QuoteParameters/" & astrTier(0).Replace("_", "") & "/MediumCost").InnerXml)
+                       Next
                    End Using
                End Sub)
     End Sub
