@@ -532,7 +532,7 @@ Public Class PUCM_Request_Quote_2
                                     End If
                                     Dim msRequirement_MC As XmlNode = _
                                     XMLReportFile.GetXMLNode(xmlNewQuoteParameters, "DFMRules, Minimum_Spacing, " & xmlNextQuoteNode.Name)
-                                    If msRequirement_MC Is xmlQuoteParameters.DocumentElement Then
+                                    If msRequirement_MC Is xmlNewQuoteParameters.DocumentElement Then
                                         MessageBox.Show("Could not retrieve the xml_MSRequirement_MC node." & vbNewLine & _
                                                         vbNewLine & _
                                                         "This is a fatal error.  Please contact TeldeVan Technical Support.", _
@@ -550,7 +550,7 @@ Public Class PUCM_Request_Quote_2
                                     End If
                                     Dim msRequirement_LC As XmlNode = _
                                     XMLReportFile.GetXMLNode(xmlNewQuoteParameters, "DFMRules, Minimum_Spacing, " & xmlNextQuoteNode.Name)
-                                    If msRequirement_LC Is xmlQuoteParameters.DocumentElement Then
+                                    If msRequirement_LC Is xmlNewQuoteParameters.DocumentElement Then
                                         MessageBox.Show("Could not retrieve the xml_MSRequirement_LC node." & vbNewLine & _
                                                         vbNewLine & _
                                                         "This is a fatal error.  Please contact TeldeVan Technical Support.", _

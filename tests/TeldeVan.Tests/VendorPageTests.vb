@@ -232,9 +232,9 @@ Public Class VendorPageTests
                        UI.Pump()
                        Assert.Equal(astrJobsBefore.Length + 1, Directory.GetFiles(strCommDirectory, "*.job.xml").Length)
 
-                       ' A rule set without a MediumCost trace-width tier (the page is left through Minimum Spacing,
+                       ' A rule set without a MediumCost spacing, then trace-width, tier (the page is left through the other rule,
                        ' which rewrites only its own tiers): that quote tier stays empty, not filled with the whole report.
-                       For Each astrTier As String() In {({"Minimum_Trace_Width", "Minimum Spacing"})}
+                       For Each astrTier As String() In {({"Minimum_Spacing", "Minimum Trace Width"}), ({"Minimum_Trace_Width", "Minimum Spacing"})}
                            Dim report As XmlDocument = page.GetXMLDocument(page.XMZFormName)
                            Dim tier As XmlNode = report.SelectSingleNode("/PCBData/DFMRules/" & astrTier(0) & "/MediumCost")
                            tier.ParentNode.RemoveChild(tier)
