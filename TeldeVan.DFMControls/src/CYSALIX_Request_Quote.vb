@@ -24,8 +24,8 @@ Public Class CYSALIX_Request_Quote
     Dim MySymmetricKey() As Byte
     Dim MySymmetricIV() As Byte
     ''' <summary>
-    ''' Set by TransferFileToWebServer when the job file could not be uploaded, so RequestQuote
-    ''' stops.
+    ''' Set by TransferFileToWebServer when the job file could not be uploaded or moved, so
+    ''' RequestQuote stops.
     ''' </summary>
     Dim blnTransferFailed As Boolean = False
     Dim encoding As System.Text.Encoding = System.Text.Encoding.UTF8
@@ -732,12 +732,13 @@ Public Class CYSALIX_Request_Quote
                 If System.IO.Directory.Exists(DirectToFloor_LockedFilesDirectoryName) Then
                     Try
                         ' File.Move throws IOException when the target exists, for example when
-                        ' the same job number is moved twice. The message is shown and the file
-                        ' stays in place.
+                        ' the same job number is moved twice. The message is shown, the file
+                        ' stays in place and the request stops.
                         System.IO.File.Move(strBinFileName, DirectToFloor_LockedFilesDirectoryName & "\" & MyWebJobData.JobNumber.ToString & ".ezj")
                         MessageBox.Show("Job successfully moved to ""DirectToFloor"" LockedFiles directory." & ControlChars.CrLf & ControlChars.CrLf & "You can unlock the job using the ""DirectToFloor"" program.", "Job Saved To ""DirectToFloor""", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
+                        blnTransferFailed = True
                     End Try
                 Else
                     Dim frmParent As New Form

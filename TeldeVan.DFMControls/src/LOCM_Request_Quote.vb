@@ -27,8 +27,8 @@ Public Class LOCM_Request_Quote
     Dim MySymmetricKey() As Byte
     Dim MySymmetricIV() As Byte
     ''' <summary>
-    ''' Set by TransferFileToWebServer when the job file could not be uploaded, so RequestQuote
-    ''' stops.
+    ''' Set by TransferFileToWebServer when the job file could not be uploaded or moved, so
+    ''' RequestQuote stops.
     ''' </summary>
     Dim blnTransferFailed As Boolean = False
 
@@ -986,11 +986,11 @@ Public Class LOCM_Request_Quote
                         System.IO.File.Move(strBinFileName, DirectToFloor_LockedFilesDirectoryName & "\" & MyWebJobData.JobNumber.ToString & ".ezj")
                         ' This is reached only when File.Move succeeded. File.Move throws if a
                         ' file with this job number already exists in the folder, and the Catch
-                        ' below shows that message.
+                        ' below shows that message and stops the request.
                         MessageBox.Show("Job successfully moved to ""DirectToFloor"" LockedFiles directory." & vbCrLf & vbCrLf & "You can unlock the job using the ""DirectToFloor"" program.", "Job Saved To ""DirectToFloor""", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
-
+                        blnTransferFailed = True
                     End Try
                 Else
                     'DirectToFloor_LockedFilesDirectoryName does not exist, post the job to the TeldeVan server

@@ -1129,7 +1129,8 @@ Public Class PUCM_Request_Quote
                         'Locked Files directory.
                         Try
                             ' File.Move throws if a file with that job number already exists in
-                            ' the folder. The message is shown and the file stays where it was.
+                            ' the folder. The message is shown, the file stays where it was and
+                            ' the request stops.
                             IO.File.Move(strMasterJobFileName, DirectToFloor_LockedFilesDirectoryName _
                                 & "\" & Me.MyWebJobData.JobNumber.ToString() & ".ezj")
                             MessageBox.Show("Job successfully moved to ""DirectToFloor"" LockedFiles directory." _
@@ -1138,7 +1139,7 @@ Public Class PUCM_Request_Quote
                                 MessageBoxIcon.Information)
                         Catch ex As Exception
                             MessageBox.Show(ex.Message)
-
+                            Me.blnTransferFailed = True
                         End Try
 
 

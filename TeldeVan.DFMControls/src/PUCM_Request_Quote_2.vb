@@ -33,8 +33,8 @@ Public Class PUCM_Request_Quote_2
     Private MySymmetricKey As Byte()
     Private MySymmetricIV As Byte()
     ''' <summary>
-    ''' Set by TransferFileToWebServer when the job file could not be uploaded, so RequestQuote
-    ''' stops.
+    ''' Set by TransferFileToWebServer when the job file could not be uploaded or moved, so
+    ''' RequestQuote stops.
     ''' </summary>
     Private blnTransferFailed As Boolean = False
     Private encoding As System.Text.Encoding = System.Text.Encoding.UTF8
@@ -804,8 +804,7 @@ Public Class PUCM_Request_Quote_2
                 If blnTransferFailed Then Exit Sub
             End If
 
-            ' A failed upload ends the request above; a failed move is only reported by
-            ' TransferFileToWebServer.
+            ' A failed upload or move ends the request above.
             DFMStatus = "OK"
             SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
 
@@ -1065,7 +1064,8 @@ Public Class PUCM_Request_Quote_2
                     'Move the job file to the finished/locked directory.
                     Try
                         ' File.Move fails when a file for this job number is already in the
-                        ' folder. The Catch shows the message and the job file stays where it was.
+                        ' folder. The Catch shows the message, the job file stays where it was and
+                        ' the request stops.
                         IO.File.Move(strBinFileName, DirectToFloor_LockedFilesDirectoryName & "\" & MyWebJobData.JobNumber.ToString & ".ezj")
                         MessageBox.Show("Job successfully moved to ""DirectToFloor"" LockedFiles directory." & vbNewLine & _
                                         vbNewLine & _
@@ -1076,6 +1076,7 @@ Public Class PUCM_Request_Quote_2
 
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
+                        blnTransferFailed = True
                     End Try
                 Else
                     Dim MyFileTransferForm As New Form

@@ -706,7 +706,7 @@ Public Class RCCM_Request_Quote
         If blnQuoteStepFailed Then Exit Sub
 
         ' The step is marked OK and Next is enabled once these calls return. A failed build, job
-        ' number request or upload ends the request above.
+        ' number request, upload or move ends the request above.
         DFMStatus = "OK"
         SetEZPCBQuoteProperty("NextButtonStatus", "Enabled")
         SetEZPCBQuoteProperty("FloatButtonStatus", "Disabled")
@@ -959,13 +959,15 @@ Public Class RCCM_Request_Quote
                     'Move the file directly to the LockedFiles directory for the DirectToFloor program
                     Try
                         ' File.Move fails if a file with this job number is already in the folder.
-                        ' The exception message is shown and the file stays where it was.
+                        ' The exception message is shown, the file stays where it was and the
+                        ' request stops.
                         IO.File.Move(strEncodedFileName, DirectToFloor_LockedFilesDirectoryName & "\" & MyWebJobData.JobNumber.ToString & ".ezj")
                         MessageBox.Show("Job successfully moved to " & Chr(34) & "DirectToFloor" & Chr(34) & " LockedFiles directory." & vbCrLf & vbCrLf & _
                                         "You can unlock the job using the " & Chr(34) & "DirectToFloor" & Chr(34) & " program.", _
                                         "Job Saved To " & Chr(34) & "DirectToFloor" & Chr(34), MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Catch ex As Exception
                         MessageBox.Show(ex.Message)
+                        blnQuoteStepFailed = True
                     End Try
                 Else
                     'Upload the file back into the web server for subsequent download into the debug workstation.
