@@ -2231,9 +2231,9 @@ Partial Class DFMReportViewerAndPrinter
                     ' The usable width is split between the columns, then two pixels per column
                     ' are taken off. Example: panel width 900, intContentsLeft 10, three rule
                     ' sets. 890 \ 3 = 296, minus 6 gives 290, so the columns start 292 apart. An
-                    ' empty cstrDFMRuleSetResults leaves intTotalColumns at 0, and this integer
-                    ' division then throws DivideByZeroException.
-                    intColumnWidth = (((pnlContents.Width - intContentsLeft) \ intTotalColumns)) - (intTotalColumns * 2)
+                    ' empty cstrDFMRuleSetResults (no analysis run yet) leaves intTotalColumns at 0:
+                    ' no column is drawn and the panel is 40 high.
+                    If intTotalColumns <> 0 Then intColumnWidth = (((pnlContents.Width - intContentsLeft) \ intTotalColumns)) - (intTotalColumns * 2)
 
                     Dim intY As Integer = 0
 

@@ -126,6 +126,15 @@ Public Class ReportTests
                        steps.Check()
                        Assert.Equal(2, intImagesDrawn)
                        Assert.Equal(2, intImagesPrinted)
+
+                       ' The saved report reopens from Quote → Open in the viewer, before any analysis gave DFM results.
+                       steps.Add("Open", Sub(frm)
+                                             Program.Find(Of ComboBox)(frm).Single(Function(cbo) cbo.GetType() Is GetType(ComboBox) AndAlso cbo.DropDownStyle = ComboBoxStyle.DropDown).Text = strSavedFile
+                                             Program.Find(Of Button)(frm).Single(Function(btn) btn.Text = "Open").PerformClick()
+                                         End Sub)
+                       host.EZPCBQuote.tsmiQuote_Open.PerformClick()
+                       steps.Check()
+                       Assert.Equal("AnalyzeMyDesign", viewers.Last().DataSource)
                    End Using
                End Sub)
     End Sub
