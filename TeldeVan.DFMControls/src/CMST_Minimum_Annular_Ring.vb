@@ -654,8 +654,8 @@ Public Class CMST_Minimum_Annular_Ring
                             Case "TBD", ""
                             Case Else
                                 ' This overwrites the class-level requirement with the value for
-                                ' this hole diameter. GetNewPadSize and ValidateSwollenPads later
-                                ' read whatever the last outer entry processed here left behind.
+                                ' this hole diameter. ValidateSwollenPads later reads whatever the
+                                ' last outer entry processed here left behind.
                                 dblEdgeToEdgePad_Requirement_Outer = GetParameterValueFromHoleRange(dblHoleDiameter, "MinimumAnnularRingOuter", cHoleRangeColl_Outer)
                                 strEdgeToEdgePad_Requirement_Outer = dblEdgeToEdgePad_Requirement_Outer.ToString
                         End Select
@@ -681,7 +681,7 @@ Public Class CMST_Minimum_Annular_Ring
                             Case "TBD", ""
                             Case Else
                                 ' This overwrites the class-level inner requirement in the same
-                                ' way, so later readers see the value from the last inner entry.
+                                ' way, so ValidateSwollenPads sees the value from the last inner entry.
                                 dblEdgeToEdgePad_Requirement_Inner = GetParameterValueFromHoleRange(dblHoleDiameter, "MinimumAnnularRingInner", cHoleRangeColl_Inner)
                                 strEdgeToEdgePad_Requirement_Inner = dblEdgeToEdgePad_Requirement_Inner.ToString
                         End Select
@@ -1240,6 +1240,14 @@ Public Class CMST_Minimum_Annular_Ring
                 dblCD = dblEdgeToEdgePad_Requirement_Inner
             Case "Outer"
                 dblCD = dblEdgeToEdgePad_Requirement_Outer
+        End Select
+
+        ' Under hole ranges the requirement is the one for this hole's diameter, as
+        ' CreateErrorMarkerCollection found it for the error.
+        Select Case MARandMDCHoleRanges
+            Case "TBD", ""
+            Case Else
+                dblCD = GetParameterValueFromHoleRange(dblCurrentHoleDiameter, "MinimumAnnularRing" & strInnerOrOuter, CreateHoleRangeCollection("MinimumAnnularRing" & strInnerOrOuter))
         End Select
 
         ' Ring width is (pad - hole) / 2, so 2.01 makes each side about 0.5% wider than CD. For HD

@@ -592,6 +592,14 @@ Public Class RuleTests
                        Dim ring As CMST_Minimum_Annular_Ring = Rule(Of CMST_Minimum_Annular_Ring)(host)
                        ring.RunningDFMReview = True
                        Assert.Equal({"OK", "0", "0"}, ring.RunDFMReview())
+                       ring.RunningDFMReview = False
+                       ' Under hole ranges Correct Now sizes each new pad by its own hole's ring: 0.004 in up to 0.030 in, else 0.008 in.
+                       ring.MARandMDCHoleRanges = "MinimumAnnularRingOuter|0.000|0.030|0.004*MinimumAnnularRingOuter|0.030|0.100|0.008"
+                       File.WriteAllLines(Path.Combine(strNoRegions, "MinimumDrillRegions.txt"), {"9, PD, T02, 0.0010, 0.0280, 2.0000, 1.0000, 2.0000, 1.0000, 2.0010, 1.0000",
+                                                                                                "9, PD, T04, 0.0010, 0.0500, 3.0000, 1.0000, 3.0000, 1.0000, 3.0010, 1.0000"})
+                       ring.btnReCheck.PerformClick()
+                       ring.btnCorrectNow.PerformClick()
+                       Assert.Equal({"Pad, True, 0.03604, X2.0000, Y1.0000, 9", "Pad, True, 0.06608, X3.0000, Y1.0000, 9"}, File.ReadAllLines(host.EZPCBQuote.TempDirectory & "\NewPads.txt"))
                    End Using
                End Sub)
     End Sub
