@@ -406,6 +406,10 @@ Public Class CMST_Minimum_Drill_Clearance
                     Else
                         DFMStatus = "OK"
                     End If
+                Else
+                    DFMStatus = "OK"
+                    ErrorQty = 0
+                    WarningQty = 0
                 End If
             Else
                 DFMStatus = "OK"
