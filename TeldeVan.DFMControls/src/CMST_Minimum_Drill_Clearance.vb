@@ -413,6 +413,8 @@ Public Class CMST_Minimum_Drill_Clearance
                 End If
             Else
                 DFMStatus = "OK"
+                ErrorQty = 0
+                WarningQty = 0
             End If
             Call WF_DFMResults("Yes", "")
         Else

@@ -357,9 +357,9 @@ Public Class RuleTests
                        Assert.Equal("2", Report(host, "Minimum_Annular_Ring/Error_Count"))
                        Assert.Equal("2 Errors", q.lblErrors.Text)
                        Assert.Equal("0.005 in", Rule(Of CMST_Minimum_Drill_Clearance)(host).lblCD.Text)
-                       ' A DFM review whose drill regions hold no clearance finding passes, with no error left from the page's check.
+                       ' A DFM review that gets no clearance finding (a pad region only, or no region) passes, with no error left from the page's check.
                        Dim clearance As CMST_Minimum_Drill_Clearance = Rule(Of CMST_Minimum_Drill_Clearance)(host)
-                       For Each strRegions As String In {"9, PD, T02, 0.0030, 0.0280, 2.0000, 1.0000, 2.0000, 1.0000, 2.0030, 1.0000"}
+                       For Each strRegions As String In {"9, PD, T02, 0.0030, 0.0280, 2.0000, 1.0000, 2.0000, 1.0000, 2.0030, 1.0000", ""}
                            host.RepliesDirectory = Replies()
                            File.WriteAllText(Path.Combine(host.RepliesDirectory, "MinimumDrillRegions.txt"), strRegions)
                            clearance.RunningDFMReview = True
