@@ -972,8 +972,8 @@ Public Class frmShowNextError
                     pnlMinimumDrillPad.UpdateLabels("No Errors")
                 Case "DFM Errors - Minimum Character Thickness"
                     pnlMinimumCharacterThickness.UpdateLabels("No Errors")
-                Case "DFM Errors - Minimum Character Spacing"
-                    pnlMinimumCharacterSpacing.UpdateLabels("No Errors")
+                Case "DFM Errors - Minimum Character Spacing", "DFM Errors - Minimum Web"
+                    pnlMinimumCharacterSpacing.UpdateLabels("No Errors or Warnings")
                 Case Else
                     MessageBox.Show("Additional cases need to be handled in frmShowNextError; ShowMyNextError;", "Alert to programmer!", MessageBoxButtons.OK, MessageBoxIcon.Hand)
             End Select

@@ -434,6 +434,17 @@ Public Class RuleTests
                        Assert.Equal("3 Warnings", q.lblWarnings.Text)
                        Assert.Equal("TopSolderMask", web.lblLayerName.Text)
                        Assert.True(q.btnNext.Enabled)
+                       ' Its error review, updated after the web is mended, shows no finding.
+                       q.btnFloat.PerformClick()
+                       Dim review As frmShowNextError = Application.OpenForms.OfType(Of frmShowNextError)().Single()
+                       File.WriteAllText(Path.Combine(strNothingFound, "MinimumSpacing.txt"), "")
+                       host.RepliesDirectory = strNothingFound
+                       review.tsbUpdateErrors.PerformClick()
+                       Assert.Equal({"No Errors or Warnings", "TBD"}, {review.tstbNumberOfErrors.Text, Program.Find(Of ShowNextError_MinimumCharacterSpacing)(review).Single().lblLayerName.Text})
+                       Assert.False(dialogs.SeenText("Alert to programmer!"))
+                       review.Close()
+                       host.RepliesDirectory = Program.SampleReplies
+                       web.btnReCheck.PerformClick()
 
                        NextRule(host)
                        Assert.Equal("3", Report(host, "Minimum_Web/Warning_Count"))
