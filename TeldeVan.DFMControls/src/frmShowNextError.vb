@@ -959,11 +959,11 @@ Public Class frmShowNextError
                 Case "DFM Errors - Only Drill Tools On Drill Layers"
                     pnlOnlyNCTools.UpdateLabels("No Errors")
                 Case "DFM Errors - Minimum Trace Width"
-                    pnlMinimumTraceWidth.UpdateLabels("No Errors")
+                    pnlMinimumTraceWidth.UpdateLabels("No Errors or Warnings")
                 Case "DFM Errors - Minimum Spacing"
-                    pnlMinimumSpacing.UpdateLabels("No Errors")
+                    pnlMinimumSpacing.UpdateLabels("No Errors or Warnings")
                 Case "DFM Errors - Minimum Edge Clearance"
-                    pnlMinimumEdgeClearance.UpdateLabels("No Errors")
+                    pnlMinimumEdgeClearance.UpdateLabels("No Errors or Warnings")
                 Case "DFM Errors - Drill Voids"
                     pnlDrillVoids.UpdateLabels("No Errors")
                 Case "DFM Errors - Minimum Drill Clearance"
@@ -971,7 +971,7 @@ Public Class frmShowNextError
                 Case "DFM Errors - Minimum Annular Ring"
                     pnlMinimumDrillPad.UpdateLabels("No Errors")
                 Case "DFM Errors - Minimum Character Thickness"
-                    pnlMinimumCharacterThickness.UpdateLabels("No Errors")
+                    pnlMinimumCharacterThickness.UpdateLabels("No Errors or Warnings")
                 Case "DFM Errors - Minimum Character Spacing", "DFM Errors - Minimum Web"
                     pnlMinimumCharacterSpacing.UpdateLabels("No Errors or Warnings")
                 Case Else

@@ -184,6 +184,12 @@ Public Class ReviewTests
                        Next
                        Assert.Equal({"1 of 1 Warnings", "1 of 1 Warnings"}, steps)
                        Assert.Equal("0.005500 in", panel.lblMS.Text)
+
+                       ' The silkscreen mended in the viewer: the updated review shows no finding.
+                       host.RepliesDirectory = Replies()
+                       File.WriteAllText(Path.Combine(host.RepliesDirectory, "MinimumTraceWidth.txt"), "")
+                       review.tsbUpdateErrors.PerformClick()
+                       Assert.Equal({"No Errors or Warnings", "TBD"}, {review.tstbNumberOfErrors.Text, panel.lblLayerName.Text})
                        Assert.Empty(dialogs.Seen)
                    End Using
                End Sub)
