@@ -1705,7 +1705,7 @@ Partial Public Class AnalyzeMyDesign
                                             ' are ignored.
                                             If IsACopperLayer(strLayerNumber) Then
                                                 Try
-                                                    dbl_MyMinimumTraceWidth = Math.Min(dbl_MyMinimumTraceWidth, UC.c2dbl(astrNextParts(0).Trim, ciUS))
+                                                    dbl_MyMinimumTraceWidth = Math.Min(dbl_MyMinimumTraceWidth, UC.c2dbl(astrNextParts(0).Trim, m_DFMRuleSetCulture))
                                                 Catch ex As Exception
                                                     MessageBox.Show(ex.Message)
                                                 End Try

@@ -298,7 +298,10 @@ Public Class QuoteTests
                        Dim answerActing As Func(Of Form, String, DialogResult?) = Acting(actions)
                        dialogs.Answer = Function(frm, strText) If(strText.StartsWith("Quote Request not sent."), DialogResult.No, answerActing(frm, strText))
 
-                       AnalyzeAndGetAQuote(Program.Start(), Function(welcome) welcome.optEurope, actions)
+                       Dim host As HostWindow = Program.Start()
+                       AnalyzeAndGetAQuote(host, Function(welcome) welcome.optEurope, actions)
+                       ' The copper's narrowest trace (0.0035 in on top) read back in the rule set's culture.
+                       Assert.Equal("0,090 mm", Program.FormReport(host).SelectSingleNode("//MyBoardParameters/NewParameter[Name='my_MinimumTraceWidth']/DFMValue").InnerText)
 
                        ' No relay dropped a setting on its way to the host.
                        Assert.False(dialogs.SeenText("SetEZPCBQuoteProperty_EventRaised_From_AnalyzeMyDesign"))
