@@ -10,6 +10,18 @@ Public Class ShowNextError_DrillVoids
     'For Drill Voids
     'Used to update labels on the current elements being shown
     Friend Overrides Sub UpdateLabels(ByVal strLabelDetails As String)
+        ' Only the exact text "No Errors" clears the fields; any other string is parsed as an
+        ' error record.
+        Select Case strLabelDetails
+            Case "No Errors"
+                lblLayerNumber.Text = "N/A"
+                lblToolCode.Text = "N/A"
+                lblHD.Text = "N/A"
+                lblXCoordinate.Text = "N/A"
+                lblYCoordinate.Text = "N/A"
+                Exit Sub
+        End Select
+
         ' A line with fewer than eight pipe-separated fields throws here, before any label
         ' changes, so the previous error stays displayed.
         astrLabelDetails = strLabelDetails.Split("|")

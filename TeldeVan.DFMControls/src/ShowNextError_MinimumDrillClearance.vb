@@ -15,6 +15,21 @@ Public Class ShowNextError_MinimumDrillClearance
 
     Friend Overrides Sub UpdateLabels(ByVal strLabelDetails As String)
 
+        ' Only the exact text "No Errors" clears the fields; any other string is parsed as an
+        ' error record.
+        Select Case strLabelDetails
+            Case "No Errors"
+                lblLayerType.Text = "N/A"
+                lblToolCode.Text = "N/A"
+                lblHD.Text = "N/A"
+                lblCD.Text = "N/A"
+                lblXCoordinate.Text = "N/A"
+                lblYCoordinate.Text = "N/A"
+                lblErrorMargin.Text = "N/A"
+                lblRequirement.Text = "N/A"
+                Exit Sub
+        End Select
+
         ' Needs at least ten pipe-separated fields; a shorter record throws
         ' IndexOutOfRangeException before any label is changed.
         astrLabelDetails = strLabelDetails.Split("|"c)

@@ -368,6 +368,16 @@ Public Class RuleTests
                            host.RepliesDirectory = Program.SampleReplies
                            clearance.btnReCheck.PerformClick()
                        Next
+                       ' Its error review, updated after the clearances are mended, shows no finding.
+                       q.btnFloat.PerformClick()
+                       Dim review As frmShowNextError = Application.OpenForms.OfType(Of frmShowNextError)().Single()
+                       host.RepliesDirectory = Replies()
+                       File.WriteAllText(Path.Combine(host.RepliesDirectory, "MinimumDrillRegions.txt"), "")
+                       review.tsbUpdateErrors.PerformClick()
+                       Assert.Equal({"No Errors or Warnings", "N/A"}, {review.tstbNumberOfErrors.Text, Program.Find(Of ShowNextError_MinimumDrillClearance)(review).Single().lblLayerType.Text})
+                       review.Close()
+                       host.RepliesDirectory = Program.SampleReplies
+                       clearance.btnReCheck.PerformClick()
 
                        NextRule(host)
                        Assert.Equal("Minimum Edge Clearance", RuleShown(host))
@@ -513,6 +523,15 @@ Public Class RuleTests
                        Assert.Equal("Hole Spacing", RuleShown(host))
                        Assert.Equal("True", Report(host, "Hole_Density/SurchargeAccepted"))
                        Assert.Equal("0 Errors", q.lblErrors.Text)
+
+                       ' No drill voids; the error review, updated, shows none.
+                       StepTo(host, "Drill Voids")
+                       q.btnFloat.PerformClick()
+                       Dim review As frmShowNextError = Application.OpenForms.OfType(Of frmShowNextError)().Single()
+                       review.tsbShowHideDetails.PerformClick()
+                       review.tsbUpdateErrors.PerformClick()
+                       Assert.Equal({"No Errors or Warnings", "N/A"}, {review.tstbNumberOfErrors.Text, Program.Find(Of ShowNextError_DrillVoids)(review).Single().lblLayerNumber.Text})
+                       review.Close()
                    End Using
                End Sub)
     End Sub
