@@ -436,7 +436,7 @@ CheckResults:
 
     Private Sub CheckResults()
 
-        ' A review run only sets DFMStatus. It never shows a dialog, inserts pads or loads
+        ' A review run only sets DFMStatus and the counts. It never shows a dialog, inserts pads or loads
         ' markers.
         If blnRunningDFMReview Then
 
@@ -452,9 +452,13 @@ CheckResults:
                     WarningQty = 0
                 Else
                     DFMStatus = "OK"
+                    ErrorQty = 0
+                    WarningQty = 0
                 End If
             Else
                 DFMStatus = "OK"
+                ErrorQty = 0
+                WarningQty = 0
             End If
 
             WF_DFMResults("Yes", "")

@@ -346,6 +346,14 @@ Public Class RuleTests
                        Assert.Equal(1, Sent(host, "InsertElements, "))
                        Assert.StartsWith("Pad, True, 0.041, ", File.ReadAllLines(q.TempDirectory & "\CopperVoidPads.txt")(0))
                        Assert.Equal("OK", Rule(Of CMST_Drill_Voids)(host).DFMStatus)
+                       ' A DFM review that then finds no drill region passes, with no error left from the filled voids.
+                       Dim voids As CMST_Drill_Voids = Rule(Of CMST_Drill_Voids)(host)
+                       host.RepliesDirectory = Replies()
+                       File.WriteAllText(Path.Combine(host.RepliesDirectory, "MinimumDrillRegions.txt"), "")
+                       voids.RunningDFMReview = True
+                       Assert.Equal({"OK", "0", "0"}, voids.RunDFMReview())
+                       voids.RunningDFMReview = False
+                       host.RepliesDirectory = Program.SampleReplies
 
                        ' Findings come back alike for the outer and the inner layers' request, so each counts twice.
                        NextRule(host)
