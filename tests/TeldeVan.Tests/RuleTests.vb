@@ -346,6 +346,14 @@ Public Class RuleTests
                        Assert.Equal(1, Sent(host, "InsertElements, "))
                        Assert.StartsWith("Pad, True, 0.041, ", File.ReadAllLines(q.TempDirectory & "\CopperVoidPads.txt")(0))
                        Assert.Equal("OK", Rule(Of CMST_Drill_Voids)(host).DFMStatus)
+                       ' A DFM review that then finds no drill region passes, with no error left from the filled voids.
+                       Dim voids As CMST_Drill_Voids = Rule(Of CMST_Drill_Voids)(host)
+                       host.RepliesDirectory = Replies()
+                       File.WriteAllText(Path.Combine(host.RepliesDirectory, "MinimumDrillRegions.txt"), "")
+                       voids.RunningDFMReview = True
+                       Assert.Equal({"OK", "0", "0"}, voids.RunDFMReview())
+                       voids.RunningDFMReview = False
+                       host.RepliesDirectory = Program.SampleReplies
 
                        ' Findings come back alike for the outer and the inner layers' request, so each counts twice.
                        NextRule(host)
@@ -357,6 +365,27 @@ Public Class RuleTests
                        Assert.Equal("2", Report(host, "Minimum_Annular_Ring/Error_Count"))
                        Assert.Equal("2 Errors", q.lblErrors.Text)
                        Assert.Equal("0.005 in", Rule(Of CMST_Minimum_Drill_Clearance)(host).lblCD.Text)
+                       ' A DFM review that gets no clearance finding (a pad region only, or no region) passes, with no error left from the page's check.
+                       Dim clearance As CMST_Minimum_Drill_Clearance = Rule(Of CMST_Minimum_Drill_Clearance)(host)
+                       For Each strRegions As String In {"9, PD, T02, 0.0030, 0.0280, 2.0000, 1.0000, 2.0000, 1.0000, 2.0030, 1.0000", ""}
+                           host.RepliesDirectory = Replies()
+                           File.WriteAllText(Path.Combine(host.RepliesDirectory, "MinimumDrillRegions.txt"), strRegions)
+                           clearance.RunningDFMReview = True
+                           Assert.Equal({"OK", "0", "0"}, clearance.RunDFMReview())
+                           clearance.RunningDFMReview = False
+                           host.RepliesDirectory = Program.SampleReplies
+                           clearance.btnReCheck.PerformClick()
+                       Next
+                       ' Its error review, updated after the clearances are mended, shows no finding.
+                       q.btnFloat.PerformClick()
+                       Dim review As frmShowNextError = Application.OpenForms.OfType(Of frmShowNextError)().Single()
+                       host.RepliesDirectory = Replies()
+                       File.WriteAllText(Path.Combine(host.RepliesDirectory, "MinimumDrillRegions.txt"), "")
+                       review.tsbUpdateErrors.PerformClick()
+                       Assert.Equal({"No Errors or Warnings", "N/A"}, {review.tstbNumberOfErrors.Text, Program.Find(Of ShowNextError_MinimumDrillClearance)(review).Single().lblLayerType.Text})
+                       review.Close()
+                       host.RepliesDirectory = Program.SampleReplies
+                       clearance.btnReCheck.PerformClick()
 
                        NextRule(host)
                        Assert.Equal("Minimum Edge Clearance", RuleShown(host))
@@ -423,6 +452,17 @@ Public Class RuleTests
                        Assert.Equal("3 Warnings", q.lblWarnings.Text)
                        Assert.Equal("TopSolderMask", web.lblLayerName.Text)
                        Assert.True(q.btnNext.Enabled)
+                       ' Its error review, updated after the web is mended, shows no finding.
+                       q.btnFloat.PerformClick()
+                       Dim review As frmShowNextError = Application.OpenForms.OfType(Of frmShowNextError)().Single()
+                       File.WriteAllText(Path.Combine(strNothingFound, "MinimumSpacing.txt"), "")
+                       host.RepliesDirectory = strNothingFound
+                       review.tsbUpdateErrors.PerformClick()
+                       Assert.Equal({"No Errors or Warnings", "TBD"}, {review.tstbNumberOfErrors.Text, Program.Find(Of ShowNextError_MinimumCharacterSpacing)(review).Single().lblLayerName.Text})
+                       Assert.False(dialogs.SeenText("Alert to programmer!"))
+                       review.Close()
+                       host.RepliesDirectory = Program.SampleReplies
+                       web.btnReCheck.PerformClick()
 
                        NextRule(host)
                        Assert.Equal("3", Report(host, "Minimum_Web/Warning_Count"))
@@ -491,6 +531,15 @@ Public Class RuleTests
                        Assert.Equal("Hole Spacing", RuleShown(host))
                        Assert.Equal("True", Report(host, "Hole_Density/SurchargeAccepted"))
                        Assert.Equal("0 Errors", q.lblErrors.Text)
+
+                       ' No drill voids; the error review, updated, shows none.
+                       StepTo(host, "Drill Voids")
+                       q.btnFloat.PerformClick()
+                       Dim review As frmShowNextError = Application.OpenForms.OfType(Of frmShowNextError)().Single()
+                       review.tsbShowHideDetails.PerformClick()
+                       review.tsbUpdateErrors.PerformClick()
+                       Assert.Equal({"No Errors or Warnings", "N/A"}, {review.tstbNumberOfErrors.Text, Program.Find(Of ShowNextError_DrillVoids)(review).Single().lblLayerNumber.Text})
+                       review.Close()
                    End Using
                End Sub)
     End Sub
@@ -592,6 +641,14 @@ Public Class RuleTests
                        Dim ring As CMST_Minimum_Annular_Ring = Rule(Of CMST_Minimum_Annular_Ring)(host)
                        ring.RunningDFMReview = True
                        Assert.Equal({"OK", "0", "0"}, ring.RunDFMReview())
+                       ring.RunningDFMReview = False
+                       ' Under hole ranges Correct Now sizes each new pad by its own hole's ring: 0.004 in up to 0.030 in, else 0.008 in.
+                       ring.MARandMDCHoleRanges = "MinimumAnnularRingOuter|0.000|0.030|0.004*MinimumAnnularRingOuter|0.030|0.100|0.008"
+                       File.WriteAllLines(Path.Combine(strNoRegions, "MinimumDrillRegions.txt"), {"9, PD, T02, 0.0010, 0.0280, 2.0000, 1.0000, 2.0000, 1.0000, 2.0010, 1.0000",
+                                                                                                "9, PD, T04, 0.0010, 0.0500, 3.0000, 1.0000, 3.0000, 1.0000, 3.0010, 1.0000"})
+                       ring.btnReCheck.PerformClick()
+                       ring.btnCorrectNow.PerformClick()
+                       Assert.Equal({"Pad, True, 0.03604, X2.0000, Y1.0000, 9", "Pad, True, 0.06608, X3.0000, Y1.0000, 9"}, File.ReadAllLines(host.EZPCBQuote.TempDirectory & "\NewPads.txt"))
                    End Using
                End Sub)
     End Sub
